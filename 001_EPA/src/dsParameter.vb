@@ -1,0 +1,2 @@
+Partial Class dsParameter
+End Class

@@ -1,0 +1,59 @@
+Partial Class formVork
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lbln2 As System.Windows.Forms.Label
+    Friend WithEvents lbln3 As System.Windows.Forms.Label
+    Friend WithEvents lbln4 As System.Windows.Forms.Label
+    Friend WithEvents lbln1 As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents lblBHD As System.Windows.Forms.Label
+    Friend WithEvents uneBHD As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents ucbelang41 As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents ucbelang32 As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents ucbelang21 As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents ucbelang31 As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents ucbelang42 As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents ucbelang22 As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents ucbgut43 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents ucbgut33 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents ucbgut21 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents ucbgut23 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents ucbgut42 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents ucbgut31 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents ucbgut41 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents ucbgut32 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents ucbgut22 As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents ucbePr4 As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents ucbePr3 As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents ucbePr2 As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents lblTeilk As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents pbl2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents ugrGutIL As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents lblGutQual As System.Windows.Forms.Label
+    Friend WithEvents ucbgutQual As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents uddGutIL As Infragistics.Win.UltraWinGrid.UltraDropDown
+    Friend WithEvents ugrGute As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents uddGutGuete As Infragistics.Win.UltraWinGrid.UltraDropDown
+    Friend WithEvents lblBag As System.Windows.Forms.Label
+    Friend WithEvents grpAushaltung As System.Windows.Forms.GroupBox
+    Friend WithEvents lblAufarbz As System.Windows.Forms.Label
+    Friend WithEvents lblbBHD1 As System.Windows.Forms.Label
+    Friend WithEvents lblbBHD2 As System.Windows.Forms.Label
+    Friend WithEvents lblKroneNz As System.Windows.Forms.Label
+    Friend WithEvents lblStPr As System.Windows.Forms.Label
+    Friend WithEvents ucbeTransl As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents lblxLangbis As System.Windows.Forms.Label
+    Friend WithEvents lblXHolz As System.Windows.Forms.Label
+    Friend WithEvents lblTransp As System.Windows.Forms.Label
+    Friend WithEvents ucbeKroneNz As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents ucbeBHDb As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents ucbeBHDv As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents lblBHDbG As System.Windows.Forms.Label
+    Friend WithEvents lblBHDvG As System.Windows.Forms.Label
+    Friend WithEvents lblStamm As System.Windows.Forms.Label
+
+End Class
