@@ -1,7 +1,6 @@
 Imports System.Runtime.InteropServices
 Imports Microsoft.VisualBasic.Compatibility.VB6
 Imports tbxeingabecontrol
-Imports System.Data.SqlClient
 Imports System.Data.Odbc
 Imports System.Data.OleDb
 Imports EPA.Utils

@@ -1,0 +1,17 @@
+Public Class ESTTests
+
+    <Fact>
+    Public Sub Faellen_ReadsTableThroughDiameterClass()
+        Dim est As IfvaEST = New clsEST()
+        ' MittenDu 22 falls into class 8: Arb(2, 1, 8) = 36 and MS(2, 1, 8) = 14.
+        Assert.Equal(36S, est.GetArbeiterZeit_Faellen(2, 1, 22))
+        Assert.Equal(14S, est.GetMSZeit_Faellen(2, 1, 22))
+    End Sub
+
+    <Fact>
+    Public Sub Lookup_OutsideTheTable_GivesMinusOne()
+        Dim est As IfvaEST = New clsEST()
+        Assert.Equal(-1S, est.GetArbeiterZeit_Faellen(2, 1, 99))
+    End Sub
+
+End Class
