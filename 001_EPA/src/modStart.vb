@@ -3,17 +3,10 @@ Imports System.Globalization
 Imports System.Xml
 
 ''' <summary>
-''' The program's start: reads the settings from IROMINI.xml, makes the two databases from their
-''' scripts where they are missing, connects and shows the main window form1HE.
+''' The program's start (called from My.Application's Startup): reads the settings from
+''' IROMINI.xml, makes the two databases from their scripts where they are missing and connects.
 ''' </summary>
 Module modStart
-
-    <STAThread()>
-    Public Sub Main()
-        Application.EnableVisualStyles()
-        Starten(AppDomain.CurrentDomain.BaseDirectory)
-        Application.Run(form1HE)
-    End Sub
 
     ''' <summary>
     ''' Loads IROMINI.xml from strOrdner into clsDbEPA's Shared fields of the same names; the paths

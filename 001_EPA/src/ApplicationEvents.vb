@@ -1,0 +1,19 @@
+Namespace My
+
+    ''' <summary>
+    ''' The application: the start sets the settings and databases going, then form1HE is the main
+    ''' window.
+    ''' </summary>
+    Partial Friend Class MyApplication
+
+        Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As ApplicationServices.StartupEventArgs) Handles Me.Startup
+            modStart.Starten(AppDomain.CurrentDomain.BaseDirectory)
+        End Sub
+
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.EPA.form1HE
+        End Sub
+
+    End Class
+
+End Namespace
