@@ -1,0 +1,180 @@
+' Stands in for Infragistics (part of the grid in namespace Infragistics.Win.UltraWinGrid): the
+' DataGridView that shows one band of an UltraGrid, with the band's column settings, and hands
+' its edits, keys and deletes to the grid.
+Namespace Infragistics.Win.UltraWinGrid
+
+    Friend Class BandAnsicht
+        Inherits DataGridView
+
+        Private ReadOnly m_grid As UltraGrid
+        Friend ReadOnly Band As UltraGridBand
+
+        Friend Sub New(ByVal grid As UltraGrid, ByVal band As UltraGridBand)
+            m_grid = grid
+            Me.Band = band
+            AllowUserToDeleteRows = False
+            AllowUserToResizeRows = False
+            SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
+            RowHeadersWidth = 24
+            AutoGenerateColumns = True
+        End Sub
+
+        ''' <summary>Shows the band's settings: columns (hidden, caption, order, width, format, no edit), add/update rights.</summary>
+        Friend Sub Anwenden(ByVal layout As UltraGridLayout)
+            Visible = Not Band.Hidden
+            Dim addNew As AllowAddNew = layout.Wert(Band, Function(o) o.AllowAddNew, AllowAddNew.No)
+            Dim update As DefaultableBoolean = layout.Wert(Band, Function(o) o.AllowUpdate, DefaultableBoolean.True)
+            Dim auswahl As SelectType = layout.Wert(Band, Function(o) o.SelectTypeRow, SelectType.Single)
+            Dim klick As CellClickAction = layout.Wert(Band, Function(o) o.CellClickAction, CellClickAction.Default)
+            AllowUserToAddRows = addNew <> AllowAddNew.No AndAlso update <> DefaultableBoolean.False
+            Me.ReadOnly = update = DefaultableBoolean.False
+            MultiSelect = auswahl = SelectType.ExtendedAutoDrag
+            SelectionMode = If(klick = CellClickAction.RowSelect, DataGridViewSelectionMode.FullRowSelect, DataGridViewSelectionMode.RowHeaderSelect)
+            Dim reihe As New List(Of KeyValuePair(Of Integer, DataGridViewColumn))
+            For Each s As UltraGridColumn In Band.Columns.Liste
+                Dim c As DataGridViewColumn = SpalteVon(s.Key)
+                If c Is Nothing Then Continue For
+                c.Visible = Not s.Hidden
+                c.HeaderText = s.Header.Caption
+                If s.Width > 0 Then c.Width = s.Width
+                c.DefaultCellStyle.Format = s.Format
+                If s.CellAppearance.TextHAlign = HAlign.Right Then c.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                If s.CellAppearance.TextHAlign = HAlign.Center Then c.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                If Not Me.ReadOnly Then c.ReadOnly = s.CellActivation = Activation.NoEdit
+                If s.Header.VisiblePosition >= 0 Then reihe.Add(New KeyValuePair(Of Integer, DataGridViewColumn)(s.Header.VisiblePosition, c))
+            Next
+            reihe.Sort(Function(x, y) x.Key.CompareTo(y.Key))
+            For i As Integer = 0 To reihe.Count - 1
+                reihe(i).Value.DisplayIndex = Math.Min(i, Columns.Count - 1)
+            Next
+            If layout.Appearance.BackColor <> Color.Empty Then BackgroundColor = layout.Appearance.BackColor
+        End Sub
+
+        Friend Function SpalteVon(ByVal key As String) As DataGridViewColumn
+            For Each c As DataGridViewColumn In Columns
+                If String.Equals(c.DataPropertyName, key, StringComparison.OrdinalIgnoreCase) Then Return c
+            Next
+            Return Nothing
+        End Function
+
+        Friend Function ZeileVon(ByVal zeile As UltraGridRow) As DataGridViewRow
+            Dim drv As DataRowView = TryCast(zeile.Objekt, DataRowView)
+            For Each r As DataGridViewRow In Rows
+                Dim o As Object = r.DataBoundItem
+                If o Is zeile.Objekt Then Return r
+                If drv IsNot Nothing AndAlso TypeOf o Is DataRowView AndAlso DirectCast(o, DataRowView).Row Is drv.Row Then Return r
+            Next
+            Return Nothing
+        End Function
+
+        Private Function Spalte(ByVal index As Integer) As UltraGridColumn
+            If index < 0 Then Return Nothing
+            For Each s As UltraGridColumn In Band.Columns.Liste
+                If String.Equals(s.Key, Columns(index).DataPropertyName, StringComparison.OrdinalIgnoreCase) Then Return s
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>A column with an UltraDropDown as ValueList shows the drop-down's display text for the value.</summary>
+        Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
+            Dim s As UltraGridColumn = Spalte(e.ColumnIndex)
+            Dim dd As UltraDropDown = If(s Is Nothing, Nothing, TryCast(s.ValueList, UltraDropDown))
+            If dd IsNot Nothing Then
+                e.Value = dd.AnzeigeVon(e.Value)
+                e.FormattingApplied = True
+            End If
+            MyBase.OnCellFormatting(e)
+        End Sub
+
+        Protected Overrides Sub OnCellParsing(ByVal e As DataGridViewCellParsingEventArgs)
+            Dim s As UltraGridColumn = Spalte(e.ColumnIndex)
+            Dim dd As UltraDropDown = If(s Is Nothing, Nothing, TryCast(s.ValueList, UltraDropDown))
+            If dd IsNot Nothing Then
+                e.Value = dd.WertVon(CStr(e.Value))
+                e.ParsingApplied = True
+            End If
+            MyBase.OnCellParsing(e)
+        End Sub
+
+        Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
+            ' a value the column cannot take stays in the cell until it is corrected
+            e.Cancel = True
+        End Sub
+
+        Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
+            MyBase.OnCurrentCellChanged(e)
+            m_grid.AnsichtZeileGewechselt(Me)
+        End Sub
+
+        Protected Overrides Sub OnEnter(ByVal e As EventArgs)
+            MyBase.OnEnter(e)
+            m_grid.AnsichtZeileGewechselt(Me)
+        End Sub
+
+        Protected Overrides Sub OnRowValidating(ByVal e As DataGridViewCellCancelEventArgs)
+            MyBase.OnRowValidating(e)
+            m_grid.AnsichtZeileVerlassen(Me, e)
+        End Sub
+
+        Protected Overrides Sub OnRowValidated(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnRowValidated(e)
+            m_grid.AnsichtZeileVerlassen(Me)
+        End Sub
+
+        Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
+            MyBase.OnUserAddedRow(e)
+            m_grid.AnsichtZeileNeu(Me)
+        End Sub
+
+        Protected Overrides Sub OnCellValidating(ByVal e As DataGridViewCellValidatingEventArgs)
+            MyBase.OnCellValidating(e)
+            m_grid.AnsichtZellePruefen(Me, e)
+        End Sub
+
+        Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellValueChanged(e)
+            If IsCurrentCellInEditMode OrElse IsCurrentCellDirty Then m_grid.AnsichtZelleGeaendert(Me, e)
+        End Sub
+
+        Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
+            MyBase.OnSelectionChanged(e)
+            m_grid.AnsichtAuswahl()
+        End Sub
+
+        Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)
+            MyBase.OnKeyUp(e)
+            m_grid.AnsichtTaste(0, e)
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            m_grid.AnsichtTaste(1, e)
+        End Sub
+
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            MyBase.OnKeyPress(e)
+            m_grid.AnsichtTaste(2, e)
+        End Sub
+
+        ''' <summary>The grid's key action mappings first; Delete deletes the selected rows (if the band allows it).</summary>
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            For Each m As GridKeyActionMapping In m_grid.KeyActionMappings.Liste
+                If m.Taste = keyData Then
+                    m_grid.PerformAction(m.Aktion)
+                    Return True
+                End If
+            Next
+            If keyData = Keys.Delete AndAlso Not IsCurrentCellInEditMode AndAlso SelectedRows.Count > 0 AndAlso _
+               m_grid.DisplayLayout.Wert(Band, Function(o) o.AllowDelete, DefaultableBoolean.True) <> DefaultableBoolean.False Then
+                Dim zeilen As New List(Of UltraGridRow)
+                For Each r As DataGridViewRow In SelectedRows
+                    If r.DataBoundItem IsNot Nothing AndAlso Not r.IsNewRow Then zeilen.Add(m_grid.DisplayLayout.Zeile(Band, r.DataBoundItem, Nothing))
+                Next
+                m_grid.ZeilenLoeschen(zeilen)
+                Return True
+            End If
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+    End Class
+
+End Namespace

@@ -1,0 +1,381 @@
+' Stands in for Infragistics (namespace Infragistics.Win.UltraWinGrid): UltraCombo, a WinForms
+' ComboBox over a bound list, and UltraDropDown, the list a grid column shows its values from.
+' Both show the DisplayMember and hold the ValueMember; the column filters of band 0 filter the
+' list.
+Namespace Infragistics.Win.UltraWinGrid
+
+    ''' <summary>The bound list of a combo or drop-down: rows, values and display texts.</summary>
+    Friend Class ListenModell
+        Implements ILayoutBesitzer
+
+        Private ReadOnly m_control As Control
+        Private ReadOnly m_geaendert As Action
+        Friend ReadOnly Layout As New UltraGridLayout
+        Friend Quelle As Object
+        Friend ValueMember As String = ""
+        Friend DisplayMember As String = ""
+        Friend Aktiv As UltraGridRow
+
+        Friend Sub New(ByVal control As Control, ByVal geaendert As Action)
+            m_control = control
+            m_geaendert = geaendert
+            Layout.Besitzer = Me
+        End Sub
+
+        Friend Sub Binden(ByVal quelle As Object, ByVal member As String)
+            Me.Quelle = quelle
+            Layout.Binden(quelle, member)
+        End Sub
+
+        Friend Function Zeilen() As List(Of UltraGridRow)
+            Return Layout.Rows.Zeilen()
+        End Function
+
+        Private Function Feld(ByVal zeile As UltraGridRow, ByVal member As String) As Object
+            If member = "" Then
+                Dim drv As DataRowView = TryCast(zeile.Objekt, DataRowView)
+                Return If(drv Is Nothing, zeile.Objekt, drv(0))
+            End If
+            Return zeile.Wert(member)
+        End Function
+
+        Friend Function Wert(ByVal zeile As UltraGridRow) As Object
+            Return Feld(zeile, ValueMember)
+        End Function
+
+        Friend Function Anzeige(ByVal zeile As UltraGridRow) As String
+            Dim v As Object = Feld(zeile, If(DisplayMember = "", ValueMember, DisplayMember))
+            Return If(v Is Nothing OrElse IsDBNull(v), "", v.ToString())
+        End Function
+
+        Friend Function ZeileMitWert(ByVal wert As Object) As UltraGridRow
+            If wert Is Nothing OrElse IsDBNull(wert) Then Return Nothing
+            For Each z As UltraGridRow In Zeilen()
+                If FilterConditionsCollection.Vergleichen(Wert(z), wert) = 0 Then Return z
+            Next
+            Return Nothing
+        End Function
+
+        Friend Function ZeileMitText(ByVal text As String) As UltraGridRow
+            If String.IsNullOrEmpty(text) Then Return Nothing
+            For Each z As UltraGridRow In Zeilen()
+                If String.Equals(Anzeige(z), text, StringComparison.CurrentCultureIgnoreCase) Then Return z
+            Next
+            Return Nothing
+        End Function
+
+        Private Sub LayoutGeaendert() Implements ILayoutBesitzer.LayoutGeaendert
+            m_geaendert()
+        End Sub
+
+        Private Function BindingKontext() As BindingContext Implements ILayoutBesitzer.BindingKontext
+            Return m_control.BindingContext
+        End Function
+
+        Private Property AktiveZeile As UltraGridRow Implements ILayoutBesitzer.AktiveZeile
+            Get
+                Return Aktiv
+            End Get
+            Set(ByVal value As UltraGridRow)
+                Aktiv = value
+                m_geaendert()
+            End Set
+        End Property
+
+        Private ReadOnly Property AktiveZelle As UltraGridCell Implements ILayoutBesitzer.AktiveZelle
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        Private Function IstMarkiert(ByVal zeile As UltraGridRow) As Boolean Implements ILayoutBesitzer.IstMarkiert
+            Return zeile Is Aktiv
+        End Function
+
+        Private Sub Markieren(ByVal zeile As UltraGridRow, ByVal an As Boolean) Implements ILayoutBesitzer.Markieren
+        End Sub
+
+        Private Sub Zeigen(ByVal zeile As UltraGridRow) Implements ILayoutBesitzer.Zeigen
+        End Sub
+
+        Private Function ZellText(ByVal zelle As UltraGridCell) As String Implements ILayoutBesitzer.ZellText
+            Return Nothing
+        End Function
+    End Class
+
+    Public Class UltraDropDown
+        Inherits Control
+        Implements ISupportInitialize
+
+        Private ReadOnly m_liste As ListenModell
+
+        Public Sub New()
+            m_liste = New ListenModell(Me, AddressOf Invalidate)
+            Visible = False
+        End Sub
+
+        Public ReadOnly Property DisplayLayout As UltraGridLayout
+            Get
+                Return m_liste.Layout
+            End Get
+        End Property
+
+        Public Property DataSource As Object
+            Get
+                Return m_liste.Quelle
+            End Get
+            Set(ByVal value As Object)
+                m_liste.Binden(value, "")
+            End Set
+        End Property
+
+        Public Property ValueMember As String
+            Get
+                Return m_liste.ValueMember
+            End Get
+            Set(ByVal value As String)
+                m_liste.ValueMember = If(value, "")
+            End Set
+        End Property
+
+        Public Property DisplayMember As String
+            Get
+                Return m_liste.DisplayMember
+            End Get
+            Set(ByVal value As String)
+                m_liste.DisplayMember = If(value, "")
+            End Set
+        End Property
+
+        ''' <summary>The display text for a value (the value itself when no row holds it).</summary>
+        Friend Function AnzeigeVon(ByVal wert As Object) As Object
+            Dim z As UltraGridRow = m_liste.ZeileMitWert(wert)
+            Return If(z Is Nothing, wert, m_liste.Anzeige(z))
+        End Function
+
+        ''' <summary>The value for a display text (the text itself when no row shows it).</summary>
+        Friend Function WertVon(ByVal text As String) As Object
+            Dim z As UltraGridRow = m_liste.ZeileMitText(text)
+            Return If(z Is Nothing, CObj(text), m_liste.Wert(z))
+        End Function
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    Public Class UltraCombo
+        Inherits ComboBox
+        Implements ISupportInitialize
+
+        Public Event AfterCloseUp As EventHandler
+        Public Event ValueChanged As EventHandler
+        Public Event ItemNotInList As ItemNotInListEventHandler
+
+        Private ReadOnly m_liste As ListenModell
+        Private m_wert As Object
+        Private m_zeilen As New List(Of UltraGridRow)
+        Private m_intern As Integer
+        Private m_sync As CurrencyManager
+
+        Public Sub New()
+            m_liste = New ListenModell(Me, AddressOf Fuellen)
+        End Sub
+
+        Public ReadOnly Property DisplayLayout As UltraGridLayout
+            Get
+                Return m_liste.Layout
+            End Get
+        End Property
+
+        Public Property Appearance As New Appearance
+        Public ReadOnly Property CheckedListSettings As New CheckedListSettings
+        Public Property SyncWithCurrencyManager As Boolean
+
+        Public Shadows Property DropDownStyle As UltraComboStyle
+            Get
+                Return If(MyBase.DropDownStyle = ComboBoxStyle.DropDownList, UltraComboStyle.DropDownList, UltraComboStyle.Default)
+            End Get
+            Set(ByVal value As UltraComboStyle)
+                MyBase.DropDownStyle = If(value = UltraComboStyle.DropDownList, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
+            End Set
+        End Property
+
+        Public Shadows Property DataSource As Object
+            Get
+                Return m_liste.Quelle
+            End Get
+            Set(ByVal value As Object)
+                SetDataBinding(value, "")
+            End Set
+        End Property
+
+        Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
+            m_liste.Binden(dataSource, dataMember)
+        End Sub
+
+        Public Shadows Property ValueMember As String
+            Get
+                Return m_liste.ValueMember
+            End Get
+            Set(ByVal value As String)
+                m_liste.ValueMember = If(value, "")
+                Fuellen()
+            End Set
+        End Property
+
+        Public Shadows Property DisplayMember As String
+            Get
+                Return m_liste.DisplayMember
+            End Get
+            Set(ByVal value As String)
+                m_liste.DisplayMember = If(value, "")
+                Fuellen()
+            End Set
+        End Property
+
+        Public ReadOnly Property Rows As RowsCollection
+            Get
+                Return m_liste.Layout.Rows
+            End Get
+        End Property
+
+        ''' <summary>The ValueMember of the chosen row; a value no row holds is kept and shown as text.</summary>
+        Public Property Value As Object
+            Get
+                Return m_wert
+            End Get
+            Set(ByVal value As Object)
+                WertSetzen(value, m_liste.ZeileMitWert(value), True)
+            End Set
+        End Property
+
+        Public Property ActiveRow As UltraGridRow
+            Get
+                Return m_liste.Aktiv
+            End Get
+            Set(ByVal value As UltraGridRow)
+                WertSetzen(If(value Is Nothing, Nothing, m_liste.Wert(value)), value, True)
+            End Set
+        End Property
+
+        Private Sub WertSetzen(ByVal wert As Object, ByVal zeile As UltraGridRow, ByVal zeigen As Boolean)
+            Dim alt As Object = m_wert
+            m_wert = wert
+            m_liste.Aktiv = zeile
+            If zeigen Then Anzeigen()
+            If zeile IsNot Nothing AndAlso m_sync IsNot Nothing Then
+                Dim i As Integer = m_sync.List.IndexOf(zeile.Objekt)
+                If i >= 0 AndAlso m_sync.Position <> i Then m_sync.Position = i
+            End If
+            If Not Object.Equals(alt, wert) AndAlso Not (IsDBNull(alt) AndAlso wert Is Nothing) AndAlso Not (alt Is Nothing AndAlso IsDBNull(wert)) Then
+                OnValueChanged(EventArgs.Empty)
+            End If
+        End Sub
+
+        Protected Overridable Sub OnValueChanged(ByVal e As EventArgs)
+            RaiseEvent ValueChanged(Me, e)
+        End Sub
+
+        ''' <summary>Shows the active row's text (or the value no row holds) without raising change events.</summary>
+        Private Sub Anzeigen()
+            m_intern += 1
+            Try
+                Dim i As Integer = m_zeilen.IndexOf(m_liste.Aktiv)
+                If SelectedIndex <> i Then SelectedIndex = i
+                If i < 0 AndAlso MyBase.DropDownStyle <> ComboBoxStyle.DropDownList Then
+                    MyBase.Text = If(m_wert Is Nothing OrElse IsDBNull(m_wert), "", m_wert.ToString())
+                End If
+            Finally
+                m_intern -= 1
+            End Try
+        End Sub
+
+        ''' <summary>Fills the list from the bound, filtered rows and finds the value's row in it again.</summary>
+        Private Sub Fuellen()
+            m_intern += 1
+            Try
+                m_zeilen = m_liste.Zeilen()
+                BeginUpdate()
+                Items.Clear()
+                For Each z As UltraGridRow In m_zeilen
+                    Items.Add(m_liste.Anzeige(z))
+                Next
+                EndUpdate()
+                If m_liste.Aktiv Is Nothing OrElse Not m_zeilen.Contains(m_liste.Aktiv) Then m_liste.Aktiv = m_liste.ZeileMitWert(m_wert)
+                Dim cm As CurrencyManager = If(SyncWithCurrencyManager, m_liste.Layout.Manager(m_liste.Layout.BandListe()(0)), Nothing)
+                If cm IsNot m_sync Then
+                    If m_sync IsNot Nothing Then RemoveHandler m_sync.PositionChanged, AddressOf SyncPosition
+                    m_sync = cm
+                    If m_sync IsNot Nothing Then AddHandler m_sync.PositionChanged, AddressOf SyncPosition
+                End If
+                Anzeigen()
+            Finally
+                m_intern -= 1
+            End Try
+        End Sub
+
+        ''' <summary>With SyncWithCurrencyManager the combo follows the position of the list it is bound to.</summary>
+        Private Sub SyncPosition(ByVal sender As Object, ByVal e As EventArgs)
+            If m_intern > 0 OrElse m_sync.Position < 0 Then Return
+            Dim z As UltraGridRow = m_liste.Layout.Zeile(m_liste.Layout.BandListe()(0), m_sync.Current, Nothing)
+            If z IsNot m_liste.Aktiv AndAlso m_zeilen.Contains(z) Then WertSetzen(m_liste.Wert(z), z, True)
+        End Sub
+
+        Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
+            MyBase.OnBindingContextChanged(e)
+            If m_liste.Quelle IsNot Nothing Then Fuellen()
+        End Sub
+
+        Protected Overrides Sub OnDropDown(ByVal e As EventArgs)
+            Fuellen()
+            MyBase.OnDropDown(e)
+        End Sub
+
+        Protected Overrides Sub OnDropDownClosed(ByVal e As EventArgs)
+            MyBase.OnDropDownClosed(e)
+            RaiseEvent AfterCloseUp(Me, e)
+        End Sub
+
+        Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            If m_intern > 0 OrElse SelectedIndex < 0 OrElse SelectedIndex >= m_zeilen.Count Then Return
+            Dim z As UltraGridRow = m_zeilen(SelectedIndex)
+            WertSetzen(m_liste.Wert(z), z, False)
+        End Sub
+
+        ''' <summary>Typed text picks the row that shows it; other text becomes the value.</summary>
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            MyBase.OnTextChanged(e)
+            If m_intern > 0 OrElse (SelectedIndex >= 0 AndAlso SelectedIndex < m_zeilen.Count AndAlso m_zeilen(SelectedIndex) Is m_liste.Aktiv) Then Return
+            Dim z As UltraGridRow = m_liste.ZeileMitText(Text)
+            If z IsNot Nothing Then
+                WertSetzen(m_liste.Wert(z), z, False)
+            Else
+                WertSetzen(If(Text = "", Nothing, CObj(Text)), Nothing, False)
+            End If
+        End Sub
+
+        Protected Overrides Sub OnValidating(ByVal e As CancelEventArgs)
+            MyBase.OnValidating(e)
+            If Text <> "" AndAlso m_liste.ZeileMitText(Text) Is Nothing AndAlso m_liste.Quelle IsNot Nothing Then
+                RaiseEvent ItemNotInList(Me, New UltraWinEditors.ValidationErrorEventArgs)
+            End If
+        End Sub
+
+        Public Function PerformAction(ByVal action As UltraComboAction) As Boolean
+            If action <> UltraComboAction.Dropdown Then Return False
+            DroppedDown = True
+            Return True
+        End Function
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,469 @@
+' Stands in for Infragistics (namespace Infragistics.Win.UltraWinGrid): the grid. It shows each
+' band in a WinForms DataGridView bound through the form's BindingContext: band 0 fills the
+' control, each child band (a relation of the DataSet) shows the child rows of the current parent
+' row below it. Edits, new rows and deletes raise the grid's events; Cancel is honoured.
+Namespace Infragistics.Win.UltraWinGrid
+
+    Public Class UltraGrid
+        Inherits Panel
+        Implements ISupportInitialize, ILayoutBesitzer
+
+        Public Event InitializeLayout As InitializeLayoutEventHandler
+        Public Event AfterRowActivate As EventHandler
+        Public Event AfterSelectChange As AfterSelectChangeEventHandler
+        Public Event BeforeRowUpdate As CancelableRowEventHandler
+        Public Event AfterRowUpdate As RowEventHandler
+        Public Event AfterRowInsert As RowEventHandler
+        Public Event BeforeRowsDeleted As BeforeRowsDeletedEventHandler
+        Public Event AfterRowsDeleted As EventHandler
+        Public Event BeforeCellUpdate As BeforeCellUpdateEventHandler
+        Public Event AfterCellUpdate As CellEventHandler
+        Public Event BeforeRowExpanded As CancelableRowEventHandler
+        Public Event InitializePrintPreview As InitializePrintPreviewEventHandler
+
+        Private ReadOnly m_layout As New UltraGridLayout
+        Private m_quelle As Object
+        Private ReadOnly m_ansichten As New List(Of BandAnsicht)
+        Private m_aktiv As UltraGridRow
+        Private m_intern As Integer
+        Private m_init As Boolean
+        Private m_abschluss As UltraGridRow
+
+        Public Sub New()
+            m_layout.Besitzer = Me
+        End Sub
+
+        Public ReadOnly Property DisplayLayout As UltraGridLayout
+            Get
+                Return m_layout
+            End Get
+        End Property
+
+        Public ReadOnly Property Layouts As New LayoutsCollection
+        Public ReadOnly Property KeyActionMappings As New GridKeyActionMappings
+        Public Property UpdateMode As UpdateMode
+        Public Property UseOsThemes As DefaultableBoolean
+
+        Public Property DataSource As Object
+            Get
+                Return m_quelle
+            End Get
+            Set(ByVal value As Object)
+                SetDataBinding(value, "")
+            End Set
+        End Property
+
+        Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
+            m_quelle = dataSource
+            m_aktiv = Nothing
+            m_layout.Binden(dataSource, dataMember)
+            AnsichtenAufbauen()
+            RaiseEvent InitializeLayout(Me, New InitializeLayoutEventArgs)
+            LayoutGeaendert()
+        End Sub
+
+        Public ReadOnly Property Rows As RowsCollection
+            Get
+                Return m_layout.Rows
+            End Get
+        End Property
+
+        ' ---- the DataGridViews, one per band ----
+
+        Private Sub AnsichtenAufbauen()
+            For Each a As BandAnsicht In m_ansichten
+                Controls.Remove(a)
+                a.Dispose()
+            Next
+            m_ansichten.Clear()
+            If m_quelle Is Nothing Then Return
+            Dim bands As List(Of UltraGridBand) = m_layout.BandListe()
+            For Each b As UltraGridBand In bands
+                Dim a As New BandAnsicht(Me, b)
+                If b.Index > 0 Then
+                    a.Dock = DockStyle.Bottom
+                    a.Height = Math.Max(60, Height \ (bands.Count + 1))
+                Else
+                    a.Dock = DockStyle.Fill
+                End If
+                m_ansichten.Add(a)
+                Controls.Add(a)
+                a.DataSource = m_quelle
+                a.DataMember = m_layout.Pfad(b)
+            Next
+            m_ansichten(0).BringToFront()
+        End Sub
+
+        Private Function Ansicht(ByVal band As UltraGridBand) As BandAnsicht
+            For Each a As BandAnsicht In m_ansichten
+                If a.Band Is band Then Return a
+            Next
+            Return Nothing
+        End Function
+
+        Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
+            MyBase.OnBindingContextChanged(e)
+            If m_quelle IsNot Nothing Then LayoutGeaendert()
+        End Sub
+
+        Private Function BindingKontext() As BindingContext Implements ILayoutBesitzer.BindingKontext
+            Return BindingContext
+        End Function
+
+        ''' <summary>Shows the layout's settings in the DataGridViews.</summary>
+        Friend Sub LayoutGeaendert() Implements ILayoutBesitzer.LayoutGeaendert
+            If m_init Then Return
+            For Each a As BandAnsicht In m_ansichten
+                Try
+                    a.Anwenden(m_layout)
+                Catch ex As InvalidOperationException
+                    ' a setting the view refuses while a cell is being edited; it is applied next time
+                End Try
+            Next
+            Invalidate(True)
+        End Sub
+
+        ' ---- active row and cell ----
+
+        Public Property ActiveRow As UltraGridRow
+            Get
+                Return m_aktiv
+            End Get
+            Set(ByVal value As UltraGridRow)
+                Aktivieren(value)
+            End Set
+        End Property
+
+        Private Property AktiveZeile As UltraGridRow Implements ILayoutBesitzer.AktiveZeile
+            Get
+                Return m_aktiv
+            End Get
+            Set(ByVal value As UltraGridRow)
+                Aktivieren(value)
+            End Set
+        End Property
+
+        ''' <summary>Makes a row the active one: the row left is written first (BeforeRowUpdate may keep it).</summary>
+        Private Sub Aktivieren(ByVal zeile As UltraGridRow)
+            If zeile Is m_aktiv Then Return
+            If m_aktiv IsNot Nothing AndAlso Not ZeileAbschliessen(m_aktiv) Then Return
+            m_aktiv = zeile
+            If zeile IsNot Nothing Then Zeigen(zeile)
+            RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>Moves the bound lists so the row is current in its band's view (and its parents in theirs).</summary>
+        Private Sub Zeigen(ByVal zeile As UltraGridRow) Implements ILayoutBesitzer.Zeigen
+            m_intern += 1
+            Try
+                If zeile.Eltern IsNot Nothing Then Zeigen(zeile.Eltern)
+                Dim cm As CurrencyManager = m_layout.Manager(zeile.BandIntern)
+                If cm Is Nothing Then Return
+                Dim i As Integer = Position(cm.List, zeile.Objekt)
+                If i >= 0 AndAlso cm.Position <> i Then cm.Position = i
+            Finally
+                m_intern -= 1
+            End Try
+        End Sub
+
+        Private Shared Function Position(ByVal liste As IList, ByVal objekt As Object) As Integer
+            Dim drv As DataRowView = TryCast(objekt, DataRowView)
+            For i As Integer = 0 To liste.Count - 1
+                If liste(i) Is objekt Then Return i
+                If drv IsNot Nothing AndAlso TypeOf liste(i) Is DataRowView AndAlso DirectCast(liste(i), DataRowView).Row Is drv.Row Then Return i
+            Next
+            Return -1
+        End Function
+
+        Public Property ActiveCell As UltraGridCell
+            Get
+                Return AktiveZelle
+            End Get
+            Set(ByVal value As UltraGridCell)
+                If value Is Nothing Then Return
+                Aktivieren(value.Row)
+                Dim a As BandAnsicht = Ansicht(value.Row.BandIntern)
+                If a Is Nothing Then Return
+                Dim r As DataGridViewRow = a.ZeileVon(value.Row)
+                Dim c As DataGridViewColumn = a.SpalteVon(value.Column.Key)
+                If r IsNot Nothing AndAlso c IsNot Nothing AndAlso c.Visible Then
+                    m_intern += 1
+                    Try
+                        a.CurrentCell = r.Cells(c.Index)
+                    Finally
+                        m_intern -= 1
+                    End Try
+                End If
+            End Set
+        End Property
+
+        Private ReadOnly Property AktiveZelle As UltraGridCell Implements ILayoutBesitzer.AktiveZelle
+            Get
+                If m_aktiv Is Nothing Then Return Nothing
+                Dim a As BandAnsicht = Ansicht(m_aktiv.BandIntern)
+                If a Is Nothing OrElse a.CurrentCell Is Nothing OrElse a.ZeileVon(m_aktiv) IsNot a.CurrentRow Then Return Nothing
+                Return m_aktiv.Cells(a.Columns(a.CurrentCell.ColumnIndex).DataPropertyName)
+            End Get
+        End Property
+
+        Private Function ZellText(ByVal zelle As UltraGridCell) As String Implements ILayoutBesitzer.ZellText
+            If Not UltraGridCell.Gleich(zelle, AktiveZelle) Then Return Nothing
+            Dim a As BandAnsicht = Ansicht(m_aktiv.BandIntern)
+            If Not a.IsCurrentCellInEditMode Then Return Nothing
+            Return CStr(If(a.CurrentCell.EditedFormattedValue, ""))
+        End Function
+
+        Private Function IstMarkiert(ByVal zeile As UltraGridRow) As Boolean Implements ILayoutBesitzer.IstMarkiert
+            Dim a As BandAnsicht = Ansicht(zeile.BandIntern)
+            Dim r As DataGridViewRow = If(a Is Nothing, Nothing, a.ZeileVon(zeile))
+            Return r IsNot Nothing AndAlso r.Selected
+        End Function
+
+        Private Sub Markieren(ByVal zeile As UltraGridRow, ByVal an As Boolean) Implements ILayoutBesitzer.Markieren
+            Dim a As BandAnsicht = Ansicht(zeile.BandIntern)
+            Dim r As DataGridViewRow = If(a Is Nothing, Nothing, a.ZeileVon(zeile))
+            If r IsNot Nothing Then r.Selected = an
+        End Sub
+
+        ' ---- writing rows ----
+
+        Private Function Geaendert(ByVal zeile As UltraGridRow) As Boolean
+            Dim drv As DataRowView = TryCast(zeile.Objekt, DataRowView)
+            Return zeile.Geaendert OrElse (drv IsNot Nothing AndAlso drv.IsNew)
+        End Function
+
+        ''' <summary>Before a changed row is written: False when BeforeRowUpdate cancels.</summary>
+        Private Function ZeilePruefen(ByVal zeile As UltraGridRow) As Boolean
+            If Not Geaendert(zeile) Then Return True
+            Dim e As New CancelableRowEventArgs(zeile)
+            RaiseEvent BeforeRowUpdate(Me, e)
+            Return Not e.Cancel
+        End Function
+
+        ''' <summary>Writes a changed row into its table and raises AfterRowUpdate.</summary>
+        Private Sub ZeileSchreiben(ByVal zeile As UltraGridRow)
+            If Not Geaendert(zeile) Then Return
+            Dim drv As DataRowView = TryCast(zeile.Objekt, DataRowView)
+            If drv IsNot Nothing AndAlso (drv.IsNew OrElse drv.IsEdit) Then drv.EndEdit()
+            zeile.Geaendert = False
+            RaiseEvent AfterRowUpdate(Me, New RowEventArgs(zeile))
+        End Sub
+
+        Private Function ZeileAbschliessen(ByVal zeile As UltraGridRow) As Boolean
+            If Not ZeilePruefen(zeile) Then Return False
+            ZeileSchreiben(zeile)
+            Return True
+        End Function
+
+        ''' <summary>Adds a row to the active row's band (band 0 without one) and makes it active.</summary>
+        Private Function ZeileAnhaengen() As Boolean
+            Dim band As UltraGridBand = If(m_aktiv Is Nothing, m_layout.BandListe()(0), m_aktiv.BandIntern)
+            If m_aktiv IsNot Nothing AndAlso Not ZeileAbschliessen(m_aktiv) Then Return False
+            Dim cm As CurrencyManager = m_layout.Manager(band)
+            If cm Is Nothing Then Return False
+            m_intern += 1
+            Try
+                cm.AddNew()
+            Finally
+                m_intern -= 1
+            End Try
+            Dim neu As UltraGridRow = m_layout.Zeile(band, cm.Current, Nothing)
+            m_aktiv = neu
+            RaiseEvent AfterRowInsert(Me, New RowEventArgs(neu))
+            RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
+            Return True
+        End Function
+
+        ''' <summary>Deletes rows after BeforeRowsDeleted (Cancel keeps them), then raises AfterRowsDeleted.</summary>
+        Friend Sub ZeilenLoeschen(ByVal zeilen As List(Of UltraGridRow))
+            If zeilen.Count = 0 Then Return
+            Dim e As New BeforeRowsDeletedEventArgs(zeilen.ToArray())
+            RaiseEvent BeforeRowsDeleted(Me, e)
+            If e.Cancel Then Return
+            m_intern += 1
+            Try
+                For Each z As UltraGridRow In zeilen
+                    If z Is m_aktiv Then m_aktiv = Nothing
+                    Dim drv As DataRowView = TryCast(z.Objekt, DataRowView)
+                    If drv IsNot Nothing Then drv.Delete()
+                Next
+            Finally
+                m_intern -= 1
+            End Try
+            RaiseEvent AfterRowsDeleted(Me, EventArgs.Empty)
+        End Sub
+
+        ' ---- actions ----
+
+        Public Function PerformAction(ByVal action As UltraGridAction) As Boolean
+            Return PerformAction(action, False, False)
+        End Function
+
+        Public Function PerformAction(ByVal action As UltraGridAction, ByVal shift As Boolean, ByVal ctrl As Boolean) As Boolean
+            Dim a As BandAnsicht = If(m_aktiv Is Nothing, Nothing, Ansicht(m_aktiv.BandIntern))
+            Select Case action
+                Case UltraGridAction.ExitEditMode
+                    Return a IsNot Nothing AndAlso a.EndEdit()
+                Case UltraGridAction.EnterEditMode
+                    If a Is Nothing OrElse a.CurrentCell Is Nothing Then Return False
+                    If Not a.Focused Then a.Focus()
+                    Return a.BeginEdit(True)
+                Case UltraGridAction.ActivateCell
+                    If a Is Nothing Then Return False
+                    Dim r As DataGridViewRow = a.ZeileVon(m_aktiv)
+                    If r Is Nothing Then Return False
+                    For Each c As DataGridViewColumn In a.Columns
+                        If c.Visible AndAlso Not c.ReadOnly Then
+                            a.CurrentCell = r.Cells(c.Index)
+                            Return True
+                        End If
+                    Next
+                    Return False
+                Case UltraGridAction.AppendRow
+                    Return ZeileAnhaengen()
+                Case UltraGridAction.LastRowInGrid, UltraGridAction.LastRowInBand
+                    Dim zeilen As RowsCollection = If(action = UltraGridAction.LastRowInBand AndAlso m_aktiv IsNot Nothing, m_aktiv.Geschwister(), Rows)
+                    If zeilen.Count = 0 Then Return False
+                    ActiveRow = zeilen(zeilen.Count - 1)
+                    Return True
+                Case UltraGridAction.AboveCell, UltraGridAction.BelowCell
+                    If m_aktiv Is Nothing Then Return False
+                    Dim spalte As UltraGridCell = AktiveZelle
+                    Dim zeilen As RowsCollection = m_aktiv.Geschwister()
+                    Dim i As Integer = zeilen.IndexOf(m_aktiv) + If(action = UltraGridAction.AboveCell, -1, 1)
+                    If i < 0 OrElse i >= zeilen.Count Then Return False
+                    If a IsNot Nothing AndAlso a.IsCurrentCellInEditMode Then a.EndEdit()
+                    If spalte Is Nothing Then
+                        ActiveRow = zeilen(i)
+                    Else
+                        ActiveCell = zeilen(i).Cells(spalte.Column.Key)
+                    End If
+                    Return True
+            End Select
+            Return False
+        End Function
+
+        ' ---- printing ----
+
+        ''' <summary>Raises InitializePrintPreview, then shows the print preview of the grid's rows.</summary>
+        Public Sub PrintPreview()
+            Dim druck As New GridDruck(Me)
+            Dim e As New CancelablePrintPreviewEventArgs(druck.Dokument)
+            RaiseEvent InitializePrintPreview(Me, e)
+            If e.Cancel Then Return
+            druck.Einrichten(e)
+            Using dlg As New PrintPreviewDialog
+                dlg.Document = druck.Dokument
+                If e.PrintPreviewSettings.DialogWidth > 0 Then dlg.Width = e.PrintPreviewSettings.DialogWidth
+                If e.PrintPreviewSettings.DialogHeight > 0 Then dlg.Height = e.PrintPreviewSettings.DialogHeight
+                If e.PrintPreviewSettings.Zoom > 0 Then dlg.PrintPreviewControl.Zoom = e.PrintPreviewSettings.Zoom
+                dlg.ShowDialog(FindForm())
+            End Using
+        End Sub
+
+        ''' <summary>The visible columns of band 0 in their shown order, and its rows, as text.</summary>
+        Friend Function Tabelle() As List(Of String())
+            Dim erg As New List(Of String())
+            If m_ansichten.Count = 0 Then Return erg
+            Dim a As BandAnsicht = m_ansichten(0)
+            Dim spalten As New List(Of DataGridViewColumn)
+            For Each c As DataGridViewColumn In a.Columns
+                If c.Visible Then spalten.Add(c)
+            Next
+            spalten.Sort(Function(x, y) x.DisplayIndex.CompareTo(y.DisplayIndex))
+            erg.Add(spalten.ConvertAll(Function(c) c.HeaderText).ToArray())
+            For Each z As UltraGridRow In Rows
+                erg.Add(spalten.ConvertAll(Function(c) z.Cells(c.DataPropertyName).Text).ToArray())
+            Next
+            Return erg
+        End Function
+
+        ' ---- events of the views ----
+
+        Friend Sub AnsichtZeileGewechselt(ByVal a As BandAnsicht)
+            If m_intern > 0 OrElse a.CurrentRow Is Nothing OrElse a.CurrentRow.IsNewRow Then Return
+            Dim objekt As Object = a.CurrentRow.DataBoundItem
+            If objekt Is Nothing Then Return
+            Dim z As UltraGridRow = m_layout.Zeile(a.Band, objekt, Nothing)
+            If z Is m_aktiv Then Return
+            If a.Band.Index = 0 AndAlso m_ansichten.Count > 1 Then
+                Dim e As New CancelableRowEventArgs(z)
+                RaiseEvent BeforeRowExpanded(Me, e)
+                If e.Cancel Then Return
+            End If
+            If z IsNot m_aktiv Then
+                m_aktiv = z
+                RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
+            End If
+        End Sub
+
+        Friend Sub AnsichtZeileVerlassen(ByVal a As BandAnsicht, ByVal e As DataGridViewCellCancelEventArgs)
+            m_abschluss = Nothing
+            If m_intern > 0 OrElse e.RowIndex < 0 OrElse e.RowIndex >= a.Rows.Count Then Return
+            Dim objekt As Object = a.Rows(e.RowIndex).DataBoundItem
+            If objekt Is Nothing Then Return
+            Dim z As UltraGridRow = m_layout.Zeile(a.Band, objekt, Nothing)
+            If a.IsCurrentRowDirty Then z.Geaendert = True
+            If Not ZeilePruefen(z) Then
+                e.Cancel = True
+            Else
+                m_abschluss = z
+            End If
+        End Sub
+
+        Friend Sub AnsichtZeileVerlassen(ByVal a As BandAnsicht)
+            Dim z As UltraGridRow = m_abschluss
+            m_abschluss = Nothing
+            If z IsNot Nothing Then ZeileSchreiben(z)
+        End Sub
+
+        Friend Sub AnsichtZeileNeu(ByVal a As BandAnsicht)
+            Dim cm As CurrencyManager = m_layout.Manager(a.Band)
+            If cm Is Nothing OrElse cm.Position < 0 Then Return
+            Dim z As UltraGridRow = m_layout.Zeile(a.Band, cm.Current, Nothing)
+            m_aktiv = z
+            RaiseEvent AfterRowInsert(Me, New RowEventArgs(z))
+        End Sub
+
+        Friend Sub AnsichtZellePruefen(ByVal a As BandAnsicht, ByVal e As DataGridViewCellValidatingEventArgs)
+            If m_intern > 0 OrElse Not a.IsCurrentCellDirty Then Return
+            Dim b As New BeforeCellUpdateEventArgs
+            RaiseEvent BeforeCellUpdate(Me, b)
+            If b.Cancel Then e.Cancel = True
+        End Sub
+
+        Friend Sub AnsichtZelleGeaendert(ByVal a As BandAnsicht, ByVal e As DataGridViewCellEventArgs)
+            If m_intern > 0 OrElse e.RowIndex < 0 OrElse e.RowIndex >= a.Rows.Count Then Return
+            Dim objekt As Object = a.Rows(e.RowIndex).DataBoundItem
+            If objekt Is Nothing Then Return
+            Dim z As UltraGridRow = m_layout.Zeile(a.Band, objekt, Nothing)
+            z.Geaendert = True
+            RaiseEvent AfterCellUpdate(Me, New CellEventArgs(z.Cells(a.Columns(e.ColumnIndex).DataPropertyName)))
+        End Sub
+
+        Friend Sub AnsichtAuswahl()
+            If m_intern = 0 Then RaiseEvent AfterSelectChange(Me, New AfterSelectChangeEventArgs)
+        End Sub
+
+        Friend Sub AnsichtTaste(ByVal art As Integer, ByVal e As EventArgs)
+            Select Case art
+                Case 0 : OnKeyUp(e)
+                Case 1 : OnMouseUp(e)
+                Case 2 : OnKeyPress(e)
+                Case 3 : OnKeyDown(e)
+            End Select
+        End Sub
+
+        ' ---- ISupportInitialize ----
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            m_init = True
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            m_init = False
+            LayoutGeaendert()
+        End Sub
+    End Class
+
+End Namespace
