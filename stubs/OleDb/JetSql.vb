@@ -43,6 +43,8 @@ Namespace Global.System.Data.OleDb
             s = Regex.Replace(s, "\bDELETE\s+\*\s+FROM\b", "DELETE FROM", Opt)
             ' [?] is a parameter; [table]![column] names a column
             s = s.Replace("[?]", "?").Replace("]![", "].[")
+            ' Jet's / divides whole numbers as decimals too
+            s = Regex.Replace(s, "/(?![^\[]*\])", "*1.0/")
             ' Jet's True is -1
             s = Regex.Replace(s, "\b(True|False)\b", Function(m) If(m.Value.ToUpper() = "TRUE", "-1", "0"), Opt)
             s = Regex.Replace(s, "\bFROM\s+MSysObjects\b", "FROM (SELECT name COLLATE NOCASE AS Name FROM sqlite_master) AS MSysObjects", Opt)
