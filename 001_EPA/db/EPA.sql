@@ -2,7 +2,7 @@
 -- definition, default and initialisation tables with their base rows. The start makes db/EPA.sqlite from it.
 -- Statements are plain SQLite. Declared types give the .NET types Mono.Data.Sqlite hands back, as the Jet
 -- columns did: SMALLINT Int16 (Jet Integer), INT Int32 (Jet Long), REAL Single, TEXT String, BIT Boolean
--- (stored -1 true, 0 false, as Jet stores Yes/No), DATETIME DateTime. Only INTEGER PRIMARY KEY AUTOINCREMENT
+-- (stored -1 for yes, 0 for no, as Jet stores Yes/No), DATETIME DateTime. Only INTEGER PRIMARY KEY AUTOINCREMENT
 -- (Jet AutoNumber) reads as Int64. Primary keys are set where the program updates or finds rows by key.
 
 -- ---------------------------------------------------------------------------------------------
@@ -422,7 +422,7 @@ INSERT INTO DefM2ESTHoehenstufe VALUES (2, 'Höhenstufe II', 'classe II', 'class
 INSERT INTO DefM2ESTHoehenstufe VALUES (3, 'Höhenstufe III', 'classe III', 'class III', 0);
 INSERT INTO DefM2ESTHoehenstufe VALUES (4, 'Höhenstufe IV', 'classe IV', 'class IV', 0);
 
--- Stem length units: 1 m, 2 percent of the mean height, 3 percent of each tree's height (modM2).
+-- Stem length units: 1 m, 2 percent of the mean height, 3 percent of the height of each tree (modM2).
 CREATE TABLE DefM2EinheitSL (IDEHSL SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT, Proz BIT);
 INSERT INTO DefM2EinheitSL VALUES (1, 'm', 'm', 'm', -1, 0);
 INSERT INTO DefM2EinheitSL VALUES (2, '% der Mittelhöhe', '% de la hauteur moyenne', '% of mean height', 0, -1);
@@ -446,7 +446,7 @@ INSERT INTO DefM2VerteilungsBreite VALUES (4, 'breit', 'large', 'wide', 0);
 INSERT INTO DefM2VerteilungsBreite VALUES (5, 'sehr breit', 'très large', 'very wide', 0);
 
 -- Diameter distributions per species curve (IDBa = Def1BaZuordnung.BHDKurve) and mean diameter: one curve
--- per width; column [n] is 11 for the curve of width n. The curve number is the distribution component's
+-- per width; column [n] is 11 for the curve of width n. The curve number is that of the distribution component
 -- (standard deviation mBHD * (0.05 + 0.05 * Kurve)), the range is mBHD +- 2.5 standard deviations.
 CREATE TABLE DefM2Verteilungskurven (IDBa SMALLINT, mBHD SMALLINT, Kurve SMALLINT, BHDVonBis TEXT, BHDvon SMALLINT, BHDbis SMALLINT,
   [1] SMALLINT, [2] SMALLINT, [3] SMALLINT, [4] SMALLINT, [5] SMALLINT, PRIMARY KEY (IDBa, mBHD, Kurve));
@@ -588,7 +588,7 @@ INSERT INTO DefM6Begrenzungsart VALUES (1, 'BHD bis', 'DHP jusqu''à', 'DBH up t
 INSERT INTO DefM6Begrenzungsart VALUES (2, 'BHD ab', 'DHP à partir de', 'DBH from', 0);
 INSERT INTO DefM6Begrenzungsart VALUES (3, 'HKS-Klasse bis', 'classe jusqu''à', 'trade class up to', 0);
 
--- Reference of a tariff's ranges: 1 tree volume, 2 piece volume, 3 piece volume by lot kind and class.
+-- Reference of the ranges of a tariff: 1 tree volume, 2 piece volume, 3 piece volume by lot kind and class.
 CREATE TABLE DefM6EinheitBezug (IDEHBezug SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
 INSERT INTO DefM6EinheitBezug VALUES (1, 'Baumvolumen (Efm)', 'volume de l''arbre', 'tree volume', 0);
 INSERT INTO DefM6EinheitBezug VALUES (2, 'Stückmasse (Efm)', 'volume unitaire', 'piece volume', -1);

@@ -3,7 +3,7 @@
 -- The start makes db/EPAWork.sqlite from it.
 -- Statements are plain SQLite. Declared types give the .NET types Mono.Data.Sqlite hands back, as the Jet
 -- columns did: SMALLINT Int16 (Jet Integer), INT Int32 (Jet Long), REAL Single, TEXT String, BIT Boolean
--- (stored -1 true, 0 false, as Jet stores Yes/No), DATETIME DateTime. Only INTEGER PRIMARY KEY AUTOINCREMENT
+-- (stored -1 for yes, 0 for no, as Jet stores Yes/No), DATETIME DateTime. Only INTEGER PRIMARY KEY AUTOINCREMENT
 -- (Jet AutoNumber) reads as Int64. Primary keys are set where the program updates or finds rows by key.
 
 -- ---------------------------------------------------------------------------------------------
