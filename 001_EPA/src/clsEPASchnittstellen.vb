@@ -1871,9 +1871,10 @@ Public Class clsEPASchnittstellen
                                 ' but shtID still advances. Example: with three records and no
                                 ' match for the second, the rows get Id 1 and 3. A message box
                                 ' appears for each record without a match.
-                                If formSerien.FnGetModellhiebDuBereich(fltBhd) Then
+                                clsDbEPA.FnGetModellhiebDuBereich(fltBhd, clsDbEPA.intModellhieb1, clsDbEPA.intModellhieb2)
+                                If clsDbEPA.intModellhieb1 > 0 Then
                                     ' Both IDs are read from clsDbEPA right after
-                                    ' FnGetModellhiebDuBereich returned True for fltBhd.
+                                    ' FnGetModellhiebDuBereich set them for fltBhd.
                                     datRows("ModellhiebID") = clsDbEPA.intModellhieb1
                                     datRows("ModellhiebIDPartner") = clsDbEPA.intModellhieb2
                                     dstTmp.Tables("M0SerienExternSchaetzung").Rows.Add(datRows)

@@ -1,0 +1,66 @@
+' The codes the models M3, M4 and M6 compare with: states and grade qualities of model trees,
+' work-step kinds, cost kinds, cable-crane tariffs and basic units (values as the database holds them).
+
+''' <summary>State of a model tree (ModellBaum.ZustandGuete): 2, 4, 6 crown break; 3, 4 X-wood; 5, 6 long X-wood.</summary>
+Public Enum enuZustand As Short
+    Normal = 1
+    Kronenbruch = 2
+    Xholz = 3
+    XholzUndKronenbruch = 4
+    XholzLang = 5
+    XholzLangUndKronenbruch = 6
+End Enum
+
+''' <summary>Quality of a grade (Def1GueteKlassen.IDGQual): below Normal is better, above worse.</summary>
+Public Enum enuGueteQualitaet As Short
+    SehrGut = 1
+    Gut = 2
+    Normal = 3
+    Schlecht = 4
+    SehrSchlecht = 5
+End Enum
+
+''' <summary>Cost kind of a result row (M6ResKosten.KostenartID); 3 = Unternehmer.</summary>
+Public Enum enuKostenart As Short
+    Arbeit = 1
+    Sach = 2
+    Unternehmer = 3
+End Enum
+
+''' <summary>Work-step kinds (M6Teilarbeit.TeilarbeitArtID) the M6 dispatch names.</summary>
+Public Enum eTeilarbeitArt As Short
+    Fällung = 1
+    Rückung = 2
+    RücknachLagerpolter = 5
+    Seilkran = 30
+End Enum
+
+''' <summary>Cable-crane tariffs (M6Teilarbeit.SeilTarifID): 10 KSV, 40 to 43 WV.</summary>
+Public Enum eSeilbahn As Short
+    Stueckkopplung = 10
+    neu = 40
+    neu_StueckKopplung = 41
+    neu_TeillastfaktorKopplung = 42
+    neu_StundenlohnKopplung = 43
+End Enum
+
+''' <summary>EST work-step kinds; TarifEST relies on the numeric order (below DstHandVorliefern).</summary>
+Public Enum EnumTeilarbeitArt As Short
+    DstHauerHandfaellen = 1
+    DstSeilschlitten = 2
+    DstBaumkraxler = 3
+    DstHandVorliefern = 5
+End Enum
+
+''' <summary>Cost kind of an EST result row: wage, tool (Sachkosten), contractor.</summary>
+Public Enum EnumKostenart As Short
+    LohnAF = 1
+    Werkzeug = 2
+    DstUnternehmer = 3
+End Enum
+
+''' <summary>Units of Def1UmrechnungEinheit: 1 Efm oR, 2 Rm mR.</summary>
+Public Enum EnumBasisEinheit As Short
+    ForstmeterOR = 1
+    Raummeter = 2
+End Enum
