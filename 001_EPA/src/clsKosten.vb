@@ -132,29 +132,45 @@ Public Class clsKosten
         End Sub
 
         ''' <summary>
-        ''' Checks the cable line before the calculation: a tariff must be chosen and, before the
-        ''' work (Vorkalkulation), a Zeitgrad above 0. Missing money factors and wage limits are
-        ''' taken from the wage tariff table (Def1LohnTarif: 21 worker, 22 chainsaw, 25 guaranteed
-        ''' wage, 26 earnings limit, 30 Zeitgrad); values still 0 are noted. True when no error
-        ''' was added.
+        ''' Checks the cable line before the calculation (the rules of clsPlausiM6.altCheckSeillinie):
+        ''' a cable step needs a tariff and, before the work (Vorkalkulation), a Zeitgrad. With wage
+        ''' overheads but no money factors, the factors and wage limits come from the wage tariff
+        ''' table htLohnTarif (clsDbEPA.ReadDef1LohnTarif, Int16 keys: 22 worker at tariff 10, 21
+        ''' worker at other tariffs, 30 chainsaw, 26 guaranteed wage, 25 earnings limit). Values
+        ''' still 0 are noted as hints. True when no error was added.
         ''' </summary>
         Public Function CheckSeillinie(ByVal htLohnTarif As Hashtable, ByVal Nachkalkulation As Boolean) As Boolean
             Dim intFehler As Integer = Teilarbeit.GetFehlerliste.Count
-            If Teilarbeit.TarifIDSeil = 0 Then Teilarbeit.FehlerHinzufügen("Teilarbeit " & Teilarbeit.ID & ": kein Seiltarif gewählt")
-            If Zeitgrad_pz <= 0 Then Zeitgrad_pz = FnTarifWert(htLohnTarif, 30)
-            If Not Nachkalkulation And Zeitgrad_pz <= 0 Then Teilarbeit.FehlerHinzufügen("Teilarbeit " & Teilarbeit.ID & ": Zeitgrad fehlt")
-            If GeldFaktorArbeiter_CtMin <= 0 Then GeldFaktorArbeiter_CtMin = FnTarifWert(htLohnTarif, 21)
-            If GeldFaktorMotorsaege_CtMin <= 0 Then GeldFaktorMotorsaege_CtMin = FnTarifWert(htLohnTarif, 22)
-            If GarantieLohn_EURh <= 0 Then GarantieLohn_EURh = FnTarifWert(htLohnTarif, 25)
-            If VerdienstGrenze_EURh <= 0 Then VerdienstGrenze_EURh = FnTarifWert(htLohnTarif, 26)
-            If GeldFaktorArbeiter_CtMin <= 0 Then Teilarbeit.HinweisHinzufügen("Teilarbeit " & Teilarbeit.ID & ": Geldfaktor Arbeiter ist 0")
-            If GeldFaktorMotorsaege_CtMin <= 0 Then Teilarbeit.HinweisHinzufügen("Teilarbeit " & Teilarbeit.ID & ": Geldfaktor Motorsäge ist 0")
+            If Teilarbeit.TeilarbeitArtID = 30 Then
+                If Teilarbeit.TarifIDSeil = 0 Then Teilarbeit.FehlerHinzufügen(" Keine Tarif-Angabe")
+                If Not Nachkalkulation And Zeitgrad_pz <= 0 Then Teilarbeit.FehlerHinzufügen(" Zeitgrad = 0")
+            End If
+            If LohnNebenKosten_pz > 0 And GeldFaktorArbeiter_CtMin <= 0 And GeldFaktorMotorsaege_CtMin <= 0 Then
+                If htLohnTarif IsNot Nothing AndAlso htLohnTarif.Count > 0 Then
+                    GeldFaktorArbeiter_CtMin = FnTarifWert(htLohnTarif, CShort(IIf(Teilarbeit.TarifIDSeil = 10, 22, 21)))
+                    GeldFaktorMotorsaege_CtMin = FnTarifWert(htLohnTarif, 30)
+                    If GarantieLohn_EURh <= 0 Then GarantieLohn_EURh = FnTarifWert(htLohnTarif, 26)
+                    If VerdienstGrenze_EURh <= 0 Then VerdienstGrenze_EURh = FnTarifWert(htLohnTarif, 25)
+                    Teilarbeit.DatenVeraendert = True
+                Else
+                    Teilarbeit.FehlerHinzufügen(" Keine Geldfaktoren aus Vorgabedatei netHieb.Def1LohnTarif vorhanden")
+                End If
+            End If
+            If GarantieLohn_EURh <= 0 Then Teilarbeit.HinweisHinzufügen(" Garantielohn = 0 ")
+            If VerdienstGrenze_EURh <= 0 Then Teilarbeit.HinweisHinzufügen(" Verdienstbegrenzung = 0 ")
+            If GeldFaktorArbeiter_CtMin <= 0 Then Teilarbeit.HinweisHinzufügen(" Lohn = 0")
+            If MietsatzMaschine_EURpMas <= 0 Then Teilarbeit.HinweisHinzufügen(" Mietsatz Maschine = 0")
+            If Teilarbeit.EinsatzartID = 1 Then
+                If LohnNebenKosten_pz <= 0 Then Teilarbeit.HinweisHinzufügen("Lohnnebenkosten = 0")
+            Else
+                If ZuschlagUnternehmer_pz <= 0 Then Teilarbeit.HinweisHinzufügen("Unternehmerzuschlag = 0")
+                If Teilarbeit.MwSt_pz <= 0 Then Teilarbeit.HinweisHinzufügen("Mehrwertsteuer = 0")
+            End If
             Return Teilarbeit.GetFehlerliste.Count = intFehler
         End Function
 
-        ' Def1LohnTarif is keyed by Int16 IDs (clsDbEPA.ReadDef1LohnTarif).
         Private Shared Function FnTarifWert(ByVal htLohnTarif As Hashtable, ByVal shtID As Short) As Single
-            If htLohnTarif Is Nothing OrElse Not htLohnTarif.ContainsKey(shtID) OrElse IsDBNull(htLohnTarif(shtID)) Then Return 0
+            If Not htLohnTarif.ContainsKey(shtID) OrElse IsDBNull(htLohnTarif(shtID)) Then Return 0
             Return CSng(htLohnTarif(shtID))
         End Function
     End Class
