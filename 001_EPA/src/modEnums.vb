@@ -1,30 +1,28 @@
 ' The codes the models M3, M4 and M6 compare with: states and grade qualities of model trees,
 ' work-step kinds, cost kinds, cable-crane tariffs and basic units (values as the database holds them).
 
-''' <summary>State of a model tree (ModellBaum.ZustandGuete): 2, 4, 6 crown break; 3, 4 X-wood; 5, 6 long X-wood.</summary>
+''' <summary>
+''' State of a model tree (ModellBaum.ZustandGuete, modM3.ErgebnisModellBaumM3): 1 normal, 2 crown
+''' break, 3 X-wood, 4 X-wood and crown break, 5 long X-wood, 6 long X-wood and crown break.
+''' </summary>
 Public Enum enuZustand As Short
-    Normal = 1
-    Kronenbruch = 2
-    Xholz = 3
-    XholzUndKronenbruch = 4
     XholzLang = 5
     XholzLangUndKronenbruch = 6
 End Enum
 
-''' <summary>Quality of a grade (Def1GueteKlassen.IDGQual): below Normal is better, above worse.</summary>
+''' <summary>
+''' Quality of a grade (Def1GueteKlassen.IDGQual): 1 very good, 2 good, 3 normal, 4 poor, 5 very
+''' poor; below Normal is better, above worse.
+''' </summary>
 Public Enum enuGueteQualitaet As Short
-    SehrGut = 1
-    Gut = 2
     Normal = 3
-    Schlecht = 4
     SehrSchlecht = 5
 End Enum
 
-''' <summary>Cost kind of a result row (M6ResKosten.KostenartID); 3 = Unternehmer.</summary>
+''' <summary>Cost kind of a result row (M6ResKosten.KostenartID); clsTarifSeil writes 3 for a contractor.</summary>
 Public Enum enuKostenart As Short
     Arbeit = 1
     Sach = 2
-    Unternehmer = 3
 End Enum
 
 ''' <summary>Work-step kinds (M6Teilarbeit.TeilarbeitArtID) the M6 dispatch names.</summary>
