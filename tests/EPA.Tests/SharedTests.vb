@@ -1,0 +1,136 @@
+Public Class SharedTests
+
+    <Fact>
+    Public Sub WaldRundung_DropsBegunCentimetresOnlyForSortsSoldByDiameter()
+        Assert.Equal(23.0F, clsGlobal.FnWaldRundung(True, 23.7F, 1))
+        Assert.Equal(24.0F, clsGlobal.FnWaldRundung(False, 23.99999F, 2))
+        Assert.Equal(7.0F, clsGlobal.FnWaldRundung(True, 7.4F, 0))
+        Assert.Equal(23.7F, clsGlobal.FnWaldRundung(True, 23.7F, 5))
+        Assert.Equal(0.0F, clsGlobal.FnWaldRundung(True, -1.0F, 1))
+    End Sub
+
+    <Fact>
+    Public Sub AzopfDu_FromSpeciesCoefficients_NotBelowDerbholzgrenze()
+        clsGlobal.sngDerbholzgrenze_cmmR = 7
+        Dim arrKoeff(2) As clsGlobal.stcKoeffAzopf
+        arrKoeff(2).a = 4 : arrKoeff(2).b = 0.2F : arrKoeff(2).c = 0.001F
+        ' 4 + 0.2 * 40 + 0.001 * 1600 = 13.6
+        Assert.Equal(14S, clsGlobal.FnGetAzopfDu(2, 40, arrKoeff))
+        ' 4 + 0.2 * 10 + 0.1 = 6.1 lies below the limit
+        Assert.Equal(7S, clsGlobal.FnGetAzopfDu(2, 10, arrKoeff))
+        ' species 5 has no coefficients
+        Assert.Equal(7S, clsGlobal.FnGetAzopfDu(5, 40, arrKoeff))
+    End Sub
+
+    <Fact>
+    Public Sub KroneAnteilNV_ReadsTableByGroupTopAndBhd()
+        Dim nvd(,,) As Single = clsGlobal.FnGetDatablockNVD()
+        Try
+            clsGlobal.ghtBANVDerbholz.Add(CShort(12), CShort(2))
+            ' group 1, Azopf 11-12 cm, BHD 25-35 cm: 5 % of 1 Vfm in a crown of 0.2
+            Assert.Equal(0.25F, clsGlobal.FnFaktorKroneAnteilNV(nvd, 12, 30, 11, 1, 0.2F), 4)
+            ' group 2 (NVDerbholz 2): 6.5 %
+            Assert.Equal(0.325F, clsGlobal.FnFaktorKroneAnteilNV(nvd, 12, 30, 12, 1, 0.2F), 4)
+            ' the share never exceeds the crown, and no crown has no share
+            Assert.Equal(1.0F, clsGlobal.FnFaktorKroneAnteilNV(nvd, 30, 15, 12, 2, 0.1F))
+            Assert.Equal(0.0F, clsGlobal.FnFaktorKroneAnteilNV(nvd, 12, 30, 11, 1, 0))
+        Finally
+            clsGlobal.DeleteBAHashtables()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Teilarbeit_LotsReadAgain_StayOnceAndInOrder()
+        Dim oTeilarbeit As New clsTeilarbeit
+        For intLesen As Integer = 1 To 2
+            For Each shtLos As Short In New Short() {1, 3}
+                Dim oLos As New clsTeilarbeit.TeilarbeitLos
+                oLos.BaumartID = 11 : oLos.KollektivID = 1 : oLos.LosNrID = shtLos
+                oTeilarbeit.LosHinzufügen(oLos)
+            Next
+        Next
+        Assert.Equal(2, oTeilarbeit.GetLosListe.Count)
+        Dim arlLose As New ArrayList
+        For Each entry As DictionaryEntry In oTeilarbeit.GetLosListe
+            arlLose.Add(CType(entry.Value, clsTeilarbeit.TeilarbeitLos).LosNrID)
+        Next
+        Assert.Equal(New Object() {1S, 3S}, arlLose.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Teilarbeit_UnknownLimitType_IsAnErrorOfTheStep()
+        Dim oTeilarbeit As New clsTeilarbeit
+        oTeilarbeit.BegrenzungArtID = 2
+        Assert.True(oTeilarbeit.CheckBegrenzungsartOk)
+        oTeilarbeit.BegrenzungArtID = 4
+        Assert.False(oTeilarbeit.CheckBegrenzungsartOk)
+        Assert.True(oTeilarbeit.FehlerVorhanden)
+    End Sub
+
+    <Fact>
+    Public Sub HEError_KeepsListsAndLastTextsUntilCleared()
+        Dim oFehler As IHEErrorList = New clsHEError
+        oFehler.FehlerHinzufügen("F1")
+        oFehler.FehlerHinzufügen("F2")
+        oFehler.HinweisHinzufügen("H1")
+        Assert.Equal(2, oFehler.GetFehlerliste.Count)
+        Assert.Equal("F2", oFehler.GetTextLetzterFehler)
+        Assert.True(oFehler.HinweisVorhanden)
+        oFehler.LoescheFehlerliste()
+        Assert.False(oFehler.FehlerVorhanden)
+        Assert.Equal(String.Empty, oFehler.GetTextLetzterFehler)
+        Assert.Equal("H1", oFehler.GetTextLetzterHinweis)
+    End Sub
+
+    <Fact>
+    Public Sub TarifWV_TotalsComeBackFromTheByValCall()
+        Dim oTeilarbeit As New clsTeilarbeit
+        oTeilarbeit.EinsatzartID = 1
+        Dim oKosten As New clsKosten.SeilTarifWV(oTeilarbeit)
+        oKosten.GeldFaktorArbeiter_CtMin = 50
+        oKosten.Zeitgrad_pz = 100
+        oKosten.Gruppengroesse = 2
+        oKosten.LohnNebenKosten_pz = 20
+        Dim result As New clsKosten.clsResultatKostZeitDetail(True)
+        result.TabellenZeit_MinpFmRm = 20
+        result.KostenartID = 1
+        ' 20 min/Efm * 30 Efm = 10 h at 30 EUR/h = 300 EUR, plus 20 % overheads
+        clsTarifSeil.TarifWV(True, 1, 30, oKosten, result)
+        Assert.Equal(360.0F, oKosten.KostenLohn, 2)
+        Assert.Equal(5.0F, oKosten.ZeitGesamt, 2)
+    End Sub
+
+    <Fact>
+    Public Sub SeilTarif_ZuschlagB_CountedOnceAndBySpeciesAndBark()
+        Dim oKosten As New clsKosten.SeilTarifKSV(New clsTeilarbeit)
+        oKosten.ZuschlagB.Hinzufügen(11, True, 1, 8)
+        oKosten.ZuschlagB.Hinzufügen(11, False, 1, 5)
+        oKosten.ZuschlagB.Hinzufügen(11, True, 1, 8)
+        Assert.Equal(2, oKosten.ZuschlagB.Anzahl)
+        Assert.Equal(8.0F, oKosten.ZuschlagB.GetZuschlagB_entrindet(11))
+        Assert.Equal(5.0F, oKosten.ZuschlagB.GetZuschlagB_unentrindet(11))
+        Assert.Equal(0.0F, oKosten.ZuschlagB.GetZuschlagB_unentrindet(12))
+    End Sub
+
+    <Fact>
+    Public Sub CheckSeillinie_TakesMissingMoneyFactorsFromWageTariff()
+        Dim oTeilarbeit As New clsTeilarbeit
+        oTeilarbeit.TeilarbeitArtID = 30
+        oTeilarbeit.EinsatzartID = 1
+        Dim oSeil As New clsKosten.SeilTarifMGV(oTeilarbeit)
+        oSeil.LohnNebenKosten_pz = 20
+        Dim htLohnTarif As New Hashtable
+        htLohnTarif.Add(CShort(21), 45.0F)
+        htLohnTarif.Add(CShort(22), 40.0F)
+        htLohnTarif.Add(CShort(30), 60.0F)
+        ' no tariff and no Zeitgrad before the work: errors; factors from the table (tariff > 10)
+        Assert.False(oSeil.CheckSeillinie(htLohnTarif, False))
+        Assert.Equal(45.0F, oSeil.GeldFaktorArbeiter_CtMin)
+        Assert.Equal(60.0F, oSeil.GeldFaktorMotorsaege_CtMin)
+        Assert.True(oTeilarbeit.GetHinweisliste.Contains(" Garantielohn = 0 "))
+        ' after the work the Zeitgrad is not needed
+        oTeilarbeit.TarifIDSeil = 30
+        Assert.True(oSeil.CheckSeillinie(htLohnTarif, True))
+    End Sub
+
+End Class
