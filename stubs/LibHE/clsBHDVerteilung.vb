@@ -4,8 +4,9 @@
 ' class d holds the diameters from d to d + 1 cm (recorded rounded down, as the callipers read).
 ' The standard deviation is mBHD * (0.05 + 0.05 * k) for curve number k (1 to 9; 0 or less counts
 ' as 3, i.e. 20 % of the mean), the classes run to 2.5 standard deviations either side and the
-' counts are the class shares of 1000 stems, rounded. The normal distribution function uses the error-function
-' approximation 7.1.26 of Abramowitz and Stegun (Handbook of Mathematical Functions, 1964).
+' counts are the class shares of 1000 stems, rounded. The normal distribution function uses the
+' error-function approximation 7.1.26 of Abramowitz and Stegun (Handbook of Mathematical
+' Functions, 1964).
 Public Class clsBHDVerteilung
 
     Private Const intStammzahl As Integer = 1000
