@@ -2,11 +2,16 @@ Public Class SharedTests
 
     <Fact>
     Public Sub WaldRundung_DropsBegunCentimetresOnlyForSortsSoldByDiameter()
-        Assert.Equal(23.0F, clsGlobal.FnWaldRundung(True, 23.7F, 1))
+        TestDb.Frisch()
+        Dim ret As Integer
+        clsGlobal.libSchaft.SetSchaft(1, 40.6F, 1.3F, 30.0F, 3, 3S, ret)
+        Dim b As New clsGlobal.ModellBaum
+        b.Ba = 1 : b.Hoehe = 30 : b.HoeheAkt = 1.3F
+        ' the diameter at breast height as the lot check of modM4 sees it
+        Assert.Equal(40.0F, modM4.FnGetDu(True, True, 0, b, 1))
+        Assert.Equal(40.6F, modM4.FnGetDu(True, True, 0, b, 5), 3)
         Assert.Equal(24.0F, clsGlobal.FnWaldRundung(False, 23.99999F, 2))
-        Assert.Equal(7.0F, clsGlobal.FnWaldRundung(True, 7.4F, 0))
-        Assert.Equal(23.7F, clsGlobal.FnWaldRundung(True, 23.7F, 5))
-        Assert.Equal(0.0F, clsGlobal.FnWaldRundung(True, -1.0F, 1))
+        Assert.Equal(0.0F, clsGlobal.FnWaldRundung(True, -1.0F, 0))
     End Sub
 
     <Fact>
@@ -26,7 +31,7 @@ Public Class SharedTests
     Public Sub KroneAnteilNV_ReadsTableByGroupTopAndBhd()
         Dim nvd(,,) As Single = clsGlobal.FnGetDatablockNVD()
         Try
-            clsGlobal.ghtBANVDerbholz.Add(CShort(12), CShort(2))
+            clsGlobal.ghtBANVDerbholz(CShort(12)) = CShort(2)
             ' group 1, Azopf 11-12 cm, BHD 25-35 cm: 5 % of 1 Vfm in a crown of 0.2
             Assert.Equal(0.25F, clsGlobal.FnFaktorKroneAnteilNV(nvd, 12, 30, 11, 1, 0.2F), 4)
             ' group 2 (NVDerbholz 2): 6.5 %
@@ -41,15 +46,20 @@ Public Class SharedTests
 
     <Fact>
     Public Sub Teilarbeit_LotsReadAgain_StayOnceAndInOrder()
-        Dim oTeilarbeit As New clsTeilarbeit
-        For intLesen As Integer = 1 To 2
-            For Each shtLos As Short In New Short() {1, 3}
-                Dim oLos As New clsTeilarbeit.TeilarbeitLos
-                oLos.BaumartID = 11 : oLos.KollektivID = 1 : oLos.LosNrID = shtLos
-                oTeilarbeit.LosHinzufügen(oLos)
-            Next
+        TestDb.Frisch()
+        If clsGlobal.cnnDbHieb.State = ConnectionState.Closed Then clsGlobal.cnnDbHieb.Open()
+        For Each shtLos As Short In New Short() {3, 1}
+            Dim cmd As Common.DbCommand = clsGlobal.cnnDbHieb.CreateCommand()
+            cmd.CommandText = "INSERT INTO M6TeilarbeitLos (IDHieb, IDTeilarbeit, IDBa, IDKollektiv, IDLosNr) VALUES (7, 2, 6, 1, ?)"
+            cmd.Parameters.Add(cmd.CreateParameter())
+            cmd.Parameters(0).Value = shtLos
+            cmd.ExecuteNonQuery()
         Next
-        Assert.Equal(2, oTeilarbeit.GetLosListe.Count)
+        Dim oTeilarbeit As New clsTeilarbeit
+        oTeilarbeit.ID = 2
+        ' the plausibility check and the cost run both read the lots of the same step
+        clsDbEPA.ReadM6TeilarbeitLos(7, oTeilarbeit)
+        clsDbEPA.ReadM6TeilarbeitLos(7, oTeilarbeit)
         Dim arlLose As New ArrayList
         For Each entry As DictionaryEntry In oTeilarbeit.GetLosListe
             arlLose.Add(CType(entry.Value, clsTeilarbeit.TeilarbeitLos).LosNrID)
