@@ -70,13 +70,10 @@ Namespace Global.System.Data.OleDb
 
         Public Overrides Sub Open()
             If Sqlite IsNot Nothing Then Throw New InvalidOperationException("Die Verbindung ist bereits geöffnet.")
-            Dim cnn As New SqliteConnection("Data Source=" & DataSource)
-            cnn.Open()
             ' WAL lets one connection write while a reader on another connection to the same file is still open, as
             ' Jet's "Share Deny None" does.
-            Using cmd As New SqliteCommand("PRAGMA journal_mode=WAL", cnn)
-                cmd.ExecuteNonQuery()
-            End Using
+            Dim cnn As New SqliteConnection("Data Source=" & DataSource & ";Journal Mode=WAL")
+            cnn.Open()
             Sqlite = cnn
         End Sub
 
