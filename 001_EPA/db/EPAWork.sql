@@ -32,6 +32,9 @@ CREATE TABLE M3Modellbaum (Id INT, IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLI
   M3_HoeheAZopf_m REAL, M3_HoeheDerbholz_m REAL, M3_VolAzopf_EfmmR REAL, M3_VolAzopf_EfmoR REAL, M3_GueteIL SMALLINT, M3_BaumNr INT, M3_Xlang BIT,
   M3_XholzLaenge_m REAL, M3_Kronenbruch BIT, M3_Guete_1 SMALLINT, M3_Laenge_1 REAL, M3_Guete_2 SMALLINT, M3_Laenge_2 REAL, M3_Guete_3 SMALLINT,
   M3_KronenNutzungsGrad SMALLINT, IDBP SMALLINT, Messhoehe_m REAL, BHDAbrundenID SMALLINT, FStufeID SMALLINT);
+-- Model trees per diameter step; each M2/M3 run drops it and makes it anew with SELECT INTO (clsDbEPA.ErzeugetmpBHDStufe).
+CREATE TABLE tmpBHDStufe (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, BHD REAL, M2_Anzahl INT, M2_Hoehe_m REAL, M2_SL_m REAL, M2_VolDerb_EfmmR REAL,
+  M2_VolDerb_EfmoR REAL, M2_VolVorrat_Vfm REAL, M2_D7_cmmR REAL, M2_VolBaum_EfmmR REAL, M3_VolAZopf_EfmmR REAL, M3_VolAZopf_EfmoR REAL);
 CREATE TABLE M4Schnittstueck (Id SMALLINT, IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, BaumNr SMALLINT, BaumNrAnzahl INT, LosNr SMALLINT, Laenge REAL, DmmR REAL, DmoR REAL,
   DzmR REAL, DzoR REAL, Guete SMALLINT, AnzahlStueck SMALLINT, AnzahlStueckLang SMALLINT, Vol_EfmmR REAL, Vol_EfmoR REAL, ESTKlasse SMALLINT,
   HKSKlasse SMALLINT, Kurzholz BIT, HksSorteID SMALLINT, LosEntrindet BIT, LosAbgelaengt BIT, LosVermessen BIT, Lage SMALLINT, BaumBHD REAL,
@@ -55,8 +58,9 @@ CREATE TABLE M6Modellbaum (IdHieb INT, IdBa SMALLINT, IdKollektiv SMALLINT, Baum
 CREATE TABLE M6ResLos (IDHieb INT, IDBa SMALLINT, NbLb SMALLINT, BaumartName TEXT, IDKollektiv SMALLINT, IDLosNr SMALLINT, SortimentName TEXT, HKSSorteID SMALLINT,
   HKSSorteName TEXT, Kurzholz BIT, Entrindet BIT, Mittenring BIT, Vermessen BIT, Abgelaengt BIT, Gesetzt BIT, Abgelegt BIT, SumEfmmR REAL,
   SumEfmoR REAL, Anzahl REAL);
+-- SorteKlasse never holds Null, as no Jet Yes/No column does: clsDbEPA.InsertM6ResKosten writes Null for No, GetM6ResKosten reads = False.
 CREATE TABLE M6ResKosten (IDHieb INT, IDTeilarbeit SMALLINT, TeilarbeitArtID SMALLINT, TeilarbeitName TEXT, TarifHerkunftCode TEXT, TarifID SMALLINT, TarifName TEXT,
-  SorteKlasse BIT, BaumartID SMALLINT, BaumartName TEXT, NbLb SMALLINT, FlagVolumen BIT, LosNrID SMALLINT, HksSorteID SMALLINT, HksSorteName TEXT,
+  SorteKlasse BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, BaumartID SMALLINT, BaumartName TEXT, NbLb SMALLINT, FlagVolumen BIT, LosNrID SMALLINT, HksSorteID SMALLINT, HksSorteName TEXT,
   HksKlasseID SMALLINT, HksKlasseName TEXT, SortimentName TEXT, ArbeitDef TEXT, Flaeche_ha REAL, mDm_cmoR REAL, Volumen_EfmoR REAL, Volumen_EfmmR REAL,
   TAVolumen_EfmoR REAL, TAVolumen_EfmmR REAL, Anzahl REAL, ESTTabellenNr TEXT, Tabellenzeit REAL, VorgabeZeit REAL, Zuschlag_pz REAL,
   KostenZeit_h REAL, EUR_Std REAL, KostenartID SMALLINT, Kosten_EUR REAL, Dauer_h REAL, VerdienstZeit_h REAL, Verdienst_EUR REAL, Zeitgrad_pz REAL,

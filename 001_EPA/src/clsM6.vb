@@ -32,6 +32,7 @@ Partial Public Class clsM6
         Me.Vorkalkulation = flagVorkalkulation
         Me.Nachkalkulation = Not flagVorkalkulation
         Me.MitBenutzerDialog = False
+        Me.PlausibilitaetDurchgefuehrt = flagPlausibilitaetDurchgefuehrt
 
         ' Both constructors create the lists, so they are never Nothing after construction.
         arlHinweisListe = New ArrayList
@@ -49,6 +50,7 @@ Partial Public Class clsM6
         Me.Vorkalkulation = flagVorkalkulation
         Me.Nachkalkulation = Not flagVorkalkulation
         Me.MitBenutzerDialog = flagMitBenutzerdialog
+        Me.PlausibilitaetDurchgefuehrt = flagPlausibilitaetDurchgefuehrt
 
         arlHinweisListe = New ArrayList
         arlFehlerListe = New ArrayList

@@ -954,13 +954,13 @@ Public Class clsPlausiM6
                     .Teilarbeit.FehlerHinzufügen(strFehlerMLD)
                 End If
 
-                If .Teilarbeit.TeilarbeitArtID = 1 Or .Teilarbeit.TeilarbeitArtID = 2 And .GarantieLohn_EURh <= 0 Then
+                If (.Teilarbeit.TeilarbeitArtID = 1 Or .Teilarbeit.TeilarbeitArtID = 2) And .GarantieLohn_EURh <= 0 Then
                     strFehlerMLD = "GarantieLohn = 0"
                     .Teilarbeit.FehlerHinzufügen(strFehlerMLD)
                 End If
 
 
-                If .Teilarbeit.TeilarbeitArtID = 1 Or .Teilarbeit.TeilarbeitArtID = 2 And .VerdienstGrenze_EURh <= 0 Then
+                If (.Teilarbeit.TeilarbeitArtID = 1 Or .Teilarbeit.TeilarbeitArtID = 2) And .VerdienstGrenze_EURh <= 0 Then
                     strFehlerMLD = "VerdienstGrenze = 0"
                     .Teilarbeit.FehlerHinzufügen(strFehlerMLD)
                 End If

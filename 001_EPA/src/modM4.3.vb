@@ -281,8 +281,8 @@ Partial Module modM4
 						' 0.08.
 						sngZugabe = Laenge * oLos.Item("ZugabeWert") * 0.01
 						If oLos("ZugabeMin_cm") > 0 Then
-							If sngZugabe < oLos("ZugabeMin_cm") Then
-								sngZugabe = CSng(oLos("ZugabeMin_cm"))
+							If sngZugabe < oLos("ZugabeMin_cm") * 0.01 Then
+								sngZugabe = CSng(oLos("ZugabeMin_cm")) * 0.01F
 							End If
 						End If
 					End If

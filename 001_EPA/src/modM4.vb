@@ -503,10 +503,14 @@ Partial Friend Module modM4
                 If intIndex = arlModellM3.Count - 1 Then
                     If Not FnLosMinimasErreicht(tblLosListe, slLosVolumenAkt) Then
                         intIndex = 0
-                        ' Both lists are cleared so that a restarted pass does not add its pieces
-                        ' to those of the discarded pass.
+                        ' The lists and the lot volumes are cleared and the trees read anew, so a
+                        ' restarted pass neither adds to the discarded one nor finds its section
+                        ' grades raised and its trees split.
                         arlSortenstueckListe.Clear()
                         arlSchnittstueckListe.Clear()
+                        For Each shtLos As Short In New ArrayList(slLosVolumenAkt.Keys) : slLosVolumenAkt(shtLos) = 0.0F : Next
+                        arlModellM3.Clear()
+                        clsDbEPA.ReadM3Modellbaum(AktuellerKey, arlModellM3)
                     Else
                         intIndex += 1
                     End If

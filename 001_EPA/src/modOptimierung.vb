@@ -586,7 +586,7 @@ nexti:                  Next
                             If shtAnzRowsNeu > 0 And Over Then
                                 For j = 1 To shtAnzRowsNeu
                                     sngMod = sngLaenge_m + (j - 1) * sngDmin_cm
-                                    sngMenge_m = modM4.FnLaengenZugabe(oRowLos, sngMod)  ' hier Feld Zugabe einsetzen und nicht als 2m Teil behandeln
+                                    sngMenge_m = modM4.FnLaengenZugabe(oRowLos, sngMod * 0.01F) * 100  ' hier Feld Zugabe einsetzen und nicht als 2m Teil behandeln
                                     shtLaenge_cm = Convert.ToInt16(sngMod)  ' Cast von vorher abgeschnittener uninteressanten Kommastelle
 
                                     Dim row As DataRow
@@ -670,7 +670,7 @@ nexti:                  Next
 
                         sngLaenge_m = Convert.ToSingle(shtLaenge_cm) ' Für den Algo in Cm 
 
-                        sngMenge_m = modM4.FnLaengenZugabe(oRowLos, sngLaenge_m)        ' hier Feld Zugabe einsetzen und nicht als 2m Teil behandeln
+                        sngMenge_m = modM4.FnLaengenZugabe(oRowLos, sngLaenge_m * 0.01F) * 100        ' hier Feld Zugabe einsetzen und nicht als 2m Teil behandeln
 
                         Dim ShtQualitaetBis_id As Short
                         ShtQualitaetBis_id = clsDbEPA.FnGetOptiDuArtID(AktuellerKey, shtIDLos, shtGueteId)
