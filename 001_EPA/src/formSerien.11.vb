@@ -35,7 +35,7 @@ Partial Public Class formSerien
             ucbHerkunft.DataSource = ds.Tables("Herkunft")
             ucbHerkunft.ValueMember = "IDHerkunft"
             ucbHerkunft.DisplayMember = "ForstamtName"
-            clsDbEPA.AddTableToDS(ds, "Defm2Erhebungsart", clsGlobal.cnnDbHieb, "SELECT IDErhArt, Erhebungsart, Standard FROM Defm2Erhebungsart" & strStandardSort)
+            clsDbEPA.AddTableToDS(ds, "Defm2Erhebungsart", clsGlobal.cnnDbHieb, "SELECT IDErhArt, " & strSprache & " AS Erhebungsart, Standard FROM DefM2Erhebungsart" & strStandardSort)
             ucbErh.DataSource = ds.Tables("Defm2Erhebungsart")
             ucbErh.ValueMember = "IDErhArt"
             ucbErh.DisplayMember = "Erhebungsart"

@@ -1,0 +1,152 @@
+Imports System.IO
+
+''' <summary>
+''' formSerien (EPA-Abschätzung): each job through the form's own buttons on a fresh database,
+''' with a stand file and a geo file made here.
+''' </summary>
+Public Class FormSerienTests
+
+    ' Geo rows: IDObjekt; Area_ha; AreaohneBio_ha; BHEID; AltersindexID; Hangneigungsklasse; FoA98ID.
+    ' BHE 1 with age index 2 has treatment type 2 and so Hiebskennung 12 (forest office 1).
+    Private Const GeoDatei As String = "IDObjekt;Area;AreaohneBio;BHE;Altersindex;Hang;FoA" & vbLf & "1001;3;2;1;2;1;1" & vbLf & "1002;4;4;1;2;2;1" & vbLf
+    ' Stand rows: Kennung; Baumart; BHD; Höhe; Menge; Fläche; Beschreibung
+    Private Const BestandDatei As String = "Kennung;Baumart;BHD;Hoehe;Menge;Flaeche;Beschreibung" & vbLf & "12;1;25;22;40;3;Fichte" & vbLf & "12;6;28;24;10;3;Buche" & vbLf
+
+    Private Shared Function Oeffnen() As formSerien
+        TestDb.Frisch()
+        ' Two model harvest pairs for the BHD range 20 to 35 cm (variant 2); 9001 is the standard.
+        For Each intHieb As Integer In {9001, 9002, 9003, 9004}
+            Sql("INSERT INTO M1HiebID (IDHieb, Hieb, Variante, Modell, ModellStandard, ModellPartner, ModellKennung, M2_ErhebungsArtID) VALUES (?, ?, 2, -1, ?, ?, ?, 3)",
+                intHieb, "Modell " & intHieb, If(intHieb = 9001, -1, 0), If(intHieb Mod 2 = 1, intHieb + 1, intHieb - 1), "M" & intHieb)
+        Next
+        Dim frm As New formSerien
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    Private Shared Sub Sql(ByVal strSQL As String, ByVal ParamArray objWerte() As Object)
+        If clsDbEPA.DBConnection1.State = ConnectionState.Closed Then clsDbEPA.DBConnection1.Open()
+        Using cmd As Common.DbCommand = clsDbEPA.DBConnection1.CreateCommand()
+            cmd.CommandText = strSQL
+            For Each objWert As Object In objWerte
+                Dim prm As Common.DbParameter = cmd.CreateParameter()
+                prm.Value = objWert
+                cmd.Parameters.Add(prm)
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Zeilen(ByVal strSQL As String, ByVal intSerie As Integer) As DataTable
+        Return clsDbEPA.GetSerieQuelltable(strSQL, intSerie)
+    End Function
+
+    ''' <summary>New series with the two files (title row, semicolon), saved: the files are imported.</summary>
+    Private Shared Function NeueSerie(ByVal frm As formSerien, ByVal strBestand As String) As Integer
+        Dim strOrdner As String = Path.GetDirectoryName(clsDbEPA.strDBPath32)
+        frm.pbtNeu.PerformClick()
+        frm.tbBeschreibung.Text = "Testserie"
+        frm.ckbTitel.Checked = True
+        frm.uneMPHoch.Value = 60
+        File.WriteAllText(Path.Combine(strOrdner, "bestand.txt"), strBestand)
+        File.WriteAllText(Path.Combine(strOrdner, "geo.txt"), GeoDatei)
+        frm.tbExterneDatei.Text = Path.Combine(strOrdner, "bestand.txt")
+        frm.tbGeoExtern.Text = Path.Combine(strOrdner, "geo.txt")
+        frm.pbtSave.PerformClick()
+        Return CInt(frm.tbSerienNr.Text)
+    End Function
+
+    <Fact>
+    Public Sub Serie_NeuSpeichernBearbeiten()
+        Using frm As formSerien = Oeffnen()
+            frm.pbtNeu.PerformClick()
+            Assert.Equal("1", frm.tbSerienNr.Text)
+            Assert.True(frm.pbtSave.Enabled)
+            frm.tbBeschreibung.Text = "erste Serie"
+            frm.uneMPHoch.Value = 55
+            frm.pbtSave.PerformClick()
+            Dim dtSerie As DataTable = Zeilen("SELECT Beschreibung, MpsHoch_EURpEfm, ErhebungsartID FROM M0Serien WHERE IDSerie = ?", 1)
+            Assert.Equal("erste Serie", dtSerie.Rows(0)("Beschreibung"))
+            Assert.Equal(55, CInt(dtSerie.Rows(0)("MpsHoch_EURpEfm")))
+            Assert.Equal(3, CInt(dtSerie.Rows(0)("ErhebungsartID")))
+            Assert.False(frm.pbtSave.Enabled)
+
+            frm.pbtBearbeiten.PerformClick()
+            frm.tbBeschreibung.Text = "geändert"
+            frm.pbtSave.PerformClick()
+            Assert.Equal("geändert", Zeilen("SELECT Beschreibung FROM M0Serien WHERE IDSerie = ?", 1).Rows(0)(0))
+            frm.pbtNeu.PerformClick()
+            Assert.Equal("2", frm.tbSerienNr.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Quelldateien_VorschauUndImport()
+        Using frm As formSerien = Oeffnen()
+            Dim intSerie As Integer = NeueSerie(frm, BestandDatei)
+            Assert.Contains("12;6;28;24;10;3;Buche", frm.tbQuelle.Text)
+            frm.pbtOpenFile.PerformClick()
+            Dim dtVorschau As DataTable = DirectCast(frm.dgvXML.DataSource, DataTable)
+            Assert.Equal(2, dtVorschau.Rows.Count)
+            Assert.Equal("BHD", dtVorschau.Columns(2).ColumnName)
+            Assert.Equal("28", dtVorschau.Rows(1)("BHD"))
+
+            Assert.Equal(2, Zeilen("SELECT * FROM M0SerienExternSchaetzung WHERE IDSerie = ?", intSerie).Rows.Count)
+            Dim dtGeo As DataTable = Zeilen("SELECT HiebskennungID, BHTID FROM EHGeodaten WHERE IDSerie = ? ORDER BY IDObjekt", intSerie)
+            Assert.Equal(2, dtGeo.Rows.Count)
+            Assert.Equal(12, CInt(dtGeo.Rows(0)("HiebskennungID")))
+            ' both species fall into 20-35 cm: one stand with the standard pair 9001/9002
+            Dim dtZuordnung As DataTable = Zeilen("SELECT Kennung, ModellHiebID, ModellHiebIDPartner FROM M0SerienZuordnung WHERE IDSerie = ?", intSerie)
+            Assert.Equal(1, dtZuordnung.Rows.Count)
+            Assert.Equal(9001, CInt(dtZuordnung.Rows(0)("ModellHiebID")))
+            Assert.Equal(9002, CInt(dtZuordnung.Rows(0)("ModellHiebIDPartner")))
+            Assert.True(frm.cbReadBestand.Checked)
+            Assert.True(CBool(Zeilen("SELECT ReadBestand FROM M0Serien WHERE IDSerie = ?", intSerie).Rows(0)(0)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Import_BestandOhneGeodaten_WirdWiederGeloescht()
+        Using frm As formSerien = Oeffnen()
+            ' stand 13 has no parcel in the geo file
+            Dim intSerie As Integer = NeueSerie(frm, BestandDatei & "13;1;22;20;5;2;Fichte" & vbLf)
+            Assert.Contains("nicht für alle Bestandes-Daten GeoDaten", frm.tbFehlerListe.Text)
+            Assert.Equal(0, Zeilen("SELECT * FROM M0SerienExternSchaetzung WHERE IDSerie = ?", intSerie).Rows.Count)
+            Assert.Equal(0, Zeilen("SELECT * FROM EHGeodaten WHERE IDSerie = ?", intSerie).Rows.Count)
+            Assert.False(frm.cbReadBestand.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Modellzuweisung_ZuordnenUndSpeichern()
+        Using frm As formSerien = Oeffnen()
+            Dim intSerie As Integer = NeueSerie(frm, BestandDatei)
+            frm.tabSerien.SelectedTab = frm.tabpageModellzuweisung
+            Application.DoEvents()
+            Assert.Equal(1, frm.ugrMozu.Rows.Count)
+            Assert.Equal("20 - 35 cm", frm.ugrMozu.Rows(0).Cells("DuBereich").Value)
+            frm.ugrMozu.Rows(0).Selected = True
+            frm.ucbModell.Value = 9003
+            frm.pbtZuweisen.PerformClick()
+            frm.pbtZuordnungSpeichern.PerformClick()
+            Dim dtZuordnung As DataTable = Zeilen("SELECT ModellHiebID, ModellHiebIDPartner FROM M0SerienZuordnung WHERE IDSerie = ?", intSerie)
+            Assert.Equal(9003, CInt(dtZuordnung.Rows(0)("ModellHiebID")))
+            Assert.Equal(9004, CInt(dtZuordnung.Rows(0)("ModellHiebIDPartner")))
+            Assert.Equal(2, Zeilen("SELECT * FROM M0SerienExternSchaetzung WHERE IDSerie = ? AND ModellHiebID = 9003", intSerie).Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Loeschen_EntferntSerieMitQuelldaten()
+        Using frm As formSerien = Oeffnen()
+            Dim intSerie As Integer = NeueSerie(frm, BestandDatei)
+            frm.pbtDelete.PerformClick()
+            For Each strTabelle As String In {"M0Serien", "M0SerienExternSchaetzung", "EHGeodaten", "M0SerienZuordnung"}
+                Assert.Equal(0, Zeilen("SELECT * FROM " & strTabelle & " WHERE IDSerie = ?", intSerie).Rows.Count)
+            Next
+            Assert.Equal(String.Empty, frm.tbSerienNr.Text)
+        End Using
+    End Sub
+
+End Class
