@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Windows.Forms
 
 ''' <summary>
 ''' formSerien (EPA-Abschätzung): each job through the form's own buttons on a fresh database,
