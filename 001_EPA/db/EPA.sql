@@ -1,24 +1,24 @@
 -- EPA main database (clsDbEPA.DBConnection1-4, clsGlobal.cnnDbHieb): harvests, series, results and the
 -- definition, default and initialisation tables with their base rows. The start makes db/EPA.sqlite from it.
 -- Statements are plain SQLite. Declared types give the .NET types Mono.Data.Sqlite hands back, as the Jet
--- columns did: SMALLINT Int16 (Jet Integer), INT Int32 (Jet Long), REAL Single, TEXT String, BIT Boolean
--- (stored -1 for yes, 0 for no, as Jet stores Yes/No), DATETIME DateTime. Only INTEGER PRIMARY KEY AUTOINCREMENT
--- (Jet AutoNumber) reads as Int64. Primary keys are set where the program updates or finds rows by key.
+-- columns did: SMALLINT Int16 (Jet Integer), INT Int32 (Jet Long), REAL Single, TEXT String, DATETIME DateTime,
+-- BIT Boolean (Jet Yes/No: -1 yes, 0 no, never NULL, a NULL written becomes 0). Only INTEGER PRIMARY KEY
+-- AUTOINCREMENT (Jet AutoNumber) reads as Int64. Primary keys are set where the program updates or finds rows by key.
 
 -- ---------------------------------------------------------------------------------------------
 -- Series and external inventory (M0)
 -- ---------------------------------------------------------------------------------------------
 CREATE TABLE M0Serien (IDSerie INT, IDHerkunft SMALLINT, Beschreibung TEXT, Datum DATETIME, ErhebungsartID SMALLINT, ExterneDatei TEXT, ExterneTabelle TEXT,
-  ExterneGeoDatei TEXT, ExterneDateiTyp SMALLINT, ExtDatTrennZeichen SMALLINT, ExtDatTextindikator BIT, ExtDatErsteZeileTitel BIT,
+  ExterneGeoDatei TEXT, ExterneDateiTyp SMALLINT, ExtDatTrennZeichen SMALLINT, ExtDatTextindikator BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, ExtDatErsteZeileTitel BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
   ExtBACodeGruppeID SMALLINT, EV_DH_NH_Prozent REAL, EV_DH_LH_Prozent REAL, EV_NDH_NH_Prozent REAL, EV_NDH_LH_Prozent REAL, TransportEntfer_km INT,
   KostenFaellVollBaum INT, KostenRueckTrag_EURpMAS INT, KostenRueckSeil_EURpMAS INT, KostenHackTeilBaum_EURpMAS INT, KostenHackVollBaum_EURpMAS INT,
-  KostenTransport_EURpMAS INT, MpsHoch_EURpEfm INT, MpsMittel_EURpEfm INT, MpsNiedrig_EURpEfm INT, ReadBestand BIT, PRIMARY KEY (IDSerie));
-CREATE TABLE M0SerienZuordnung (IDSerie INT, IDBestand SMALLINT, Kennung SMALLINT, ModellHiebID INT, ModellHiebIDPartner INT, FlagMitGueten BIT, HiebIDNeu INT, HiebIDNeuPartner INT,
+  KostenTransport_EURpMAS INT, MpsHoch_EURpEfm INT, MpsMittel_EURpEfm INT, MpsNiedrig_EURpEfm INT, ReadBestand BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, PRIMARY KEY (IDSerie));
+CREATE TABLE M0SerienZuordnung (IDSerie INT, IDBestand SMALLINT, Kennung SMALLINT, ModellHiebID INT, ModellHiebIDPartner INT, FlagMitGueten BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, HiebIDNeu INT, HiebIDNeuPartner INT,
   PRIMARY KEY (IDSerie, IDBestand));
 CREATE TABLE M0SerienExternSchaetzung (IDSerie INT, Id INT, KennungBestand SMALLINT, BaumartID SMALLINT, KollektivID SMALLINT, KollektivBeschreibung TEXT, MittlBHD_cm REAL,
   MittlHoehe_m REAL, MengeAushieb INT, Beschreibung TEXT, Flaeche_ha REAL, ModellHiebID INT, ModellHiebIDPartner INT);
 CREATE TABLE M0SerienExternVoll (Id INT, KennungBestand TEXT, BaumartID SMALLINT, KollektivID SMALLINT, KollektivBeschreibung TEXT, BHD_cm REAL, Hoehe_m REAL, D7_cm REAL, Anzahl INT,
-  AstfreieSchaftlaenge_m REAL, Beschreibung TEXT, Kronenbruch BIT, XHolzLaenge_m REAL, GueteIdAbschnitt1 SMALLINT, LaengeAbschnitt1_m REAL,
+  AstfreieSchaftlaenge_m REAL, Beschreibung TEXT, Kronenbruch BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, XHolzLaenge_m REAL, GueteIdAbschnitt1 SMALLINT, LaengeAbschnitt1_m REAL,
   GueteIdAbschnitt2 SMALLINT, LaengeAbschnitt2_m REAL, GueteIdAbschnitt3 SMALLINT, ModellHiebID INT, ModellHiebIDPartner INT);
 
 -- ---------------------------------------------------------------------------------------------
@@ -26,13 +26,13 @@ CREATE TABLE M0SerienExternVoll (Id INT, KennungBestand TEXT, BaumartID SMALLINT
 -- ---------------------------------------------------------------------------------------------
 CREATE TABLE M1HiebID (IDHieb INT, Jahr SMALLINT, IDHerkunft SMALLINT, IDFBNummer SMALLINT, FaName TEXT, FbName TEXT, Hieb TEXT, Variante SMALLINT, VarInfo TEXT,
   IDKalkulationsart SMALLINT, Datenstand DATETIME, Betriebsklasse TEXT, Distr TEXT, Abt TEXT, Be TEXT, Teilflaeche TEXT, Revier TEXT, DringID SMALLINT,
-  NutzartID SMALLINT, Hiebsflaeche_ha REAL, Selbstwerber BIT, M2_ErhebungsArtID SMALLINT, M2_AnzProbe SMALLINT, M2_StichprobeFormID SMALLINT,
-  M2_Groesse REAL, M4_OptimierungsartID SMALLINT, M4_SortierungsartID SMALLINT, M4_EnergieHolzFlag BIT, WZKZ BIT, UID TEXT, GesperrtU BIT,
-  StatusID SMALLINT, IDHiebsblock INT, EinKZ SMALLINT, changeable BIT, BPKZ BIT, VerfahrensName TEXT, Modell BIT, ModellStandard BIT, ModellHiebID INT,
+  NutzartID SMALLINT, Hiebsflaeche_ha REAL, Selbstwerber BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, M2_ErhebungsArtID SMALLINT, M2_AnzProbe SMALLINT, M2_StichprobeFormID SMALLINT,
+  M2_Groesse REAL, M4_OptimierungsartID SMALLINT, M4_SortierungsartID SMALLINT, M4_EnergieHolzFlag BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZKZ BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, UID TEXT, GesperrtU BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  StatusID SMALLINT, IDHiebsblock INT, EinKZ SMALLINT, changeable BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, BPKZ BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, VerfahrensName TEXT, Modell BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, ModellStandard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, ModellHiebID INT,
   ModellPartner INT, ModellKennung TEXT, ModellSortierung SMALLINT, SerieSortKZ INT, ExterneDateiKennungBestand SMALLINT, PRIMARY KEY (IDHieb));
 CREATE TABLE M2BaInfo (IDHieb INT, IDBa SMALLINT, Bemerkung TEXT, Datenstand DATETIME, fmSTH REAL, fmRest REAL, WZGes REAL, Gesamt_Stck INT, mBHDArith_cmmR REAL,
   PRIMARY KEY (IDHieb, IDBa));
-CREATE TABLE M2BaKollInfo (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, EKluppe BIT, SchaetzartID SMALLINT, VerteilungsbreiteID SMALLINT, KurvenNr SMALLINT, BHDVonBis TEXT,
+CREATE TABLE M2BaKollInfo (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, EKluppe BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, SchaetzartID SMALLINT, VerteilungsbreiteID SMALLINT, KurvenNr SMALLINT, BHDVonBis TEXT,
   BHDvon SMALLINT, BHDbis SMALLINT, BHDAbrundenID SMALLINT, HoehenArtID SMALLINT, mBHD_cmmR SMALLINT, mHoehe_m REAL, HStufeID SMALLINT,
   FStufeID SMALLINT, SLaenge REAL, EinheitSLID SMALLINT, Aushieb REAL, EinheitAushiebID SMALLINT, MessHoehe_m REAL, M3_XholzBHD_cmmR SMALLINT,
   M3_XholzAnteil_pz SMALLINT, M3_XholzLaenge_m REAL, M3_KbruchAnt_pz SMALLINT, M3_BHDMin_cmmR SMALLINT, M3_BHDMax_cmmR SMALLINT,
@@ -49,13 +49,13 @@ CREATE TABLE M3GueteIL (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDGuete
   PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDGuete));
 CREATE TABLE M4EnergieHolzNutzung (IDHieb INT, IDBaGr SMALLINT, DerbholzNutz_pz SMALLINT, ReisigNutz_pz SMALLINT, Dmax_cmmR SMALLINT, PRIMARY KEY (IDHieb, IDBaGr));
 CREATE TABLE M4Los (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT, Sortiment TEXT, IDSortiment SMALLINT, HKSSorteID SMALLINT, Prioritaet SMALLINT,
-  GuetevonID SMALLINT, GuetebisID SMALLINT, NaechstAbschnittGute SMALLINT, Klammerstamm BIT, Baumfallende BIT, KranBaum BIT, KranWipfel BIT,
+  GuetevonID SMALLINT, GuetebisID SMALLINT, NaechstAbschnittGute SMALLINT, Klammerstamm BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Baumfallende BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, KranBaum BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, KranWipfel BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
   LaengeMin_m REAL, LaengeMax_m REAL, ZugBezGrID SMALLINT, ZugabeWert REAL, ZugabeEinheit TEXT, ZugabeMin_cm REAL, LaengeRund_m REAL, BHDMin_cm REAL,
-  BHDMax_cm REAL, DmDzmRind BIT, DfMin_cm REAL, DfMax_cm REAL, DmMin_cm REAL, DmMax_cm REAL, DzMin_cm REAL, DzMax_cm REAL, Entrindet BIT,
-  Mittenring BIT, Vermessen BIT, Abgelaengt BIT, Gesetzt BIT, Abgelegt BIT, EinheitMengeID SMALLINT, MengeMin REAL, MengeMax REAL,
+  BHDMax_cm REAL, DmDzmRind BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, DfMin_cm REAL, DfMax_cm REAL, DmMin_cm REAL, DmMax_cm REAL, DzMin_cm REAL, DzMax_cm REAL, Entrindet BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  Mittenring BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Vermessen BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Abgelaengt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Gesetzt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Abgelegt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, EinheitMengeID SMALLINT, MengeMin REAL, MengeMax REAL,
   PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr));
 CREATE TABLE M5Holzpreise (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT, IDGuete SMALLINT, Sortiment TEXT, Kaeufer TEXT, EinheitMengeID SMALLINT,
-  EinheitErloesID SMALLINT, FlagDPreis BIT, Dpreis REAL, Skonto_pz REAL, MwSt_pz REAL, Vol_EfmoR REAL, Vol_EfmmR REAL, IDPreis SMALLINT,
+  EinheitErloesID SMALLINT, FlagDPreis BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Dpreis REAL, Skonto_pz REAL, MwSt_pz REAL, Vol_EfmoR REAL, Vol_EfmmR REAL, IDPreis SMALLINT,
   OptiDuArtID SMALLINT, LaengeRund_m REAL, PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete));
 CREATE TABLE M5KLPreise (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT, IDGuete SMALLINT, HKSKlID SMALLINT, Vol_EfmoR REAL, Vol_EfmmR REAL, Preis REAL,
   PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete, HKSKlID));
@@ -64,11 +64,11 @@ CREATE TABLE M5ZuAbschlag (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLo
 CREATE TABLE M5LosWert (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT, IDGuete SMALLINT, Laenge_cm INT, Dmin_mm INT, Dmax_mm INT, WertOptimierung REAL,
   Wert REAL, PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete, Laenge_cm, Dmin_mm));
 CREATE TABLE M6Teilarbeit (IDHieb INT, IDTeilarbeit SMALLINT, TeilarbeitArtID SMALLINT, LohnformID SMALLINT, EinsatzID SMALLINT, Flaechenanteil_pz SMALLINT,
-  BegrenzungsartID SMALLINT, Begrenzung SMALLINT, BaID SMALLINT, LNK_pz REAL, Rotte SMALLINT, UnternehmerZu_pz REAL, MwSt BIT, MwSt_pz REAL,
+  BegrenzungsartID SMALLINT, Begrenzung SMALLINT, BaID SMALLINT, LNK_pz REAL, Rotte SMALLINT, UnternehmerZu_pz REAL, MwSt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, MwSt_pz REAL,
   ESTSeilZeitWerkzeug_EURh REAL, ESTSeilGarantieLohn_EURh REAL, ESTSeilVerdienstGrenze_EURh REAL, ESTSeilGfaktArbeiter_CtMin REAL,
   ESTSeilGfaktMS_CtMin REAL, ESTSeilZeitgrad_pz REAL, SeilZeitMietsatz_EURMAS REAL, ZeitStckMaschineID SMALLINT, ZeitStckBezugID SMALLINT,
   ZeitStckBezug_Wert REAL, ZeitStckZuschlag_pz REAL, ESTSockellohn_EURh REAL, ESTZuschlagA_pz REAL, ESTVorliefEntfIL_m REAL, ESTVorliefEntfIS_m REAL,
-  ESTStosslaengeIS_m REAL, ESTEntrindetManuell BIT, ESTEntrindAbKlasseID SMALLINT, ESTEntrindimSaft_pz SMALLINT, ESTEntrindausserSaft_pz SMALLINT,
+  ESTStosslaengeIS_m REAL, ESTEntrindetManuell BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, ESTEntrindAbKlasseID SMALLINT, ESTEntrindimSaft_pz SMALLINT, ESTEntrindausserSaft_pz SMALLINT,
   ESTEntrindnachtraeglich_pz SMALLINT, ESTZuschlagSth_pz REAL, SeilTarifID SMALLINT, SeilRueckEntf SMALLINT, SeilKorrFakt REAL,
   SeilZuschlagAodArb REAL, SeilZuschlagBodMS REAL, StckTarifID SMALLINT, StckEinheitID SMALLINT, StckAnzahl REAL, StckLohnKosten REAL,
   StckSachkosten REAL, StckDauer_h REAL, ZeitFASproMAS REAL, ZeitTarifID SMALLINT, ZeitEinheitID SMALLINT, ZeitAnzahl REAL, ZeitLeistungMaschine REAL,
@@ -76,16 +76,16 @@ CREATE TABLE M6Teilarbeit (IDHieb INT, IDTeilarbeit SMALLINT, TeilarbeitArtID SM
 CREATE TABLE M6TeilarbeitLos (IDHieb INT, IDTeilarbeit SMALLINT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT,
   PRIMARY KEY (IDHieb, IDTeilarbeit, IDBa, IDKollektiv, IDLosNr));
 CREATE TABLE M6ESTStuecksaetze (IDHieb INT, IDTeilarbeit SMALLINT, KostenartID SMALLINT, EinheitID SMALLINT, AnzahlEinheit REAL, LohnKosten REAL, Sachkosten REAL, Zuschlag_pz REAL,
-  MwSt BIT, MwSt_pz REAL, Dauer_h REAL, Rotte SMALLINT, LNK_pz REAL);
-CREATE TABLE M6ZuschlagBaumESTuKSV (IDHieb INT, IDTeilarbeit SMALLINT, IDBa SMALLINT, Entrindet BIT, Hoehenstufe SMALLINT, SummeZuschlagB REAL);
-CREATE TABLE M6ZuschlagBaumWV (IDHieb INT, IDTeilarbeit SMALLINT, IDBa SMALLINT, Kurzholz BIT, Vermessen BIT);
+  MwSt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, MwSt_pz REAL, Dauer_h REAL, Rotte SMALLINT, LNK_pz REAL);
+CREATE TABLE M6ZuschlagBaumESTuKSV (IDHieb INT, IDTeilarbeit SMALLINT, IDBa SMALLINT, Entrindet BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Hoehenstufe SMALLINT, SummeZuschlagB REAL);
+CREATE TABLE M6ZuschlagBaumWV (IDHieb INT, IDTeilarbeit SMALLINT, IDBa SMALLINT, Kurzholz BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Vermessen BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 CREATE TABLE M6NkLohn (IDHieb INT, IDTeilarbeit SMALLINT, Zeit_h REAL, Lohn_EURph REAL);
 CREATE TABLE Vor6Teilarbeit (IDHerkunft SMALLINT, IDVerfahren SMALLINT, IDTeilarbeit SMALLINT, TeilarbeitArtID SMALLINT, LohnformID SMALLINT, EinsatzID SMALLINT,
   Flaechenanteil_pz SMALLINT, BegrenzungsartID SMALLINT, Begrenzung SMALLINT, BaID SMALLINT, LNK_pz REAL, Rotte SMALLINT, UnternehmerZu_pz REAL,
-  MwSt BIT, MwSt_pz REAL, ESTSeilZeitWerkzeug_EURh REAL, ESTSeilGarantieLohn_EURh REAL, ESTSeilVerdienstGrenze_EURh REAL,
+  MwSt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, MwSt_pz REAL, ESTSeilZeitWerkzeug_EURh REAL, ESTSeilGarantieLohn_EURh REAL, ESTSeilVerdienstGrenze_EURh REAL,
   ESTSeilGfaktArbeiter_CtMin REAL, ESTSeilGfaktMS_CtMin REAL, ESTSeilZeitgrad_pz REAL, SeilZeitMietsatz_EURMAS REAL, ZeitStckMaschineID SMALLINT,
   ZeitStckBezugID SMALLINT, ZeitStckBezug_Wert REAL, ZeitStckZuschlag_pz REAL, ESTSockellohn_EURh REAL, ESTZuschlagA_pz REAL, ESTVorliefEntfIL_m REAL,
-  ESTVorliefEntfIS_m REAL, ESTStosslaengeIS_m REAL, ESTEntrindetManuell BIT, ESTEntrindAbKlasseID SMALLINT, ESTEntrindimSaft_pz SMALLINT,
+  ESTVorliefEntfIS_m REAL, ESTStosslaengeIS_m REAL, ESTEntrindetManuell BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, ESTEntrindAbKlasseID SMALLINT, ESTEntrindimSaft_pz SMALLINT,
   ESTEntrindausserSaft_pz SMALLINT, ESTEntrindnachtraeglich_pz SMALLINT, ESTZuschlagSth_pz REAL, SeilTarifID SMALLINT, SeilRueckEntf SMALLINT,
   SeilKorrFakt REAL, SeilZuschlagAodArb REAL, SeilZuschlagBodMS REAL, StckTarifID SMALLINT, StckEinheitID SMALLINT, StckAnzahl REAL,
   StckLohnKosten REAL, StckSachkosten REAL, StckDauer_h REAL, ZeitFASproMAS REAL, ZeitTarifID SMALLINT, ZeitEinheitID SMALLINT, ZeitAnzahl REAL,
@@ -123,7 +123,7 @@ CREATE TABLE ResBhdVolumen (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, Bhd
 CREATE TABLE ResModellbaum (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDModellbaum INT, IDBP SMALLINT, M2_Bhd_cmmR REAL, M2_Anzahl INT, M2_Hoehe_m REAL, M2_SL_m REAL,
   M2_VolDerb_EfmmR REAL, M2_VolDerb_EfmoR REAL, M2_VolVorrat_Vfm REAL, M2_D7_cmmR REAL, M2_VolBaum_EfmmR REAL, M2_Formigkeitszahl REAL,
   M3_Azopf_cm SMALLINT, M3_HoeheAZopf_m REAL, M3_HoeheDerbholz_m REAL, M3_VolAzopf_EfmmR REAL, M3_VolAzopf_EfmoR REAL, M3_GueteIL SMALLINT,
-  M3_BaumNr INT, M3_Xlang BIT, M3_XholzLaenge_m REAL, M3_Kronenbruch BIT, M3_Guete_1 SMALLINT, M3_Laenge_1 REAL, M3_Guete_2 SMALLINT, M3_Laenge_2 REAL,
+  M3_BaumNr INT, M3_Xlang BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, M3_XholzLaenge_m REAL, M3_Kronenbruch BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, M3_Guete_1 SMALLINT, M3_Laenge_1 REAL, M3_Guete_2 SMALLINT, M3_Laenge_2 REAL,
   M3_Guete_3 SMALLINT, M3_KronenNutzungsGrad SMALLINT, Messhoehe_m REAL, BHDAbrundenID SMALLINT, FStufeID SMALLINT);
 
 -- ---------------------------------------------------------------------------------------------
@@ -183,7 +183,7 @@ CREATE VIEW M4LosWert_Test AS SELECT IDHieb, IDBa, IDKollektiv, Laenge_cm FROM M
 -- ---------------------------------------------------------------------------------------------
 -- Offices, states and settings
 -- ---------------------------------------------------------------------------------------------
-CREATE TABLE Def1Staat (IDStaat TEXT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT, DerbholzZopf_cmmR SMALLINT);
+CREATE TABLE Def1Staat (IDStaat TEXT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, DerbholzZopf_cmmR SMALLINT);
 INSERT INTO Def1Staat VALUES ('D', 'Deutschland', 'Allemagne', 'Germany', -1, 7);
 
 CREATE TABLE Def1Bundesland (IDBL SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT);
@@ -221,7 +221,7 @@ CREATE TABLE DefM0Waldorte (Kreis TEXT, Revier TEXT, Distrikt TEXT, Abteilung TE
 INSERT INTO DefM0Waldorte VALUES ('Kreis', 'Revier', 'Distrikt', 'Abteilung', 'Unterabteilung', 'Bestand', 'Altersindex', 'Kr', 'Rev', 'Distr',
   'Abt', 'UAbt', 'Best', 'AI', 1);
 
-CREATE TABLE Def1MWSTSatz (IDMWST SMALLINT PRIMARY KEY, Prozentsatz REAL, Standard BIT);
+CREATE TABLE Def1MWSTSatz (IDMWST SMALLINT PRIMARY KEY, Prozentsatz REAL, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO Def1MWSTSatz VALUES (1, 19, 0);
 INSERT INTO Def1MWSTSatz VALUES (2, 7, -1);
 INSERT INTO Def1MWSTSatz VALUES (3, 5.5, 0);
@@ -236,7 +236,7 @@ INSERT INTO Def1MWSTSatz VALUES (3, 5.5, 0);
 -- 2 Kiefer/Lärche/Douglasie, 3 broadleaves). Gewicht: weight class (1 light, 2 medium, 3 heavy).
 -- Water content in percent of the fresh and the air-dry weight.
 -- ---------------------------------------------------------------------------------------------
-CREATE TABLE Def1BaZuordnung (IDBa SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, NbLb SMALLINT, Krone BIT, BDAT SMALLINT,
+CREATE TABLE Def1BaZuordnung (IDBa SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, NbLb SMALLINT, Krone BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, BDAT SMALLINT,
   Hoehenkurve SMALLINT, BHDKurve SMALLINT, Messzahl SMALLINT, EST1 SMALLINT, EST2 SMALLINT, Gewicht SMALLINT, mRdmBHD SMALLINT,
   EHolz SMALLINT, Formigkeit SMALLINT, Schaftform SMALLINT, AufarbeitungZopf SMALLINT, NVDerbholz SMALLINT, Astdurchmesser SMALLINT,
   Hoehenstufe SMALLINT, Rinde SMALLINT, WassergehaltLutro_PZ SMALLINT, WassergehaltFrisch_PZ SMALLINT);
@@ -263,7 +263,7 @@ CREATE TABLE Def1BASchnittstellen (IDCodeGruppe SMALLINT, IDBaumartFremd SMALLIN
 INSERT INTO Def1BASchnittstellen VALUES (2, 10, 1);
 INSERT INTO Def1BASchnittstellen VALUES (2, 20, 6);
 
-CREATE TABLE Def1BaKollektiv (IDKollektiv SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT, ZBaumKoll BIT);
+CREATE TABLE Def1BaKollektiv (IDKollektiv SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, ZBaumKoll BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO Def1BaKollektiv VALUES (1, 'Gesamtbestand', 'Peuplement entier', 'Whole stand', -1, 0);
 INSERT INTO Def1BaKollektiv VALUES (2, 'Z-Bäume', 'Arbres d''avenir', 'Crop trees', 0, -1);
 INSERT INTO Def1BaKollektiv VALUES (3, 'Bedränger', 'Concurrents', 'Competitors', 0, 0);
@@ -291,7 +291,7 @@ INSERT INTO Def1UmrechnungEinheit VALUES (6, 7, 2, 0, 2.5);
 -- Grades, lot kinds, trade classes
 -- ---------------------------------------------------------------------------------------------
 -- Quality of a grade or of a stand collective (enuGueteQualitaet: 1 very good ... 5 very poor).
-CREATE TABLE DefM3GueteQual (IDGQual SMALLINT PRIMARY KEY, IDGuete SMALLINT, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM3GueteQual (IDGQual SMALLINT PRIMARY KEY, IDGuete SMALLINT, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM3GueteQual VALUES (1, 1, 'sehr gut', 'très bonne', 'very good', 0);
 INSERT INTO DefM3GueteQual VALUES (2, 2, 'gut', 'bonne', 'good', 0);
 INSERT INTO DefM3GueteQual VALUES (3, 3, 'normal', 'normale', 'normal', -1);
@@ -304,7 +304,7 @@ CREATE TABLE DefM4ZugabeBezugsgroesse (IDZugBezGr SMALLINT PRIMARY KEY, Germ TEX
 INSERT INTO DefM4ZugabeBezugsgroesse VALUES (1, 'Länge', 'Longueur', 'Length');
 INSERT INTO DefM4ZugabeBezugsgroesse VALUES (2, 'Volumen', 'Volume', 'Volume');
 
-CREATE TABLE DefM4HKSSorte (IDHKSSO SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Def BIT, Standard BIT, ZugBezGrID SMALLINT,
+CREATE TABLE DefM4HKSSorte (IDHKSSO SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Def BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, ZugBezGrID SMALLINT,
   ZugabeWert REAL, ZugabeEinheit TEXT, ZugabeMin_cm REAL);
 INSERT INTO DefM4HKSSorte VALUES (1, 'Stammholz', 'Grumes', 'Saw logs', -1, -1, 1, 1, '%', 10);
 INSERT INTO DefM4HKSSorte VALUES (2, 'Industrieholz lang', 'Bois d''industrie long', 'Pulpwood, long', -1, 0, 1, 1, '%', 10);
@@ -315,7 +315,7 @@ INSERT INTO DefM4HKSSorte VALUES (6, 'Restholz', 'Bois résiduel', 'Residual woo
 
 -- Grades: IDHKSSO is the lot kind the grade belongs to, IDGQual its quality, BHDmin_cmmR the least
 -- breast-height diameter for it. -1 stands for all grades (prices, surcharges), 0 for no grade.
-CREATE TABLE Def1Gueteklassen (IDGuete SMALLINT PRIMARY KEY, Guete TEXT, IDHKSSO SMALLINT, IDGQual SMALLINT, BHDmin_cmmR SMALLINT, Standard BIT,
+CREATE TABLE Def1Gueteklassen (IDGuete SMALLINT PRIMARY KEY, Guete TEXT, IDHKSSO SMALLINT, IDGQual SMALLINT, BHDmin_cmmR SMALLINT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
   Germ TEXT, Franz TEXT, Engl TEXT);
 INSERT INTO Def1Gueteklassen VALUES (-1, 'alle', 0, 0, 0, 0, 'alle Güten', 'toutes les qualités', 'all grades');
 INSERT INTO Def1Gueteklassen VALUES (0, '-', 0, 0, 0, 0, 'ohne Güte', 'sans qualité', 'no grade');
@@ -328,7 +328,7 @@ INSERT INTO Def1Gueteklassen VALUES (6, 'IL K', 2, 5, 0, 0, 'Industrieholz lang,
 INSERT INTO Def1Gueteklassen VALUES (7, 'IS', 3, 5, 0, 0, 'Industrieholz kurz', 'Bois d''industrie court', 'Short pulpwood');
 
 -- Trade classes (mid diameter under bark, whole cm, bounds included), after the German mid-diameter grading.
-CREATE TABLE Def1KlasseHKS (IDHKSKl SMALLINT PRIMARY KEY, HKSKlName TEXT, DmmRinde BIT, vonDm_cm SMALLINT, bisDm_cm SMALLINT);
+CREATE TABLE Def1KlasseHKS (IDHKSKl SMALLINT PRIMARY KEY, HKSKlName TEXT, DmmRinde BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, vonDm_cm SMALLINT, bisDm_cm SMALLINT);
 INSERT INTO Def1KlasseHKS VALUES (1, 'L0', 0, 0, 9);
 INSERT INTO Def1KlasseHKS VALUES (2, 'L1a', 0, 10, 14);
 INSERT INTO Def1KlasseHKS VALUES (3, 'L1b', 0, 15, 19);
@@ -367,32 +367,32 @@ INSERT INTO DefM6KlasseEST VALUES (14, 'ab 60', 60, 999);
 -- ---------------------------------------------------------------------------------------------
 -- Harvest set-up (M0-M2)
 -- ---------------------------------------------------------------------------------------------
-CREATE TABLE DefM0Kalkulationsart (IDKalkArt SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM0Kalkulationsart (IDKalkArt SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM0Kalkulationsart VALUES (1, 'Vorkalkulation', 'Calcul préalable', 'Pre-calculation', -1);
 INSERT INTO DefM0Kalkulationsart VALUES (2, 'Nachkalkulation', 'Calcul final', 'Post-calculation', 0);
 
-CREATE TABLE DefM0Aufarbeitungszopf (IdAZopf SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM0Aufarbeitungszopf (IdAZopf SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM0Aufarbeitungszopf VALUES (1, 'Derbholzgrenze', 'Limite du bois fort', 'Merchantable limit', -1);
 INSERT INTO DefM0Aufarbeitungszopf VALUES (2, 'nach Baumart', 'selon l''essence', 'by species', 0);
 
-CREATE TABLE DefM1Dringlichkeit (IDDring SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM1Dringlichkeit (IDDring SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM1Dringlichkeit VALUES (1, 'sofort', 'immédiate', 'immediate', 0);
 INSERT INTO DefM1Dringlichkeit VALUES (2, 'dringend', 'urgente', 'urgent', 0);
 INSERT INTO DefM1Dringlichkeit VALUES (3, 'normal', 'normale', 'normal', -1);
 
-CREATE TABLE DefM1Nutzart (IDNutz SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM1Nutzart (IDNutz SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM1Nutzart VALUES (1, 'Durchforstung', 'Éclaircie', 'Thinning', -1);
 INSERT INTO DefM1Nutzart VALUES (2, 'Endnutzung', 'Coupe définitive', 'Final felling', 0);
 INSERT INTO DefM1Nutzart VALUES (3, 'Zufällige Nutzung', 'Coupe accidentelle', 'Salvage felling', 0);
 
 -- Survey kinds: 1 full survey, 2 sample plots, 3 estimate.
-CREATE TABLE DefM2Erhebungsart (IDErhArt SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM2Erhebungsart (IDErhArt SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM2Erhebungsart VALUES (1, 'Vollerhebung', 'Inventaire complet', 'Full survey', 0);
 INSERT INTO DefM2Erhebungsart VALUES (2, 'Stichprobe', 'Échantillonnage', 'Sample plots', 0);
 INSERT INTO DefM2Erhebungsart VALUES (3, 'Schätzung', 'Estimation', 'Estimate', -1);
 
 -- Sample plot form: a non-zero ID means circular plots given by their radius.
-CREATE TABLE DefM2StichprobeForm (IDStichprobeForm SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM2StichprobeForm (IDStichprobeForm SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM2StichprobeForm VALUES (0, 'Probefläche', 'Placette', 'Plot area', 0);
 INSERT INTO DefM2StichprobeForm VALUES (1, 'Probekreis', 'Placette circulaire', 'Circular plot', -1);
 
@@ -404,32 +404,32 @@ INSERT INTO DefM2RadiusFlae VALUES (12.62, 500);
 INSERT INTO DefM2RadiusFlae VALUES (17.84, 1000);
 
 -- Estimate kinds: 1 with recorded diameters, 2 standard distribution (modM2).
-CREATE TABLE DefM2Schaetzart (IDSA SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM2Schaetzart (IDSA SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM2Schaetzart VALUES (1, 'mit BHD-Angaben', 'avec diamètres', 'with diameters', 0);
 INSERT INTO DefM2Schaetzart VALUES (2, 'Standardverteilung', 'distribution standard', 'standard distribution', -1);
 
 -- Height kinds: 1 measured heights (unit height curve), 2 height class, 3 mean height,
 -- 4 individual height curve from at least 10 heights (modM2.HoehenBerechnen).
-CREATE TABLE DefM2HoehenArt (IDHoeArt SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM2HoehenArt (IDHoeArt SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM2HoehenArt VALUES (1, 'Höhenmessung', 'hauteurs mesurées', 'measured heights', 0);
 INSERT INTO DefM2HoehenArt VALUES (2, 'Höhenstufe', 'classe de hauteur', 'height class', -1);
 INSERT INTO DefM2HoehenArt VALUES (3, 'Mittelhöhe', 'hauteur moyenne', 'mean height', 0);
 INSERT INTO DefM2HoehenArt VALUES (4, 'Höhenkurve (mind. 10 Höhen)', 'courbe de hauteur', 'height curve', 0);
 
-CREATE TABLE DefM2ESTHoehenstufe (IDHoeEST SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM2ESTHoehenstufe (IDHoeEST SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM2ESTHoehenstufe VALUES (1, 'Höhenstufe I', 'classe I', 'class I', 0);
 INSERT INTO DefM2ESTHoehenstufe VALUES (2, 'Höhenstufe II', 'classe II', 'class II', -1);
 INSERT INTO DefM2ESTHoehenstufe VALUES (3, 'Höhenstufe III', 'classe III', 'class III', 0);
 INSERT INTO DefM2ESTHoehenstufe VALUES (4, 'Höhenstufe IV', 'classe IV', 'class IV', 0);
 
 -- Stem length units: 1 m, 2 percent of the mean height, 3 percent of the height of each tree (modM2).
-CREATE TABLE DefM2EinheitSL (IDEHSL SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT, Proz BIT);
+CREATE TABLE DefM2EinheitSL (IDEHSL SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Proz BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM2EinheitSL VALUES (1, 'm', 'm', 'm', -1, 0);
 INSERT INTO DefM2EinheitSL VALUES (2, '% der Mittelhöhe', '% de la hauteur moyenne', '% of mean height', 0, -1);
 INSERT INTO DefM2EinheitSL VALUES (3, '% der Baumhöhe', '% de la hauteur', '% of tree height', 0, -1);
 
 -- Units of the planned cut: 1 Efm o.R./ha, 2 Efm o.R., 3 trees/ha, 4 trees, 5 Vfm/ha, 6 Vfm (modM2.HiebAnpassen).
-CREATE TABLE DefM2EinheitAushieb (IDEHAus SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT, ha BIT);
+CREATE TABLE DefM2EinheitAushieb (IDEHAus SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, ha BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM2EinheitAushieb VALUES (1, 'Efm o.R./ha', 'm³ s.é./ha', 'm³ u.b./ha', 0, -1);
 INSERT INTO DefM2EinheitAushieb VALUES (2, 'Efm o.R.', 'm³ s.é.', 'm³ u.b.', -1, 0);
 INSERT INTO DefM2EinheitAushieb VALUES (3, 'Stück/ha', 'tiges/ha', 'trees/ha', 0, -1);
@@ -438,7 +438,7 @@ INSERT INTO DefM2EinheitAushieb VALUES (5, 'Vfm/ha', 'm³ bois fort/ha', 'm³ o.
 INSERT INTO DefM2EinheitAushieb VALUES (6, 'Vfm', 'm³ bois fort', 'm³ o.b.', 0, 0);
 
 -- Widths of the diameter distribution; the ID names the column of DefM2Verteilungskurven.
-CREATE TABLE DefM2VerteilungsBreite (IDVB SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM2VerteilungsBreite (IDVB SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM2VerteilungsBreite VALUES (1, 'sehr eng', 'très étroite', 'very narrow', 0);
 INSERT INTO DefM2VerteilungsBreite VALUES (2, 'eng', 'étroite', 'narrow', 0);
 INSERT INTO DefM2VerteilungsBreite VALUES (3, 'mittel', 'moyenne', 'medium', -1);
@@ -460,7 +460,7 @@ INSERT INTO DefM2Verteilungskurven
     CASE w WHEN 3 THEN 11 ELSE 0 END, CASE w WHEN 4 THEN 11 ELSE 0 END, CASE w WHEN 5 THEN 11 ELSE 0 END FROM r;
 
 -- Rounding of recorded diameters: 1 rounded down by the callipers (+0.5 cm), 2 rounded (modM2).
-CREATE TABLE DefM2BHDRund (IDBHDRund SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT, Korrektur REAL);
+CREATE TABLE DefM2BHDRund (IDBHDRund SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Korrektur REAL);
 INSERT INTO DefM2BHDRund VALUES (1, 'abgerundet', 'arrondi vers le bas', 'rounded down', -1, 0.5);
 INSERT INTO DefM2BHDRund VALUES (2, 'gerundet', 'arrondi', 'rounded', 0, 0);
 
@@ -469,7 +469,7 @@ INSERT INTO DefM2MessHoehe VALUES (1.3);
 INSERT INTO DefM2MessHoehe VALUES (1.0);
 
 -- Form classes by the form quotient q0.3 (upper limit, centre), the classes of the form-class component.
-CREATE TABLE DefM2Formigkeit (IDForm SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Marker BIT, OberGrenze REAL, StufenMitte REAL);
+CREATE TABLE DefM2Formigkeit (IDForm SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Marker BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, OberGrenze REAL, StufenMitte REAL);
 INSERT INTO DefM2Formigkeit VALUES (1, 'sehr abholzig', 'très conique', 'very tapered', 0, 0.72, 0.7);
 INSERT INTO DefM2Formigkeit VALUES (2, 'abholzig', 'conique', 'tapered', 0, 0.76, 0.74);
 INSERT INTO DefM2Formigkeit VALUES (3, 'normal', 'normale', 'normal', -1, 0.8, 0.78);
@@ -489,7 +489,7 @@ CREATE TABLE DefM3KoeffAzopf (IdBa SMALLINT PRIMARY KEY, a REAL, b REAL, c REAL,
 INSERT INTO DefM3KoeffAzopf SELECT IDBa, 7, 0.1, 0, 0 FROM Def1BaZuordnung WHERE IDBa > 0;
 
 -- Grade section lengths in m or in percent (Proz).
-CREATE TABLE DefM3GueteLaenge (IDGLang SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT, Proz BIT);
+CREATE TABLE DefM3GueteLaenge (IDGLang SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Proz BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM3GueteLaenge VALUES (1, 'Meter', 'mètres', 'metres', -1, 0);
 INSERT INTO DefM3GueteLaenge VALUES (2, 'Prozent', 'pour cent', 'percent', 0, -1);
 
@@ -497,17 +497,17 @@ INSERT INTO DefM3GueteLaenge VALUES (2, 'Prozent', 'pour cent', 'percent', 0, -1
 -- Lots and prices (M4, M5)
 -- ---------------------------------------------------------------------------------------------
 -- 1 sorting by the lot settings, 2 sorting by prices (modM4).
-CREATE TABLE DefM4Sortierung (IDSort SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM4Sortierung (IDSort SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM4Sortierung VALUES (1, 'nach Losvorgabe', 'selon les lots', 'by lot settings', -1);
 INSERT INTO DefM4Sortierung VALUES (2, 'nach Preisen', 'selon les prix', 'by prices', 0);
 
 -- 1 prices by trade class, 2 value optimisation by lot value (M5LosWert).
-CREATE TABLE DefM4Optimierung (IDOptimierung SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM4Optimierung (IDOptimierung SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM4Optimierung VALUES (1, 'Preis nach HKS-Klasse', 'prix par classe', 'price by class', -1);
 INSERT INTO DefM4Optimierung VALUES (2, 'Wertoptimierung', 'optimisation de la valeur', 'value optimisation', 0);
 
 -- Quantity units (the units of Def1UmrechnungEinheit).
-CREATE TABLE DefM4EinheitMenge (IDEHMeng SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM4EinheitMenge (IDEHMeng SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM4EinheitMenge VALUES (1, 'Efm o.R.', 'm³ s.é.', 'm³ u.b.', -1);
 INSERT INTO DefM4EinheitMenge VALUES (2, 'Rm m.R.', 'stère a.é.', 'stacked m³ o.b.', 0);
 INSERT INTO DefM4EinheitMenge VALUES (3, 'Rm o.R.', 'stère s.é.', 'stacked m³ u.b.', 0);
@@ -531,12 +531,12 @@ INSERT INTO Defm4LaeZugabe VALUES (10, 'cm', 0);
 INSERT INTO Defm4LaeZugabe VALUES (20, 'cm', 0);
 
 -- Diameter used by the value optimisation.
-CREATE TABLE DefM5DurchmesserArt (IDDMArt SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM5DurchmesserArt (IDDMArt SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM5DurchmesserArt VALUES (1, 'Mittendurchmesser', 'diamètre médian', 'mid diameter', -1);
 INSERT INTO DefM5DurchmesserArt VALUES (2, 'Zopfdurchmesser', 'diamètre fin bout', 'top diameter', 0);
 
 -- Price units: 2 is a base price scaled by the trade-class price index (modM5).
-CREATE TABLE DefM5EinheitErloes (IDEHErloes SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM5EinheitErloes (IDEHErloes SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM5EinheitErloes VALUES (1, 'EUR je Einheit', 'EUR par unité', 'EUR per unit', -1);
 INSERT INTO DefM5EinheitErloes VALUES (2, 'EUR Grundpreis (Messzahl)', 'EUR prix de base', 'EUR base price (index)', 0);
 
@@ -558,8 +558,8 @@ INSERT INTO Def1ZuAbschlagEH VALUES (4, 'Festpreis Güte D', 'prix fixe qualité
 -- Work-step kinds (M6Teilarbeit.TeilarbeitArtID): 1, 2, 5 EST steps (felling, skidding with a winch
 -- sledge, hand forwarding to the roadside), below 30 and 91-119 timed by worker and saw minutes,
 -- 30 cable crane, 30-90 machines by output per hour, 80 debarking, above 100 energy wood (clsM6, clsPlausiM6).
-CREATE TABLE Def1Teilarbeit (IDTA SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Motormanuell BIT, FaellenAufarbeiten BIT, Ruecken BIT,
-  Entrinden BIT, EST BIT, Energieholz BIT, BELDETEC BIT);
+CREATE TABLE Def1Teilarbeit (IDTA SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Motormanuell BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, FaellenAufarbeiten BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Ruecken BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  Entrinden BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, EST BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Energieholz BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, BELDETEC BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO Def1Teilarbeit VALUES (1, 'Fällen und Aufarbeiten (EST)', 'Abattage et façonnage (EST)', 'Felling and processing (EST)', -1, -1, 0, 0, -1, 0, 0);
 INSERT INTO Def1Teilarbeit VALUES (2, 'Rücken mit Seilschlitten (EST)', 'Débardage au treuil (EST)', 'Skidding by winch (EST)', -1, 0, -1, 0, -1, 0, 0);
 INSERT INTO Def1Teilarbeit VALUES (5, 'Vorliefern von Hand (EST)', 'Débusquage manuel (EST)', 'Hand forwarding (EST)', 0, 0, -1, 0, -1, 0, 0);
@@ -572,31 +572,33 @@ INSERT INTO Def1Teilarbeit VALUES (101, 'Energieholz aufarbeiten motormanuell', 
 INSERT INTO Def1Teilarbeit VALUES (120, 'Energieholz hacken', 'Déchiquetage', 'Chipping', 0, 0, 0, 0, 0, -1, 0);
 
 -- Wage forms: 1 time wage, 2 piece rate, 3 performance wage (EST or cable-crane tariff) (clsM6.StartM6).
-CREATE TABLE DefM6Lohnform (IDLohn SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM6Lohnform (IDLohn SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM6Lohnform VALUES (1, 'Zeitlohn', 'Salaire horaire', 'Time wage', -1);
 INSERT INTO DefM6Lohnform VALUES (2, 'Stücklohn', 'Salaire à la pièce', 'Piece rate', 0);
 INSERT INTO DefM6Lohnform VALUES (3, 'Leistungslohn', 'Salaire au rendement', 'Performance wage', 0);
 
-CREATE TABLE DefM6Einsatzart (IDEinart SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM6Einsatzart (IDEinart SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM6Einsatzart VALUES (1, 'Regie', 'Régie', 'Own staff', -1);
 INSERT INTO DefM6Einsatzart VALUES (2, 'Unternehmer', 'Entrepreneur', 'Contractor', 0);
 
 -- Limits of a work step: 1 up to a diameter, 2 from a diameter, 3 up to a trade class (clsM6.GetSQLFilterBegrenzung).
-CREATE TABLE DefM6Begrenzungsart (IDBGArt SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM6Begrenzungsart (IDBGArt SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM6Begrenzungsart VALUES (0, 'keine', 'aucune', 'none', -1);
 INSERT INTO DefM6Begrenzungsart VALUES (1, 'BHD bis', 'DHP jusqu''à', 'DBH up to', 0);
 INSERT INTO DefM6Begrenzungsart VALUES (2, 'BHD ab', 'DHP à partir de', 'DBH from', 0);
 INSERT INTO DefM6Begrenzungsart VALUES (3, 'HKS-Klasse bis', 'classe jusqu''à', 'trade class up to', 0);
 
--- Reference of the ranges of a tariff: 1 tree volume, 2 piece volume, 3 piece volume by lot kind and class.
-CREATE TABLE DefM6EinheitBezug (IDEHBezug SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
-INSERT INTO DefM6EinheitBezug VALUES (1, 'Baumvolumen (Efm)', 'volume de l''arbre', 'tree volume', 0);
-INSERT INTO DefM6EinheitBezug VALUES (2, 'Stückmasse (Efm)', 'volume unitaire', 'piece volume', -1);
-INSERT INTO DefM6EinheitBezug VALUES (3, 'Stückmasse nach Sorte/Klasse', 'volume unitaire par classe', 'piece volume by class', 0);
+-- Reference of the ranges of a tariff and of a work step (clsPlausiM6.Leistung): 1 tree volume (Efm),
+-- 2 diameter at breast height (cm), 3 lot kind and trade class, 4 assortment volume (Efm).
+CREATE TABLE DefM6EinheitBezug (IDEHBezug SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
+INSERT INTO DefM6EinheitBezug VALUES (1, 'Baumvolumen (Efm)', 'volume de l''arbre (m³)', 'tree volume (m³)', -1);
+INSERT INTO DefM6EinheitBezug VALUES (2, 'BHD (cm)', 'DHP (cm)', 'DBH (cm)', 0);
+INSERT INTO DefM6EinheitBezug VALUES (3, 'Sorte und HKS-Klasse', 'sorte et classe', 'lot kind and trade class', 0);
+INSERT INTO DefM6EinheitBezug VALUES (4, 'Sortenvolumen (Efm)', 'volume de l''assortiment (m³)', 'assortment volume (m³)', 0);
 
 -- Units of time and piece-rate work (clsM6.KalkulationZeit/Stueck): 1, 2, 9 volume under bark,
 -- 8 volume over bark, 3 and 7 pieces, 4 area, 5 lump sum, 6 long X-wood.
-CREATE TABLE DefM6EinheitStueck (IDEHStueck SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT);
+CREATE TABLE DefM6EinheitStueck (IDEHStueck SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO DefM6EinheitStueck VALUES (1, 'Efm o.R.', 'm³ s.é.', 'm³ u.b.', -1);
 INSERT INTO DefM6EinheitStueck VALUES (2, 'Rm o.R.', 'stère s.é.', 'stacked m³ u.b.', 0);
 INSERT INTO DefM6EinheitStueck VALUES (3, 'Stück Baum', 'arbre', 'tree', 0);
@@ -607,10 +609,11 @@ INSERT INTO DefM6EinheitStueck VALUES (7, 'Stück Abschnitt', 'billon', 'log', 0
 INSERT INTO DefM6EinheitStueck VALUES (8, 'Efm m.R.', 'm³ a.é.', 'm³ o.b.', 0);
 INSERT INTO DefM6EinheitStueck VALUES (9, 't o.R.', 't s.é.', 't u.b.', 0);
 
--- The same units for time work, once manual (IDMotormanuell 0) and once motor-manual or by machine (-1).
-CREATE TABLE DefM6EinheitZeit (IDEHZeitPK SMALLINT PRIMARY KEY, IDEHZeit SMALLINT, IDMotormanuell SMALLINT, Leistung BIT, Germ TEXT, Franz TEXT, Engl TEXT);
+-- The same units for time work, once for work timed in worker and saw minutes (IDMotormanuell 0) and once for
+-- machines timed by their output per hour (-1) (clsM6.KalkulationZeit).
+CREATE TABLE DefM6EinheitZeit (IDEHZeitPK SMALLINT PRIMARY KEY, IDEHZeit SMALLINT, IDMotormanuell SMALLINT, Leistung BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Germ TEXT, Franz TEXT, Engl TEXT);
 INSERT INTO DefM6EinheitZeit SELECT IDEHStueck, IDEHStueck, 0, 0, Germ || ' (manuell)', Franz || ' (manuel)', Engl || ' (manual)' FROM DefM6EinheitStueck;
-INSERT INTO DefM6EinheitZeit SELECT IDEHStueck + 10, IDEHStueck, -1, -1, Germ || ' (motormanuell)', Franz || ' (motomanuel)', Engl || ' (motor-manual)' FROM DefM6EinheitStueck;
+INSERT INTO DefM6EinheitZeit SELECT IDEHStueck + 10, IDEHStueck, -1, -1, Germ || ' (Maschine)', Franz || ' (machine)', Engl || ' (machine)' FROM DefM6EinheitStueck;
 
 -- Extra piece rates of the EST (M6ESTStuecksaetze.KostenartID).
 CREATE TABLE DefM6ESTStuecksaetze (IDEST SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT);
@@ -637,8 +640,8 @@ CREATE TABLE Def1LohnStunde (IDStdLohn SMALLINT PRIMARY KEY, StdLohn REAL, Germ 
 INSERT INTO Def1LohnStunde VALUES (1, 17.5, 'Forstwirt', 'Forestier', 'Forest worker');
 INSERT INTO Def1LohnStunde VALUES (2, 19.5, 'Forstwirtschaftsmeister', 'Chef d''équipe', 'Foreman');
 
-CREATE TABLE Def1Maschine (IDMasch SMALLINT PRIMARY KEY, Datum DATETIME, MaschName TEXT, Mietsatz REAL, FaellenAufarbeiten BIT, Ruecken BIT, Entrinden BIT,
-  Regie BIT, Unternehmer BIT, HerkunftID SMALLINT);
+CREATE TABLE Def1Maschine (IDMasch SMALLINT PRIMARY KEY, Datum DATETIME, MaschName TEXT, Mietsatz REAL, FaellenAufarbeiten BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Ruecken BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Entrinden BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  Regie BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Unternehmer BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, HerkunftID SMALLINT);
 INSERT INTO Def1Maschine VALUES (1, '2024-01-01 00:00:00', 'Harvester', 150, -1, 0, 0, 0, -1, 1);
 INSERT INTO Def1Maschine VALUES (2, '2024-01-01 00:00:00', 'Forwarder', 100, 0, -1, 0, 0, -1, 1);
 INSERT INTO Def1Maschine VALUES (3, '2024-01-01 00:00:00', 'Seilkran', 180, 0, -1, 0, 0, -1, 1);
@@ -647,8 +650,8 @@ INSERT INTO Def1Maschine VALUES (4, '2024-01-01 00:00:00', 'Motorsäge', 3, -1, 
 -- Time tariffs: minutes per unit for worker and saw, output per hour for machines, by range of the reference.
 CREATE TABLE Def1TarifZeit (IDTarifNr SMALLINT PRIMARY KEY, Datum DATETIME, TarifName TEXT, MotormanuellID SMALLINT, EinheitBezugID SMALLINT,
   EinheitZeitID SMALLINT, Bemerkung TEXT, HerkunftID SMALLINT);
-INSERT INTO Def1TarifZeit VALUES (1, '2024-01-01 00:00:00', 'Fällen und Aufarbeiten motormanuell', -1, 2, 11, NULL, 1);
-INSERT INTO Def1TarifZeit VALUES (2, '2024-01-01 00:00:00', 'Rücken mit Forwarder', -1, 2, 11, NULL, 1);
+INSERT INTO Def1TarifZeit VALUES (1, '2024-01-01 00:00:00', 'Fällen und Aufarbeiten motormanuell', 0, 1, 1, NULL, 1);
+INSERT INTO Def1TarifZeit VALUES (2, '2024-01-01 00:00:00', 'Rücken mit Forwarder', -1, 1, 11, NULL, 1);
 CREATE TABLE Def1TarifZeitWert (IDTarifNr SMALLINT, HKSSorteID SMALLINT, SortimentID SMALLINT, HKSKlasseID SMALLINT, BezugVon REAL, BezugBis REAL,
   WertArbeiter REAL, WertMSaege REAL, WertLeistungMaschine REAL, HerkunftID SMALLINT);
 INSERT INTO Def1TarifZeitWert VALUES (1, NULL, NULL, NULL, 0, 0.1, 90, 45, 0.7, 1);
@@ -662,9 +665,9 @@ INSERT INTO Def1TarifZeitWert VALUES (2, NULL, NULL, NULL, 0.5, 99, 0, 0, 12, 1)
 
 -- Piece-rate tariffs: wage and material costs in EUR per unit, by range of the reference.
 CREATE TABLE Def1TarifStueck (IDTarifNr SMALLINT PRIMARY KEY, Datum DATETIME, TarifName TEXT, EinheitBezugID SMALLINT, EinheitStueckID SMALLINT,
-  MwSt BIT, MwSt_pz REAL, Bemerkung TEXT, HerkunftID SMALLINT);
-INSERT INTO Def1TarifStueck VALUES (1, '2024-01-01 00:00:00', 'Fällen und Aufarbeiten Stücklohn', 2, 1, 0, 0, NULL, 1);
-INSERT INTO Def1TarifStueck VALUES (2, '2024-01-01 00:00:00', 'Rücken Unternehmer', 2, 1, -1, 19, NULL, 1);
+  MwSt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, MwSt_pz REAL, Bemerkung TEXT, HerkunftID SMALLINT);
+INSERT INTO Def1TarifStueck VALUES (1, '2024-01-01 00:00:00', 'Fällen und Aufarbeiten Stücklohn', 1, 1, 0, 0, NULL, 1);
+INSERT INTO Def1TarifStueck VALUES (2, '2024-01-01 00:00:00', 'Rücken Unternehmer', 1, 1, -1, 19, NULL, 1);
 CREATE TABLE Def1TarifStueckWert (IDTarifNr SMALLINT, HKSSorteID SMALLINT, SortimentID SMALLINT, HKSKlasseID SMALLINT, BezugVon REAL, BezugBis REAL,
   Lohnkosten REAL, Sachkosten REAL, HerkunftID SMALLINT);
 INSERT INTO Def1TarifStueckWert VALUES (1, NULL, NULL, NULL, 0, 0.2, 18, 2, 1);
@@ -799,10 +802,10 @@ INSERT INTO Vor3GueteStamm SELECT 0, IDBa, 3, 999, 2, 30, 3, 4, 4, 4, 6 FROM Def
 
 -- Assortments (lot settings).
 CREATE TABLE Vor4Sortimente (IDSortiment SMALLINT PRIMARY KEY, BaID SMALLINT, Sortiment TEXT, Datum DATETIME, HKSSorteID SMALLINT, GueteVonID SMALLINT,
-  GueteBisID SMALLINT, NaechstAbschnittGute SMALLINT, Klammerstamm BIT, Baumfallende BIT, KranBaum BIT, KranWipfel BIT, LaengeMin_m REAL, LaengeMax_m REAL,
+  GueteBisID SMALLINT, NaechstAbschnittGute SMALLINT, Klammerstamm BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Baumfallende BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, KranBaum BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, KranWipfel BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, LaengeMin_m REAL, LaengeMax_m REAL,
   ZugBezGrID SMALLINT, ZugabeWert REAL, ZugabeEinheit TEXT, ZugabeMin_cm REAL, LaengeRund_m REAL, EinheitMengeID SMALLINT, BHDMin_cm REAL, BHDMax_cm REAL,
-  DmDzmRind BIT, DfMin_cm REAL, DfMax_cm REAL, DmMin_cm REAL, DmMax_cm REAL, DzMin_cm REAL, DzMax_cm REAL, Entrindet BIT, Mittenring BIT, Vermessen BIT,
-  Abgelaengt BIT, Gesetzt BIT, Abgelegt BIT, Bemerkung TEXT, HerkunftID SMALLINT, INAKT BIT, WZSortKZ BIT, WZUsed BIT, WZKombiSatzID SMALLINT);
+  DmDzmRind BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, DfMin_cm REAL, DfMax_cm REAL, DmMin_cm REAL, DmMax_cm REAL, DzMin_cm REAL, DzMax_cm REAL, Entrindet BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Mittenring BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Vermessen BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  Abgelaengt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Gesetzt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Abgelegt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Bemerkung TEXT, HerkunftID SMALLINT, INAKT BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZSortKZ BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZUsed BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZKombiSatzID SMALLINT);
 INSERT INTO Vor4Sortimente VALUES (1, 1, 'Fichte Stammholz lang', '2024-01-01 00:00:00', 1, 1, 4, 5, 0, 0, 0, 0, 8, 20, 1, 1, '%', 10, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 14, 0, 0, 0, -1, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
 INSERT INTO Vor4Sortimente VALUES (2, 1, 'Fichte Abschnitte 5 m', '2024-01-01 00:00:00', 1, 2, 4, 5, 0, 0, 0, 0, 5, 5, 1, 10, 'cm', 0, 0.1, 1, 0, 0,
@@ -825,8 +828,8 @@ INSERT INTO VorAdressen VALUES (2, 1, 'B', 'Firma', 'Papierwerk', NULL, 'Holzwer
 -- Prices: per species, lot kind and grade a price per unit (FlagDPreis) or per trade class (Vor5KLPreise),
 -- with surcharges (Vor5ZuAbschlag).
 CREATE TABLE Vor5Holzpreise (IDPreis SMALLINT PRIMARY KEY, BaID SMALLINT, HKSSorteID SMALLINT, GueteID SMALLINT, Sortiment TEXT, IDSortiment SMALLINT, Kaeufer TEXT,
-  EinheitMengeID SMALLINT, EinheitErloesID SMALLINT, FlagDPreis BIT, Dpreis REAL, Skonto_pz REAL, MwSt_pz REAL, Datum DATETIME, ADRID SMALLINT, Bemerkung TEXT,
-  HerkunftID SMALLINT, INAKT BIT, WZUsed BIT, WZPreisKZ BIT);
+  EinheitMengeID SMALLINT, EinheitErloesID SMALLINT, FlagDPreis BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Dpreis REAL, Skonto_pz REAL, MwSt_pz REAL, Datum DATETIME, ADRID SMALLINT, Bemerkung TEXT,
+  HerkunftID SMALLINT, INAKT BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZUsed BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZPreisKZ BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
 INSERT INTO Vor5Holzpreise VALUES (1, 1, 1, 2, 'Fichte Stammholz lang', 1, 'Sägewerk', 1, 1, 0, 0, 2, 5.5, '2024-01-01 00:00:00', 1, NULL, 1, 0, 0, 0);
 INSERT INTO Vor5Holzpreise VALUES (2, 1, 2, 5, 'Fichte Industrieholz lang', 3, 'Papierwerk', 1, 1, -1, 40, 2, 5.5, '2024-01-01 00:00:00', 2, NULL, 1, 0, 0, 0);
 INSERT INTO Vor5Holzpreise VALUES (3, 6, 1, 2, 'Buche Stammholz', 5, 'Sägewerk', 1, 1, 0, 0, 2, 5.5, '2024-01-01 00:00:00', 1, NULL, 1, 0, 0, 0);
@@ -843,9 +846,9 @@ INSERT INTO Vor5ZuAbschlag VALUES (1, 3, -10);
 CREATE TABLE Vor6Verfahren (IDHerkunft SMALLINT, IDVerfahren SMALLINT, Datum DATETIME, Verfahrensname TEXT, Bemerkung TEXT, PRIMARY KEY (IDHerkunft, IDVerfahren));
 INSERT INTO Vor6Verfahren VALUES (1, 1, '2024-01-01 00:00:00', 'Motormanuell mit Forwarder', NULL);
 INSERT INTO Vor6Teilarbeit (IDHerkunft, IDVerfahren, IDTeilarbeit, TeilarbeitArtID, LohnformID, EinsatzID, Flaechenanteil_pz, BegrenzungsartID, Begrenzung,
-  BaID, LNK_pz, Rotte, UnternehmerZu_pz, MwSt, MwSt_pz, ZeitStckMaschineID, ZeitTarifID, ZeitEinheitID, ZeitFASproMAS, ZeitESTLohn_EURh, ZeitESTMSSatz_EURh)
-  VALUES (1, 1, 1, 10, 1, 1, 100, 0, 0, -3, 80, 2, 0, 0, 0, 4, 1, 11, 1, 17.5, 3);
+  BaID, LNK_pz, Rotte, UnternehmerZu_pz, MwSt, MwSt_pz, ZeitStckMaschineID, ZeitStckBezugID, ZeitTarifID, ZeitEinheitID, ZeitFASproMAS, ZeitESTLohn_EURh, ZeitESTMSSatz_EURh)
+  VALUES (1, 1, 1, 10, 1, 1, 100, 0, 0, -3, 80, 2, 0, 0, 0, 4, 1, 1, 1, 1, 17.5, 3);
 INSERT INTO Vor6Teilarbeit (IDHerkunft, IDVerfahren, IDTeilarbeit, TeilarbeitArtID, LohnformID, EinsatzID, Flaechenanteil_pz, BegrenzungsartID, Begrenzung,
-  BaID, LNK_pz, Rotte, UnternehmerZu_pz, MwSt, MwSt_pz, ZeitStckMaschineID, ZeitTarifID, ZeitEinheitID, ZeitFASproMAS, ZeitESTLohn_EURh, ZeitESTMSSatz_EURh,
+  BaID, LNK_pz, Rotte, UnternehmerZu_pz, MwSt, MwSt_pz, ZeitStckMaschineID, ZeitStckBezugID, ZeitTarifID, ZeitEinheitID, ZeitFASproMAS, ZeitESTLohn_EURh, ZeitESTMSSatz_EURh,
   SeilZeitMietsatz_EURMAS)
-  VALUES (1, 1, 2, 50, 1, 2, 100, 0, 0, -3, 0, 1, 0, -1, 19, 2, 2, 11, 1, 0, 0, 100);
+  VALUES (1, 1, 2, 50, 1, 2, 100, 0, 0, -3, 0, 1, 0, -1, 19, 2, 1, 2, 11, 1, 0, 0, 100);
