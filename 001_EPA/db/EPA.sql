@@ -642,16 +642,16 @@ INSERT INTO Def1LohnStunde VALUES (2, 19.5, 'Forstwirtschaftsmeister', 'Chef d''
 
 CREATE TABLE Def1Maschine (IDMasch SMALLINT PRIMARY KEY, Datum DATETIME, MaschName TEXT, Mietsatz REAL, FaellenAufarbeiten BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Ruecken BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Entrinden BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
   Regie BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Unternehmer BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, HerkunftID SMALLINT);
-INSERT INTO Def1Maschine VALUES (1, '2024-01-01 00:00:00', 'Harvester', 150, -1, 0, 0, 0, -1, 1);
-INSERT INTO Def1Maschine VALUES (2, '2024-01-01 00:00:00', 'Forwarder', 100, 0, -1, 0, 0, -1, 1);
-INSERT INTO Def1Maschine VALUES (3, '2024-01-01 00:00:00', 'Seilkran', 180, 0, -1, 0, 0, -1, 1);
-INSERT INTO Def1Maschine VALUES (4, '2024-01-01 00:00:00', 'Motorsäge', 3, -1, 0, 0, -1, 0, 1);
+INSERT INTO Def1Maschine VALUES (1, '2024-01-01', 'Harvester', 150, -1, 0, 0, 0, -1, 1);
+INSERT INTO Def1Maschine VALUES (2, '2024-01-01', 'Forwarder', 100, 0, -1, 0, 0, -1, 1);
+INSERT INTO Def1Maschine VALUES (3, '2024-01-01', 'Seilkran', 180, 0, -1, 0, 0, -1, 1);
+INSERT INTO Def1Maschine VALUES (4, '2024-01-01', 'Motorsäge', 3, -1, 0, 0, -1, 0, 1);
 
 -- Time tariffs: minutes per unit for worker and saw, output per hour for machines, by range of the reference.
 CREATE TABLE Def1TarifZeit (IDTarifNr SMALLINT PRIMARY KEY, Datum DATETIME, TarifName TEXT, MotormanuellID SMALLINT, EinheitBezugID SMALLINT,
   EinheitZeitID SMALLINT, Bemerkung TEXT, HerkunftID SMALLINT);
-INSERT INTO Def1TarifZeit VALUES (1, '2024-01-01 00:00:00', 'Fällen und Aufarbeiten motormanuell', 0, 1, 1, NULL, 1);
-INSERT INTO Def1TarifZeit VALUES (2, '2024-01-01 00:00:00', 'Rücken mit Forwarder', -1, 1, 11, NULL, 1);
+INSERT INTO Def1TarifZeit VALUES (1, '2024-01-01', 'Fällen und Aufarbeiten motormanuell', 0, 1, 1, NULL, 1);
+INSERT INTO Def1TarifZeit VALUES (2, '2024-01-01', 'Rücken mit Forwarder', -1, 1, 11, NULL, 1);
 CREATE TABLE Def1TarifZeitWert (IDTarifNr SMALLINT, HKSSorteID SMALLINT, SortimentID SMALLINT, HKSKlasseID SMALLINT, BezugVon REAL, BezugBis REAL,
   WertArbeiter REAL, WertMSaege REAL, WertLeistungMaschine REAL, HerkunftID SMALLINT);
 INSERT INTO Def1TarifZeitWert VALUES (1, NULL, NULL, NULL, 0, 0.1, 90, 45, 0.7, 1);
@@ -666,8 +666,8 @@ INSERT INTO Def1TarifZeitWert VALUES (2, NULL, NULL, NULL, 0.5, 99, 0, 0, 12, 1)
 -- Piece-rate tariffs: wage and material costs in EUR per unit, by range of the reference.
 CREATE TABLE Def1TarifStueck (IDTarifNr SMALLINT PRIMARY KEY, Datum DATETIME, TarifName TEXT, EinheitBezugID SMALLINT, EinheitStueckID SMALLINT,
   MwSt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, MwSt_pz REAL, Bemerkung TEXT, HerkunftID SMALLINT);
-INSERT INTO Def1TarifStueck VALUES (1, '2024-01-01 00:00:00', 'Fällen und Aufarbeiten Stücklohn', 1, 1, 0, 0, NULL, 1);
-INSERT INTO Def1TarifStueck VALUES (2, '2024-01-01 00:00:00', 'Rücken Unternehmer', 1, 1, -1, 19, NULL, 1);
+INSERT INTO Def1TarifStueck VALUES (1, '2024-01-01', 'Fällen und Aufarbeiten Stücklohn', 1, 1, 0, 0, NULL, 1);
+INSERT INTO Def1TarifStueck VALUES (2, '2024-01-01', 'Rücken Unternehmer', 1, 1, -1, 19, NULL, 1);
 CREATE TABLE Def1TarifStueckWert (IDTarifNr SMALLINT, HKSSorteID SMALLINT, SortimentID SMALLINT, HKSKlasseID SMALLINT, BezugVon REAL, BezugBis REAL,
   Lohnkosten REAL, Sachkosten REAL, HerkunftID SMALLINT);
 INSERT INTO Def1TarifStueckWert VALUES (1, NULL, NULL, NULL, 0, 0.2, 18, 2, 1);
@@ -806,34 +806,34 @@ CREATE TABLE Vor4Sortimente (IDSortiment SMALLINT PRIMARY KEY, BaID SMALLINT, So
   ZugBezGrID SMALLINT, ZugabeWert REAL, ZugabeEinheit TEXT, ZugabeMin_cm REAL, LaengeRund_m REAL, EinheitMengeID SMALLINT, BHDMin_cm REAL, BHDMax_cm REAL,
   DmDzmRind BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, DfMin_cm REAL, DfMax_cm REAL, DmMin_cm REAL, DmMax_cm REAL, DzMin_cm REAL, DzMax_cm REAL, Entrindet BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Mittenring BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Vermessen BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
   Abgelaengt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Gesetzt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Abgelegt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Bemerkung TEXT, HerkunftID SMALLINT, INAKT BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZSortKZ BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZUsed BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZKombiSatzID SMALLINT);
-INSERT INTO Vor4Sortimente VALUES (1, 1, 'Fichte Stammholz lang', '2024-01-01 00:00:00', 1, 1, 4, 5, 0, 0, 0, 0, 8, 20, 1, 1, '%', 10, 0.1, 1, 0, 0,
+INSERT INTO Vor4Sortimente VALUES (1, 1, 'Fichte Stammholz lang', '2024-01-01', 1, 1, 4, 5, 0, 0, 0, 0, 8, 20, 1, 1, '%', 10, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 14, 0, 0, 0, -1, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
-INSERT INTO Vor4Sortimente VALUES (2, 1, 'Fichte Abschnitte 5 m', '2024-01-01 00:00:00', 1, 2, 4, 5, 0, 0, 0, 0, 5, 5, 1, 10, 'cm', 0, 0.1, 1, 0, 0,
+INSERT INTO Vor4Sortimente VALUES (2, 1, 'Fichte Abschnitte 5 m', '2024-01-01', 1, 2, 4, 5, 0, 0, 0, 0, 5, 5, 1, 10, 'cm', 0, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 14, 0, 0, 0, -1, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
-INSERT INTO Vor4Sortimente VALUES (3, 1, 'Fichte Industrieholz lang', '2024-01-01 00:00:00', 2, 5, 6, 0, 0, 0, 0, 0, 3, 20, 1, 1, '%', 10, 0.1, 1, 0, 0,
+INSERT INTO Vor4Sortimente VALUES (3, 1, 'Fichte Industrieholz lang', '2024-01-01', 2, 5, 6, 0, 0, 0, 0, 0, 3, 20, 1, 1, '%', 10, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 7, 0, 0, 0, 0, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
-INSERT INTO Vor4Sortimente VALUES (4, 1, 'Fichte Industrieholz kurz 2 m', '2024-01-01 00:00:00', 3, 7, 7, 0, 0, 0, 0, 0, 2, 2, 1, 0, 'cm', 0, 0.1, 3, 0, 0,
+INSERT INTO Vor4Sortimente VALUES (4, 1, 'Fichte Industrieholz kurz 2 m', '2024-01-01', 3, 7, 7, 0, 0, 0, 0, 0, 2, 2, 1, 0, 'cm', 0, 0.1, 3, 0, 0,
   0, 0, 0, 0, 0, 7, 0, 0, 0, 0, -1, -1, 0, NULL, 1, 0, 0, 0, 0);
-INSERT INTO Vor4Sortimente VALUES (5, 6, 'Buche Stammholz', '2024-01-01 00:00:00', 1, 1, 4, 5, 0, 0, 0, 0, 4, 12, 1, 1, '%', 10, 0.1, 1, 0, 0,
+INSERT INTO Vor4Sortimente VALUES (5, 6, 'Buche Stammholz', '2024-01-01', 1, 1, 4, 5, 0, 0, 0, 0, 4, 12, 1, 1, '%', 10, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 20, 0, 0, 0, -1, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
-INSERT INTO Vor4Sortimente VALUES (6, 6, 'Buche Industrieholz lang', '2024-01-01 00:00:00', 2, 5, 6, 0, 0, 0, 0, 0, 3, 12, 1, 1, '%', 10, 0.1, 1, 0, 0,
+INSERT INTO Vor4Sortimente VALUES (6, 6, 'Buche Industrieholz lang', '2024-01-01', 2, 5, 6, 0, 0, 0, 0, 0, 3, 12, 1, 1, '%', 10, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 7, 0, 0, 0, 0, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
 
--- Wood buyers (M5Holzpreise.Kaeufer) and other addresses.
+-- Addresses; IDAdrart 3 are the wood buyers formVork offers (M5Holzpreise.Kaeufer), sorted and shown by Sortierung.
 CREATE TABLE VorAdressen (IDADR SMALLINT PRIMARY KEY, IDAdrart SMALLINT, Sortierung TEXT, Anrede TEXT, WBName TEXT, WBVorname TEXT, Branche TEXT, Strasse TEXT,
   IDStaat TEXT, PLZ TEXT, Ort TEXT, Teilort TEXT, HAF TEXT, BLZ TEXT, BName TEXT, BKto TEXT, MwStID SMALLINT, PEFCNr TEXT, FSCNr TEXT);
-INSERT INTO VorAdressen VALUES (1, 1, 'A', 'Firma', 'Sägewerk', NULL, 'Sägeindustrie', NULL, 'D', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 2, NULL, NULL);
-INSERT INTO VorAdressen VALUES (2, 1, 'B', 'Firma', 'Papierwerk', NULL, 'Holzwerkstoffe', NULL, 'D', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 2, NULL, NULL);
+INSERT INTO VorAdressen VALUES (1, 3, 'Sägewerk', 'Firma', 'Sägewerk', NULL, 'Sägeindustrie', NULL, 'D', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 2, NULL, NULL);
+INSERT INTO VorAdressen VALUES (2, 3, 'Papierwerk', 'Firma', 'Papierwerk', NULL, 'Holzwerkstoffe', NULL, 'D', NULL, NULL, NULL, NULL, NULL, NULL, NULL, 2, NULL, NULL);
 
 -- Prices: per species, lot kind and grade a price per unit (FlagDPreis) or per trade class (Vor5KLPreise),
 -- with surcharges (Vor5ZuAbschlag).
 CREATE TABLE Vor5Holzpreise (IDPreis SMALLINT PRIMARY KEY, BaID SMALLINT, HKSSorteID SMALLINT, GueteID SMALLINT, Sortiment TEXT, IDSortiment SMALLINT, Kaeufer TEXT,
   EinheitMengeID SMALLINT, EinheitErloesID SMALLINT, FlagDPreis BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Dpreis REAL, Skonto_pz REAL, MwSt_pz REAL, Datum DATETIME, ADRID SMALLINT, Bemerkung TEXT,
   HerkunftID SMALLINT, INAKT BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZUsed BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, WZPreisKZ BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
-INSERT INTO Vor5Holzpreise VALUES (1, 1, 1, 2, 'Fichte Stammholz lang', 1, 'Sägewerk', 1, 1, 0, 0, 2, 5.5, '2024-01-01 00:00:00', 1, NULL, 1, 0, 0, 0);
-INSERT INTO Vor5Holzpreise VALUES (2, 1, 2, 5, 'Fichte Industrieholz lang', 3, 'Papierwerk', 1, 1, -1, 40, 2, 5.5, '2024-01-01 00:00:00', 2, NULL, 1, 0, 0, 0);
-INSERT INTO Vor5Holzpreise VALUES (3, 6, 1, 2, 'Buche Stammholz', 5, 'Sägewerk', 1, 1, 0, 0, 2, 5.5, '2024-01-01 00:00:00', 1, NULL, 1, 0, 0, 0);
-INSERT INTO Vor5Holzpreise VALUES (4, 6, 2, 5, 'Buche Industrieholz lang', 6, 'Papierwerk', 1, 1, -1, 50, 2, 5.5, '2024-01-01 00:00:00', 2, NULL, 1, 0, 0, 0);
+INSERT INTO Vor5Holzpreise VALUES (1, 1, 1, 2, 'Fichte Stammholz lang', 1, 'Sägewerk', 1, 1, 0, 0, 2, 5.5, '2024-01-01', 1, NULL, 1, 0, 0, 0);
+INSERT INTO Vor5Holzpreise VALUES (2, 1, 2, 5, 'Fichte Industrieholz lang', 3, 'Papierwerk', 1, 1, -1, 40, 2, 5.5, '2024-01-01', 2, NULL, 1, 0, 0, 0);
+INSERT INTO Vor5Holzpreise VALUES (3, 6, 1, 2, 'Buche Stammholz', 5, 'Sägewerk', 1, 1, 0, 0, 2, 5.5, '2024-01-01', 1, NULL, 1, 0, 0, 0);
+INSERT INTO Vor5Holzpreise VALUES (4, 6, 2, 5, 'Buche Industrieholz lang', 6, 'Papierwerk', 1, 1, -1, 50, 2, 5.5, '2024-01-01', 2, NULL, 1, 0, 0, 0);
 CREATE TABLE Vor5KLPreise (IDPreis SMALLINT, HKSKlID SMALLINT, Preis REAL, PRIMARY KEY (IDPreis, HKSKlID));
 INSERT INTO Vor5KLPreise SELECT 1, IDHKSKl, CASE IDHKSKl WHEN 1 THEN 40 WHEN 2 THEN 60 WHEN 3 THEN 75 WHEN 4 THEN 88 WHEN 5 THEN 95 WHEN 6 THEN 98
   WHEN 7 THEN 98 WHEN 8 THEN 95 WHEN 9 THEN 90 ELSE 85 END FROM Def1KlasseHKS;
@@ -844,7 +844,7 @@ INSERT INTO Vor5ZuAbschlag VALUES (1, 3, -10);
 
 -- Work procedures and their steps (copied into M6Teilarbeit of a harvest).
 CREATE TABLE Vor6Verfahren (IDHerkunft SMALLINT, IDVerfahren SMALLINT, Datum DATETIME, Verfahrensname TEXT, Bemerkung TEXT, PRIMARY KEY (IDHerkunft, IDVerfahren));
-INSERT INTO Vor6Verfahren VALUES (1, 1, '2024-01-01 00:00:00', 'Motormanuell mit Forwarder', NULL);
+INSERT INTO Vor6Verfahren VALUES (1, 1, '2024-01-01', 'Motormanuell mit Forwarder', NULL);
 INSERT INTO Vor6Teilarbeit (IDHerkunft, IDVerfahren, IDTeilarbeit, TeilarbeitArtID, LohnformID, EinsatzID, Flaechenanteil_pz, BegrenzungsartID, Begrenzung,
   BaID, LNK_pz, Rotte, UnternehmerZu_pz, MwSt, MwSt_pz, ZeitStckMaschineID, ZeitStckBezugID, ZeitTarifID, ZeitEinheitID, ZeitFASproMAS, ZeitESTLohn_EURh, ZeitESTMSSatz_EURh)
   VALUES (1, 1, 1, 10, 1, 1, 100, 0, 0, -3, 80, 2, 0, 0, 0, 4, 1, 1, 1, 1, 17.5, 3);
