@@ -679,13 +679,17 @@ INSERT INTO Def1TarifStueckWert VALUES (2, NULL, NULL, NULL, 0.3, 99, 0, 11, 1);
 -- Cable-crane tariffs (M6Teilarbeit.SeilTarifID, clsM6.StartM6): 10 piece coupling (KSV), 20-25 windthrow
 -- (WIND), 30-32 slopes (MGV), 40-43 new tariff (WV). Minutes per tree, per piece or per Efm o.R.
 CREATE TABLE Def1TarifSeillinie (IDTarifSL SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT);
-INSERT INTO Def1TarifSeillinie VALUES (10, 'Seilkran Stückkopplung', 'câble-grue, couplage à la pièce', 'cable crane, piece coupling');
-INSERT INTO Def1TarifSeillinie VALUES (20, 'Seilkran Windwurf Nadelholz', 'câble-grue, chablis résineux', 'cable crane, windthrow conifers');
-INSERT INTO Def1TarifSeillinie VALUES (21, 'Seilkran Windwurf Laubholz', 'câble-grue, chablis feuillus', 'cable crane, windthrow broadleaves');
-INSERT INTO Def1TarifSeillinie VALUES (30, 'Seilkran Hanglage Nadelholz', 'câble-grue, pente résineux', 'cable crane, slope conifers');
-INSERT INTO Def1TarifSeillinie VALUES (31, 'Seilkran Hanglage Laubholz', 'câble-grue, pente feuillus', 'cable crane, slope broadleaves');
-INSERT INTO Def1TarifSeillinie VALUES (32, 'Seilkran Hanglage Laubholz nach Baumart', 'câble-grue, pente par essence', 'cable crane, slope by species');
-INSERT INTO Def1TarifSeillinie VALUES (40, 'Seilkran neu', 'câble-grue, nouveau tarif', 'cable crane, new tariff');
+INSERT INTO Def1TarifSeillinie VALUES (10, 'Seilkran Stückkopplung (KSV)', 'câble-grue, couplage à la pièce', 'cable crane, piece coupling');
+INSERT INTO Def1TarifSeillinie VALUES (20, 'Seilkran Windwurf (WIND)', 'câble-grue, chablis', 'cable crane, windthrow');
+INSERT INTO Def1TarifSeillinie VALUES (21, 'Seilkran Windwurf, Tarif 21', 'câble-grue, chablis, tarif 21', 'cable crane, windthrow, tariff 21');
+INSERT INTO Def1TarifSeillinie VALUES (22, 'Seilkran Windwurf, Tarif 22', 'câble-grue, chablis, tarif 22', 'cable crane, windthrow, tariff 22');
+INSERT INTO Def1TarifSeillinie VALUES (23, 'Seilkran Windwurf, Tarif 23', 'câble-grue, chablis, tarif 23', 'cable crane, windthrow, tariff 23');
+INSERT INTO Def1TarifSeillinie VALUES (24, 'Seilkran Windwurf, Tarif 24', 'câble-grue, chablis, tarif 24', 'cable crane, windthrow, tariff 24');
+INSERT INTO Def1TarifSeillinie VALUES (25, 'Seilkran Windwurf, Tarif 25', 'câble-grue, chablis, tarif 25', 'cable crane, windthrow, tariff 25');
+INSERT INTO Def1TarifSeillinie VALUES (30, 'Seilkran Hanglage (MGV)', 'câble-grue, pente', 'cable crane, slope');
+INSERT INTO Def1TarifSeillinie VALUES (31, 'Seilkran Hanglage, Tarif 31', 'câble-grue, pente, tarif 31', 'cable crane, slope, tariff 31');
+INSERT INTO Def1TarifSeillinie VALUES (32, 'Seilkran Hanglage nach Baumart', 'câble-grue, pente, par essence', 'cable crane, slope, by species');
+INSERT INTO Def1TarifSeillinie VALUES (40, 'Seilkran neu (WV)', 'câble-grue, nouveau tarif', 'cable crane, new tariff');
 INSERT INTO Def1TarifSeillinie VALUES (41, 'Seilkran neu, Stückkopplung', 'câble-grue, nouveau, à la pièce', 'cable crane, new, piece coupling');
 INSERT INTO Def1TarifSeillinie VALUES (42, 'Seilkran neu, Teillastfaktor', 'câble-grue, nouveau, charge partielle', 'cable crane, new, part load');
 INSERT INTO Def1TarifSeillinie VALUES (43, 'Seilkran neu, Stundenlohn', 'câble-grue, nouveau, horaire', 'cable crane, new, hourly');
