@@ -12,6 +12,8 @@ Namespace Infragistics.Win.UltraWinGrid
         Friend Sub New(ByVal grid As UltraGrid, ByVal band As UltraGridBand)
             m_grid = grid
             Me.Band = band
+            ' new rows come from the grid (Down on the last row, AppendRow), deletes from Delete
+            AllowUserToAddRows = False
             AllowUserToDeleteRows = False
             AllowUserToResizeRows = False
             SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
@@ -22,11 +24,9 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>Shows the band's settings: columns (hidden, caption, order, width, format, no edit), add/update rights.</summary>
         Friend Sub Anwenden(ByVal layout As UltraGridLayout)
             Visible = Not Band.Hidden
-            Dim addNew As AllowAddNew = layout.Wert(Band, Function(o) o.AllowAddNew, AllowAddNew.No)
             Dim update As DefaultableBoolean = layout.Wert(Band, Function(o) o.AllowUpdate, DefaultableBoolean.True)
             Dim auswahl As SelectType = layout.Wert(Band, Function(o) o.SelectTypeRow, SelectType.Single)
             Dim klick As CellClickAction = layout.Wert(Band, Function(o) o.CellClickAction, CellClickAction.Default)
-            AllowUserToAddRows = addNew <> AllowAddNew.No AndAlso update <> DefaultableBoolean.False
             Me.ReadOnly = update = DefaultableBoolean.False
             MultiSelect = auswahl = SelectType.ExtendedAutoDrag
             SelectionMode = If(klick = CellClickAction.RowSelect, DataGridViewSelectionMode.FullRowSelect, DataGridViewSelectionMode.RowHeaderSelect)
@@ -103,27 +103,17 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
             MyBase.OnCurrentCellChanged(e)
-            m_grid.AnsichtZeileGewechselt(Me)
+            m_grid.AnsichtZeileGewechselt(Me, False)
         End Sub
 
         Protected Overrides Sub OnEnter(ByVal e As EventArgs)
             MyBase.OnEnter(e)
-            m_grid.AnsichtZeileGewechselt(Me)
+            m_grid.AnsichtZeileGewechselt(Me, False)
         End Sub
 
-        Protected Overrides Sub OnRowValidating(ByVal e As DataGridViewCellCancelEventArgs)
-            MyBase.OnRowValidating(e)
-            m_grid.AnsichtZeileVerlassen(Me, e)
-        End Sub
-
-        Protected Overrides Sub OnRowValidated(ByVal e As DataGridViewCellEventArgs)
-            MyBase.OnRowValidated(e)
-            m_grid.AnsichtZeileVerlassen(Me)
-        End Sub
-
-        Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
-            MyBase.OnUserAddedRow(e)
-            m_grid.AnsichtZeileNeu(Me)
+        Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
+            MyBase.OnCellBeginEdit(e)
+            m_grid.AnsichtEditBeginn(Me)
         End Sub
 
         Protected Overrides Sub OnCellValidating(ByVal e As DataGridViewCellValidatingEventArgs)
@@ -133,7 +123,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellValueChanged(e)
-            If IsCurrentCellInEditMode OrElse IsCurrentCellDirty Then m_grid.AnsichtZelleGeaendert(Me, e)
+            If IsCurrentCellInEditMode Then m_grid.AnsichtZelleGeaendert(Me, e)
         End Sub
 
         Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
@@ -156,7 +146,8 @@ Namespace Infragistics.Win.UltraWinGrid
             m_grid.AnsichtTaste(2, e)
         End Sub
 
-        ''' <summary>The grid's key action mappings first; Delete deletes the selected rows (if the band allows it).</summary>
+        ''' <summary>The grid's key action mappings first; Down on the last row goes to a new row (where the
+        ''' band allows new rows), Delete deletes the selected rows (where the band allows deleting).</summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
             For Each m As GridKeyActionMapping In m_grid.KeyActionMappings.Liste
                 If m.Taste = keyData Then
@@ -164,6 +155,10 @@ Namespace Infragistics.Win.UltraWinGrid
                     Return True
                 End If
             Next
+            If keyData = Keys.Down AndAlso CurrentRow IsNot Nothing AndAlso CurrentRow.Index = Rows.Count - 1 Then
+                m_grid.AnsichtZeileGewechselt(Me, True)
+                Return m_grid.PerformAction(UltraGridAction.BelowCell) OrElse MyBase.ProcessCmdKey(msg, keyData)
+            End If
             If keyData = Keys.Delete AndAlso Not IsCurrentCellInEditMode AndAlso SelectedRows.Count > 0 AndAlso _
                m_grid.DisplayLayout.Wert(Band, Function(o) o.AllowDelete, DefaultableBoolean.True) <> DefaultableBoolean.False Then
                 Dim zeilen As New List(Of UltraGridRow)

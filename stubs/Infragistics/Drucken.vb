@@ -40,7 +40,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Friend ReadOnly Dokument As New PrintDocument
         Private ReadOnly m_grid As UltraGrid
         Private m_info As New LogicalPageLayoutInfo
-        Private m_tabelle As List(Of String())
+        Private m_tabelle As List(Of Object())
         Private m_zeile As Integer
         Private m_seite As Integer
 
@@ -91,8 +91,12 @@ Namespace Infragistics.Win.UltraWinGrid
                 Dim fussH As Single = If(m_info.PageFooter = "", 0, If(m_info.PageFooterHeight > 0, m_info.PageFooterHeight, 30))
                 Dim unten As Single = rand.Bottom - fussH
                 If m_tabelle.Count > 0 Then
-                    Dim spalten As Integer = m_tabelle(0).Length
-                    Dim breite As Single = If(spalten = 0, rand.Width, CSng(rand.Width) / spalten)
+                    ' all columns on one page width
+                    Dim spalten As Integer = 1
+                    For Each z As Object() In m_tabelle
+                        spalten = Math.Max(spalten, z.Length)
+                    Next
+                    Dim breite As Single = CSng(rand.Width) / spalten
                     Dim zh As Single = basis.GetHeight(g) + 4
                     Zeile(g, m_tabelle(0), basis, rand.Left, y, breite, zh)
                     y += zh
@@ -111,11 +115,12 @@ Namespace Infragistics.Win.UltraWinGrid
             e.HasMorePages = m_zeile < m_tabelle.Count
         End Sub
 
-        Private Sub Zeile(ByVal g As Graphics, ByVal werte() As String, ByVal f As Font, ByVal x As Single, ByVal y As Single, ByVal breite As Single, ByVal h As Single)
+        Private Sub Zeile(ByVal g As Graphics, ByVal werte() As Object, ByVal f As Font, ByVal x As Single, ByVal y As Single, ByVal breite As Single, ByVal h As Single)
             For i As Integer = 0 To werte.Length - 1
+                If werte(i) Is Nothing Then Continue For
                 Dim r As New RectangleF(x + i * breite, y, breite, h)
                 g.DrawRectangle(Pens.Gray, r.X, r.Y, r.Width, r.Height)
-                g.DrawString(werte(i), f, Brushes.Black, r)
+                g.DrawString(werte(i).ToString(), f, Brushes.Black, r)
             Next
         End Sub
     End Class

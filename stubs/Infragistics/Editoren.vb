@@ -8,6 +8,10 @@ Namespace Infragistics.Win.UltraWinEditors
         Inherits ComboBox
         Implements ISupportInitialize
 
+        Public Sub New()
+            Bindung.Anpassen(Me)
+        End Sub
+
         Public Event AfterCloseUp As EventHandler
         Public Event AfterExitEditMode As EventHandler
         Public Event ValueChanged As EventHandler
@@ -69,6 +73,10 @@ Namespace Infragistics.Win.UltraWinEditors
         Inherits TextBox
         Implements ISupportInitialize
 
+        Public Sub New()
+            Bindung.Anpassen(Me)
+        End Sub
+
         Public Event ValueChanged As EventHandler
 
         Public Property MaskInput As String = ""
@@ -116,6 +124,10 @@ Namespace Infragistics.Win.UltraWinEditors
     Public Class UltraDateTimeEditor
         Inherits DateTimePicker
         Implements ISupportInitialize
+
+        Public Sub New()
+            Bindung.Anpassen(Me)
+        End Sub
 
         ''' <summary>The date; Nothing or DBNull leave the shown date as it is.</summary>
         Public Shadows Property Value As Object

@@ -1,7 +1,10 @@
 ' Stands in for Infragistics (namespace Infragistics.Win.UltraWinGrid.ExcelExport): writes the
-' grid's visible columns (captions, in their shown order) and rows into a spreadsheet file.
+' grid's visible columns (captions, in their shown order) and rows, child bands under their parent
+' rows, into an Excel workbook (.xls) through NPOI.
 Imports System.IO
-Imports System.Xml
+Imports NPOI.HSSF.UserModel
+Imports NPOI.SS.UserModel
+Imports NPOI.SS.Util
 
 Namespace Infragistics.Win.UltraWinGrid.ExcelExport
 
@@ -15,33 +18,27 @@ Namespace Infragistics.Win.UltraWinGrid.ExcelExport
             If container IsNot Nothing Then container.Add(Me)
         End Sub
 
-        ''' <summary>Writes the grid as an XML spreadsheet (one worksheet) to the file.</summary>
+        ''' <summary>Numbers are written as numbers, everything else as the text the grid shows.</summary>
         Public Sub Export(ByVal grid As UltraGrid, ByVal fileName As String)
-            Const ss As String = "urn:schemas-microsoft-com:office:spreadsheet"
-            Dim einst As New XmlWriterSettings With {.Indent = True}
-            Using w As XmlWriter = XmlWriter.Create(fileName, einst)
-                w.WriteProcessingInstruction("mso-application", "progid=""Excel.Sheet""")
-                w.WriteStartElement("Workbook", ss)
-                w.WriteStartElement("Worksheet", ss)
-                w.WriteAttributeString("Name", ss, If(grid.Text = "", "Tabelle1", Left(grid.Text, 31)))
-                w.WriteStartElement("Table", ss)
-                For Each zeile As String() In grid.Tabelle()
-                    w.WriteStartElement("Row", ss)
-                    For Each wert As String In zeile
-                        Dim d As Double
-                        Dim zahl As Boolean = Double.TryParse(wert, Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, d)
-                        w.WriteStartElement("Cell", ss)
-                        w.WriteStartElement("Data", ss)
-                        w.WriteAttributeString("Type", ss, If(zahl, "Number", "String"))
-                        w.WriteString(If(zahl, d.ToString(Globalization.CultureInfo.InvariantCulture), wert))
-                        w.WriteEndElement()
-                        w.WriteEndElement()
-                    Next
-                    w.WriteEndElement()
+            Dim mappe As New HSSFWorkbook()
+            Dim blatt As ISheet = mappe.CreateSheet(WorkbookUtil.CreateSafeSheetName(If(grid.Text = "", "Tabelle1", grid.Text)))
+            Dim i As Integer = 0
+            For Each werte As Object() In grid.Tabelle()
+                Dim zeile As IRow = blatt.CreateRow(i)
+                i += 1
+                For j As Integer = 0 To werte.Length - 1
+                    Dim zelle As UltraGridCell = TryCast(werte(j), UltraGridCell)
+                    If zelle Is Nothing Then
+                        If werte(j) IsNot Nothing Then zeile.CreateCell(j).SetCellValue(werte(j).ToString())
+                    ElseIf IsNumeric(zelle.Value) AndAlso Not TypeOf zelle.Value Is String AndAlso Not TypeOf zelle.Value Is Boolean AndAlso TryCast(zelle.Column.ValueList, UltraDropDown) Is Nothing Then
+                        zeile.CreateCell(j).SetCellValue(CDbl(zelle.Value))
+                    Else
+                        zeile.CreateCell(j).SetCellValue(zelle.Text)
+                    End If
                 Next
-                w.WriteEndElement()
-                w.WriteEndElement()
-                w.WriteEndElement()
+            Next
+            Using datei As New FileStream(fileName, FileMode.Create)
+                mappe.Write(datei)
             End Using
         End Sub
     End Class

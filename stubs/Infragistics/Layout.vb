@@ -124,7 +124,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>Binds to a DataSet and member path ("Table" or "Table.Relation"), a DataTable or a DataView.</summary>
         Friend Sub Binden(ByVal quelle As Object, ByVal member As String)
             Me.Quelle = quelle
-            Me.Member = If(member, "")
+            Me.Member = If(Bindung.Pfad(quelle, member), "")
             m_zeilen.Clear()
             Aufbauen(Tabelle(quelle, Me.Member))
             Geaendert()
@@ -195,6 +195,12 @@ Namespace Infragistics.Win.UltraWinGrid
                 Return m_rows
             End Get
         End Property
+
+        ''' <summary>AllowAddNew of the band (else of the layout) is neither Default nor No.</summary>
+        Friend Function NeuErlaubt(ByVal band As UltraGridBand) As Boolean
+            Dim a As AllowAddNew = Wert(band, Function(o) o.AllowAddNew, AllowAddNew.No)
+            Return a <> AllowAddNew.No
+        End Function
 
         ''' <summary>A band setting, else the layout's, else the given default.</summary>
         Friend Function Wert(Of T)(ByVal band As UltraGridBand, ByVal lesen As Func(Of UltraGridOverride, T), ByVal standard As T) As T

@@ -2,6 +2,8 @@
 ' band in a WinForms DataGridView bound through the form's BindingContext: band 0 fills the
 ' control, each child band (a relation of the DataSet) shows the child rows of the current parent
 ' row below it. Edits, new rows and deletes raise the grid's events; Cancel is honoured.
+Imports System.Drawing.Printing
+
 Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraGrid
@@ -27,7 +29,6 @@ Namespace Infragistics.Win.UltraWinGrid
         Private m_aktiv As UltraGridRow
         Private m_intern As Integer
         Private m_init As Boolean
-        Private m_abschluss As UltraGridRow
 
         Public Sub New()
             m_layout.Besitzer = Me
@@ -186,16 +187,18 @@ Namespace Infragistics.Win.UltraWinGrid
                 If a Is Nothing Then Return
                 Dim r As DataGridViewRow = a.ZeileVon(value.Row)
                 Dim c As DataGridViewColumn = a.SpalteVon(value.Column.Key)
-                If r IsNot Nothing AndAlso c IsNot Nothing AndAlso c.Visible Then
-                    m_intern += 1
-                    Try
-                        a.CurrentCell = r.Cells(c.Index)
-                    Finally
-                        m_intern -= 1
-                    End Try
-                End If
+                If r IsNot Nothing AndAlso c IsNot Nothing AndAlso c.Visible Then ZelleZeigen(a, r, c)
             End Set
         End Property
+
+        Private Sub ZelleZeigen(ByVal a As BandAnsicht, ByVal r As DataGridViewRow, ByVal c As DataGridViewColumn)
+            m_intern += 1
+            Try
+                a.CurrentCell = r.Cells(c.Index)
+            Finally
+                m_intern -= 1
+            End Try
+        End Sub
 
         Private ReadOnly Property AktiveZelle As UltraGridCell Implements ILayoutBesitzer.AktiveZelle
             Get
@@ -271,6 +274,7 @@ Namespace Infragistics.Win.UltraWinGrid
             m_aktiv = neu
             RaiseEvent AfterRowInsert(Me, New RowEventArgs(neu))
             RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
+            If m_aktiv Is neu Then PerformAction(UltraGridAction.ActivateCell)
             Return True
         End Function
 
@@ -314,7 +318,7 @@ Namespace Infragistics.Win.UltraWinGrid
                     If r Is Nothing Then Return False
                     For Each c As DataGridViewColumn In a.Columns
                         If c.Visible AndAlso Not c.ReadOnly Then
-                            a.CurrentCell = r.Cells(c.Index)
+                            ZelleZeigen(a, r, c)
                             Return True
                         End If
                     Next
@@ -331,6 +335,7 @@ Namespace Infragistics.Win.UltraWinGrid
                     Dim spalte As UltraGridCell = AktiveZelle
                     Dim zeilen As RowsCollection = m_aktiv.Geschwister()
                     Dim i As Integer = zeilen.IndexOf(m_aktiv) + If(action = UltraGridAction.AboveCell, -1, 1)
+                    If i = zeilen.Count AndAlso m_layout.NeuErlaubt(m_aktiv.BandIntern) Then Return ZeileAnhaengen()
                     If i < 0 OrElse i >= zeilen.Count Then Return False
                     If a IsNot Nothing AndAlso a.IsCurrentCellInEditMode Then a.EndEdit()
                     If spalte Is Nothing Then
@@ -351,6 +356,8 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim e As New CancelablePrintPreviewEventArgs(druck.Dokument)
             RaiseEvent InitializePrintPreview(Me, e)
             If e.Cancel Then Return
+            ' without a printer the preview has no page to lay out
+            If Not druck.Dokument.PrinterSettings.IsValid Then Throw New InvalidPrinterException(druck.Dokument.PrinterSettings)
             druck.Einrichten(e)
             Using dlg As New PrintPreviewDialog
                 dlg.Document = druck.Dokument
@@ -361,82 +368,81 @@ Namespace Infragistics.Win.UltraWinGrid
             End Using
         End Sub
 
-        ''' <summary>The visible columns of band 0 in their shown order, and its rows, as text.</summary>
-        Friend Function Tabelle() As List(Of String())
-            Dim erg As New List(Of String())
-            If m_ansichten.Count = 0 Then Return erg
-            Dim a As BandAnsicht = m_ansichten(0)
+        ''' <summary>The grid as printed and exported: for band 0 and each shown child band under its
+        ''' parent row a line of captions (String) and one line of cells (UltraGridCell) per row, in the
+        ''' visible columns and their shown order; child bands are moved one column to the right.</summary>
+        Friend Function Tabelle() As List(Of Object())
+            Dim erg As New List(Of Object())
+            If m_ansichten.Count > 0 Then TabelleBand(erg, m_ansichten(0), Rows, 0)
+            Return erg
+        End Function
+
+        Private Sub TabelleBand(ByVal erg As List(Of Object()), ByVal a As BandAnsicht, ByVal zeilen As RowsCollection, ByVal ebene As Integer)
             Dim spalten As New List(Of DataGridViewColumn)
             For Each c As DataGridViewColumn In a.Columns
                 If c.Visible Then spalten.Add(c)
             Next
             spalten.Sort(Function(x, y) x.DisplayIndex.CompareTo(y.DisplayIndex))
-            erg.Add(spalten.ConvertAll(Function(c) c.HeaderText).ToArray())
-            For Each z As UltraGridRow In Rows
-                erg.Add(spalten.ConvertAll(Function(c) z.Cells(c.DataPropertyName).Text).ToArray())
+            Dim kopf As New List(Of Object)(New Object(ebene - 1) {})
+            For Each c As DataGridViewColumn In spalten
+                kopf.Add(c.HeaderText)
             Next
-            Return erg
-        End Function
+            erg.Add(kopf.ToArray())
+            For Each z As UltraGridRow In zeilen
+                Dim zeile As New List(Of Object)(New Object(ebene - 1) {})
+                For Each c As DataGridViewColumn In spalten
+                    zeile.Add(z.Cells(c.DataPropertyName))
+                Next
+                erg.Add(zeile.ToArray())
+                For Each k As BandAnsicht In m_ansichten
+                    If k.Band.ParentBand Is a.Band AndAlso Not k.Band.Hidden Then
+                        Dim kinder As RowsCollection = z.ChildBands(k.Band.Key).Rows
+                        If kinder.Count > 0 Then TabelleBand(erg, k, kinder, ebene + 1)
+                    End If
+                Next
+            Next
+        End Sub
 
         ' ---- events of the views ----
 
-        Friend Sub AnsichtZeileGewechselt(ByVal a As BandAnsicht)
-            If m_intern > 0 OrElse a.CurrentRow Is Nothing OrElse a.CurrentRow.IsNewRow Then Return
-            Dim objekt As Object = a.CurrentRow.DataBoundItem
-            If objekt Is Nothing Then Return
-            Dim z As UltraGridRow = m_layout.Zeile(a.Band, objekt, Nothing)
+        ''' <summary>The current row of a view becomes the active row when the user works in that view
+        ''' (or the view shows the active row's band); the row left is written first.</summary>
+        Friend Sub AnsichtZeileGewechselt(ByVal a As BandAnsicht, ByVal erzwingen As Boolean)
+            If m_intern > 0 OrElse a.CurrentRow Is Nothing OrElse a.CurrentRow.DataBoundItem Is Nothing Then Return
+            If Not erzwingen AndAlso Not a.ContainsFocus AndAlso (m_aktiv Is Nothing OrElse m_aktiv.BandIntern IsNot a.Band) Then Return
+            Dim z As UltraGridRow = m_layout.Zeile(a.Band, a.CurrentRow.DataBoundItem, Nothing)
             If z Is m_aktiv Then Return
-            If a.Band.Index = 0 AndAlso m_ansichten.Count > 1 Then
-                Dim e As New CancelableRowEventArgs(z)
-                RaiseEvent BeforeRowExpanded(Me, e)
-                If e.Cancel Then Return
+            Dim alt As UltraGridRow = m_aktiv
+            If alt IsNot Nothing AndAlso Not ZeilePruefen(alt) Then
+                ' BeforeRowUpdate cancelled: the user is taken back to the row
+                If IsHandleCreated Then BeginInvoke(New Action(Of UltraGridRow)(AddressOf Zeigen), alt)
+                Return
             End If
-            If z IsNot m_aktiv Then
-                m_aktiv = z
-                RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
-            End If
-        End Sub
-
-        Friend Sub AnsichtZeileVerlassen(ByVal a As BandAnsicht, ByVal e As DataGridViewCellCancelEventArgs)
-            m_abschluss = Nothing
-            If m_intern > 0 OrElse e.RowIndex < 0 OrElse e.RowIndex >= a.Rows.Count Then Return
-            Dim objekt As Object = a.Rows(e.RowIndex).DataBoundItem
-            If objekt Is Nothing Then Return
-            Dim z As UltraGridRow = m_layout.Zeile(a.Band, objekt, Nothing)
-            If a.IsCurrentRowDirty Then z.Geaendert = True
-            If Not ZeilePruefen(z) Then
-                e.Cancel = True
-            Else
-                m_abschluss = z
-            End If
-        End Sub
-
-        Friend Sub AnsichtZeileVerlassen(ByVal a As BandAnsicht)
-            Dim z As UltraGridRow = m_abschluss
-            m_abschluss = Nothing
-            If z IsNot Nothing Then ZeileSchreiben(z)
-        End Sub
-
-        Friend Sub AnsichtZeileNeu(ByVal a As BandAnsicht)
-            Dim cm As CurrencyManager = m_layout.Manager(a.Band)
-            If cm Is Nothing OrElse cm.Position < 0 Then Return
-            Dim z As UltraGridRow = m_layout.Zeile(a.Band, cm.Current, Nothing)
+            If alt IsNot Nothing Then ZeileSchreiben(alt)
+            If a.Band.Index = 0 AndAlso m_ansichten.Count > 1 Then RaiseEvent BeforeRowExpanded(Me, New CancelableRowEventArgs(z))
+            If z Is m_aktiv Then Return
             m_aktiv = z
-            RaiseEvent AfterRowInsert(Me, New RowEventArgs(z))
+            RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
         End Sub
 
+        Private m_vorher As String
+
+        Friend Sub AnsichtEditBeginn(ByVal a As BandAnsicht)
+            AnsichtZeileGewechselt(a, True)
+            m_vorher = CStr(If(a.CurrentCell.FormattedValue, ""))
+        End Sub
+
+        ''' <summary>A cell whose text the user changed: BeforeCellUpdate may cancel (the user stays in the cell).</summary>
         Friend Sub AnsichtZellePruefen(ByVal a As BandAnsicht, ByVal e As DataGridViewCellValidatingEventArgs)
-            If m_intern > 0 OrElse Not a.IsCurrentCellDirty Then Return
+            If m_intern > 0 OrElse Not a.IsCurrentCellInEditMode OrElse CStr(If(e.FormattedValue, "")) = m_vorher Then Return
             Dim b As New BeforeCellUpdateEventArgs
             RaiseEvent BeforeCellUpdate(Me, b)
             If b.Cancel Then e.Cancel = True
         End Sub
 
         Friend Sub AnsichtZelleGeaendert(ByVal a As BandAnsicht, ByVal e As DataGridViewCellEventArgs)
-            If m_intern > 0 OrElse e.RowIndex < 0 OrElse e.RowIndex >= a.Rows.Count Then Return
-            Dim objekt As Object = a.Rows(e.RowIndex).DataBoundItem
-            If objekt Is Nothing Then Return
-            Dim z As UltraGridRow = m_layout.Zeile(a.Band, objekt, Nothing)
+            If m_intern > 0 OrElse e.RowIndex < 0 OrElse e.RowIndex >= a.Rows.Count OrElse a.Rows(e.RowIndex).DataBoundItem Is Nothing Then Return
+            Dim z As UltraGridRow = m_layout.Zeile(a.Band, a.Rows(e.RowIndex).DataBoundItem, Nothing)
             z.Geaendert = True
             RaiseEvent AfterCellUpdate(Me, New CellEventArgs(z.Cells(a.Columns(e.ColumnIndex).DataPropertyName)))
         End Sub
@@ -450,8 +456,13 @@ Namespace Infragistics.Win.UltraWinGrid
                 Case 0 : OnKeyUp(e)
                 Case 1 : OnMouseUp(e)
                 Case 2 : OnKeyPress(e)
-                Case 3 : OnKeyDown(e)
             End Select
+        End Sub
+
+        ''' <summary>Leaving the grid writes the active row (update on lost focus).</summary>
+        Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+            If m_aktiv IsNot Nothing Then ZeileAbschliessen(m_aktiv)
+            MyBase.OnLeave(e)
         End Sub
 
         ' ---- ISupportInitialize ----

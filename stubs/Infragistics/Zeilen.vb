@@ -172,6 +172,8 @@ Namespace Infragistics.Win.UltraWinGrid
                 If b IsNot Nothing Then t = b.ZellText(Me)
                 If t IsNot Nothing Then Return t
                 Dim v As Object = Value
+                Dim dd As UltraDropDown = TryCast(Column.ValueList, UltraDropDown)
+                If dd IsNot Nothing Then v = dd.AnzeigeVon(v)
                 If v Is Nothing OrElse IsDBNull(v) Then Return ""
                 Dim f As String = Column.Format
                 If f <> "" AndAlso TypeOf v Is IFormattable Then Return DirectCast(v, IFormattable).ToString(f, Nothing)

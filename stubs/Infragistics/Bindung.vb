@@ -1,0 +1,53 @@
+' Stands in for Infragistics (helper of the controls in this library): member paths written in
+' another case than the DataSet's names ("Vor3GueteQualBa" for "Vor3GueteQualBA") are turned into
+' the DataSet's own spelling, so that a control's DataBindings and the grid bound to the table
+' share one CurrencyManager also where the BindingContext tells names apart by case (Mono).
+Namespace Infragistics.Win
+
+    Friend NotInheritable Class Bindung
+
+        Private Sub New()
+        End Sub
+
+        ''' <summary>"Table.Relation...[.Column]" in the DataSet's spelling; unknown parts stay as written.</summary>
+        Friend Shared Function Pfad(ByVal quelle As Object, ByVal member As String) As String
+            Dim ds As DataSet = TryCast(quelle, DataSet)
+            If ds Is Nothing OrElse String.IsNullOrEmpty(member) Then Return member
+            Dim teile() As String = member.Split("."c)
+            Dim t As DataTable = If(ds.Tables.Contains(teile(0)), ds.Tables(teile(0)), Nothing)
+            If t Is Nothing Then Return member
+            teile(0) = t.TableName
+            For i As Integer = 1 To teile.Length - 1
+                If t.ChildRelations.Contains(teile(i)) Then
+                    Dim r As DataRelation = t.ChildRelations(teile(i))
+                    teile(i) = r.RelationName
+                    t = r.ChildTable
+                ElseIf t.Columns.Contains(teile(i)) Then
+                    teile(i) = t.Columns(teile(i)).ColumnName
+                End If
+            Next
+            Return String.Join(".", teile)
+        End Function
+
+        ''' <summary>Rewrites each binding added to the control whose path is spelled otherwise.</summary>
+        Friend Shared Sub Anpassen(ByVal control As Control)
+            AddHandler control.DataBindings.CollectionChanged, AddressOf Hinzugefuegt
+        End Sub
+
+        Private Shared Sub Hinzugefuegt(ByVal sender As Object, ByVal e As CollectionChangeEventArgs)
+            Dim b As Binding = TryCast(e.Element, Binding)
+            If e.Action <> CollectionChangeAction.Add OrElse b Is Nothing Then Return
+            Dim pfad As String = Bindung.Pfad(b.DataSource, b.BindingMemberInfo.BindingMember)
+            If pfad = b.BindingMemberInfo.BindingMember Then Return
+            Dim bindings As ControlBindingsCollection = DirectCast(sender, ControlBindingsCollection)
+            Dim drin As Boolean = False
+            For Each x As Binding In bindings
+                If x Is b Then drin = True
+            Next
+            If Not drin Then Return
+            bindings.Remove(b)
+            bindings.Add(New Binding(b.PropertyName, b.DataSource, pfad, b.FormattingEnabled, b.DataSourceUpdateMode))
+        End Sub
+    End Class
+
+End Namespace
