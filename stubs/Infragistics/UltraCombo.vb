@@ -56,6 +56,17 @@ Namespace Infragistics.Win.UltraWinGrid
             Return Nothing
         End Function
 
+        ''' <summary>The display text for a value, also from a row the filters hide (the value itself when no row holds it).</summary>
+        Friend Function AnzeigeVon(ByVal gesucht As Object) As String
+            If gesucht Is Nothing OrElse IsDBNull(gesucht) Then Return ""
+            Dim liste As IList = Layout.Liste(Layout.BandListe()(0), Nothing)
+            For Each o As Object In liste
+                Dim z As UltraGridRow = Layout.Zeile(Layout.BandListe()(0), o, Nothing)
+                If FilterConditionsCollection.Vergleichen(Wert(z), gesucht) = 0 Then Return Anzeige(z)
+            Next
+            Return gesucht.ToString()
+        End Function
+
         Friend Function ZeileMitText(ByVal text As String) As UltraGridRow
             If String.IsNullOrEmpty(text) Then Return Nothing
             For Each z As UltraGridRow In Zeilen()
@@ -147,10 +158,8 @@ Namespace Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
-        ''' <summary>The display text for a value (the value itself when no row holds it).</summary>
         Friend Function AnzeigeVon(ByVal wert As Object) As Object
-            Dim z As UltraGridRow = m_liste.ZeileMitWert(wert)
-            Return If(z Is Nothing, wert, m_liste.Anzeige(z))
+            Return m_liste.AnzeigeVon(wert)
         End Function
 
         ''' <summary>The value for a display text (the text itself when no row shows it).</summary>
@@ -286,9 +295,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Try
                 Dim i As Integer = m_zeilen.IndexOf(m_liste.Aktiv)
                 If SelectedIndex <> i Then SelectedIndex = i
-                If i < 0 AndAlso MyBase.DropDownStyle <> ComboBoxStyle.DropDownList Then
-                    MyBase.Text = If(m_wert Is Nothing OrElse IsDBNull(m_wert), "", m_wert.ToString())
-                End If
+                If i < 0 AndAlso MyBase.DropDownStyle <> ComboBoxStyle.DropDownList Then MyBase.Text = m_liste.AnzeigeVon(m_wert)
             Finally
                 m_intern -= 1
             End Try
@@ -350,7 +357,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>Typed text picks the row that shows it; other text becomes the value.</summary>
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
-            If m_intern > 0 OrElse (SelectedIndex >= 0 AndAlso SelectedIndex < m_zeilen.Count AndAlso m_zeilen(SelectedIndex) Is m_liste.Aktiv) Then Return
+            If m_intern > 0 OrElse (m_liste.Aktiv IsNot Nothing AndAlso m_liste.Anzeige(m_liste.Aktiv) = Text) Then Return
             Dim z As UltraGridRow = m_liste.ZeileMitText(Text)
             If z IsNot Nothing Then
                 WertSetzen(m_liste.Wert(z), z, False)
