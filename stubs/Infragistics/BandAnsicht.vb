@@ -24,6 +24,10 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>Shows the band's settings: columns (hidden, caption, order, width, format, no edit), add/update rights.</summary>
         Friend Sub Anwenden(ByVal layout As UltraGridLayout)
             Visible = Not Band.Hidden
+            If Band.ColHeaderLines > 1 Then
+                ColumnHeadersDefaultCellStyle.WrapMode = DataGridViewTriState.True
+                ColumnHeadersHeight = 6 + Font.Height * Band.ColHeaderLines
+            End If
             Dim update As DefaultableBoolean = layout.Wert(Band, Function(o) o.AllowUpdate, DefaultableBoolean.True)
             Dim auswahl As SelectType = layout.Wert(Band, Function(o) o.SelectTypeRow, SelectType.Single)
             Dim klick As CellClickAction = layout.Wert(Band, Function(o) o.CellClickAction, CellClickAction.Default)

@@ -66,12 +66,19 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>The bands of the bound data; before binding those the designer added.</summary>
         Friend Function BandListe() As List(Of UltraGridBand)
             If m_bands.Count > 0 Then Return m_bands
-            If BandsSerializer.Liste.Count = 0 Then BandsSerializer.Add(New UltraGridBand("", -1))
-            For Each b As UltraGridBand In BandsSerializer.Liste
+            Dim liste As List(Of UltraGridBand) = BandsSerializer.Liste
+            If liste.Count = 0 Then
+                ' settings made before binding and before any designer band go to this band
+                If m_vorBand Is Nothing Then m_vorBand = New UltraGridBand("", -1)
+                liste = New List(Of UltraGridBand) From {m_vorBand}
+            End If
+            For Each b As UltraGridBand In liste
                 b.Layout = Me
             Next
-            Return BandsSerializer.Liste
+            Return liste
         End Function
+
+        Private m_vorBand As UltraGridBand
 
         ''' <summary>Builds the bands for a table: band 0 for it, one child band per relation below it.</summary>
         Friend Sub Aufbauen(ByVal tabelle As DataTable)
@@ -106,6 +113,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 For Each b As UltraGridBand In BandsSerializer.Liste
                     If band Is Nothing AndAlso b.ParentIndex < 0 Then band = b
                 Next
+                If band Is Nothing Then band = m_vorBand
             End If
             If band Is Nothing Then band = New UltraGridBand(key, -1)
             m_bekannt(key) = band

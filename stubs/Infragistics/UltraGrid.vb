@@ -30,8 +30,14 @@ Namespace Infragistics.Win.UltraWinGrid
         Private m_intern As Integer
         Private m_init As Boolean
 
+        Private ReadOnly m_titel As New Label With {.Dock = DockStyle.Top, .Height = 18, .TextAlign = ContentAlignment.MiddleLeft, .Visible = False,
+                                                    .BackColor = SystemColors.ActiveCaption, .ForeColor = SystemColors.ActiveCaptionText}
+
         Public Sub New()
             m_layout.Besitzer = Me
+            BorderStyle = Windows.Forms.BorderStyle.FixedSingle
+            Controls.Add(m_titel)
+            AnsichtenAufbauen()
         End Sub
 
         Public ReadOnly Property DisplayLayout As UltraGridLayout
@@ -77,8 +83,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 a.Dispose()
             Next
             m_ansichten.Clear()
-            If m_quelle Is Nothing Then Return
+            ' unbound, the grid shows the columns the designer gave its first band
             Dim bands As List(Of UltraGridBand) = m_layout.BandListe()
+            If m_quelle Is Nothing Then bands = bands.GetRange(0, 1)
             For Each b As UltraGridBand In bands
                 Dim a As New BandAnsicht(Me, b)
                 If b.Index > 0 Then
@@ -89,8 +96,14 @@ Namespace Infragistics.Win.UltraWinGrid
                 End If
                 m_ansichten.Add(a)
                 Controls.Add(a)
-                a.DataSource = m_quelle
-                a.DataMember = m_layout.Pfad(b)
+                If m_quelle Is Nothing Then
+                    For Each s As UltraGridColumn In b.Columns.Liste
+                        a.Columns.Add(New DataGridViewTextBoxColumn With {.Name = s.Key, .DataPropertyName = s.Key})
+                    Next
+                Else
+                    a.DataSource = m_quelle
+                    a.DataMember = m_layout.Pfad(b)
+                End If
             Next
             m_ansichten(0).BringToFront()
         End Sub
@@ -101,6 +114,11 @@ Namespace Infragistics.Win.UltraWinGrid
             Next
             Return Nothing
         End Function
+
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            MyBase.OnTextChanged(e)
+            LayoutGeaendert()
+        End Sub
 
         Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
             MyBase.OnBindingContextChanged(e)
@@ -114,6 +132,8 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>Shows the layout's settings in the DataGridViews.</summary>
         Friend Sub LayoutGeaendert() Implements ILayoutBesitzer.LayoutGeaendert
             If m_init Then Return
+            m_titel.Text = Text
+            m_titel.Visible = Text <> "" AndAlso m_layout.CaptionVisible <> DefaultableBoolean.False
             For Each a As BandAnsicht In m_ansichten
                 Try
                     a.Anwenden(m_layout)
@@ -473,6 +493,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             m_init = False
+            If m_quelle Is Nothing Then AnsichtenAufbauen()
             LayoutGeaendert()
         End Sub
     End Class
