@@ -293,26 +293,37 @@ Namespace Infragistics.Win.UltraWinGrid
         Private Sub Anzeigen()
             m_intern += 1
             Try
-                Dim i As Integer = m_zeilen.IndexOf(m_liste.Aktiv)
-                If SelectedIndex <> i Then SelectedIndex = i
-                If i < 0 AndAlso MyBase.DropDownStyle <> ComboBoxStyle.DropDownList Then MyBase.Text = m_liste.AnzeigeVon(m_wert)
+                ' the bound rows may have changed since the list was filled (a table filled anew)
+                Dim jetzt As List(Of UltraGridRow) = m_liste.Zeilen()
+                Dim gleich As Boolean = jetzt.Count = m_zeilen.Count
+                For i As Integer = 0 To jetzt.Count - 1
+                    If gleich AndAlso jetzt(i) IsNot m_zeilen(i) Then gleich = False
+                Next
+                If Not gleich Then Eintraege(jetzt)
+                If m_liste.Aktiv Is Nothing OrElse Not m_zeilen.Contains(m_liste.Aktiv) Then m_liste.Aktiv = m_liste.ZeileMitWert(m_wert)
+                Dim k As Integer = m_zeilen.IndexOf(m_liste.Aktiv)
+                If SelectedIndex <> k Then SelectedIndex = k
+                If k < 0 AndAlso MyBase.DropDownStyle <> ComboBoxStyle.DropDownList Then MyBase.Text = m_liste.AnzeigeVon(m_wert)
             Finally
                 m_intern -= 1
             End Try
+        End Sub
+
+        Private Sub Eintraege(ByVal zeilen As List(Of UltraGridRow))
+            m_zeilen = zeilen
+            BeginUpdate()
+            Items.Clear()
+            For Each z As UltraGridRow In m_zeilen
+                Items.Add(m_liste.Anzeige(z))
+            Next
+            EndUpdate()
         End Sub
 
         ''' <summary>Fills the list from the bound, filtered rows and finds the value's row in it again.</summary>
         Private Sub Fuellen()
             m_intern += 1
             Try
-                m_zeilen = m_liste.Zeilen()
-                BeginUpdate()
-                Items.Clear()
-                For Each z As UltraGridRow In m_zeilen
-                    Items.Add(m_liste.Anzeige(z))
-                Next
-                EndUpdate()
-                If m_liste.Aktiv Is Nothing OrElse Not m_zeilen.Contains(m_liste.Aktiv) Then m_liste.Aktiv = m_liste.ZeileMitWert(m_wert)
+                Eintraege(m_liste.Zeilen())
                 Dim cm As CurrencyManager = If(SyncWithCurrencyManager, m_liste.Layout.Manager(m_liste.Layout.BandListe()(0)), Nothing)
                 If cm IsNot m_sync Then
                     If m_sync IsNot Nothing Then RemoveHandler m_sync.PositionChanged, AddressOf SyncPosition
