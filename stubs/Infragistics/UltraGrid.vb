@@ -16,6 +16,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event BeforeRowUpdate As CancelableRowEventHandler
         Public Event AfterRowUpdate As RowEventHandler
         Public Event AfterRowInsert As RowEventHandler
+        Public Event BeforeRowActivate As RowEventHandler
         Public Event BeforeRowsDeleted As BeforeRowsDeletedEventHandler
         Public Event AfterRowsDeleted As EventHandler
         Public Event BeforeCellUpdate As BeforeCellUpdateEventHandler
@@ -168,6 +169,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Private Sub Aktivieren(ByVal zeile As UltraGridRow)
             If zeile Is m_aktiv Then Return
             If m_aktiv IsNot Nothing AndAlso Not ZeileAbschliessen(m_aktiv) Then Return
+            If zeile IsNot Nothing Then RaiseEvent BeforeRowActivate(Me, New RowEventArgs(zeile))
             m_aktiv = zeile
             If zeile IsNot Nothing Then Zeigen(zeile)
             RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
@@ -441,6 +443,7 @@ Namespace Infragistics.Win.UltraWinGrid
             If alt IsNot Nothing Then ZeileSchreiben(alt)
             If a.Band.Index = 0 AndAlso m_ansichten.Count > 1 Then RaiseEvent BeforeRowExpanded(Me, New CancelableRowEventArgs(z))
             If z Is m_aktiv Then Return
+            RaiseEvent BeforeRowActivate(Me, New RowEventArgs(z))
             m_aktiv = z
             RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
         End Sub
