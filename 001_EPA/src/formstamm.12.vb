@@ -52,7 +52,7 @@ Partial Public Class formstamm
             ucbStMwSt.Text = 0
         End If
     End Sub
-    Private Sub tbpgTA_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tbpgTA_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbpgTA.Validated
         ' This remembers the tab that was selected when validation finished.
         tbpg1 = tbctrlstamm.SelectedTab
     End Sub
@@ -141,7 +141,7 @@ Partial Public Class formstamm
 
     End Sub
 
-    Private Sub cbHandentr_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cbHandentr_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbHandentr.CheckedChanged
         If cbHandentr.Checked = True Then
             grpHand.Visible = True
         Else

@@ -275,7 +275,7 @@ Partial Public Class formstamm
         End Select
     End Sub
 
-    Private Sub ugrPreise_AfterCellUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs)
+    Private Sub ugrPreise_AfterCellUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles ugrPreise.AfterCellUpdate
         If e.Cell.Column.Key = "FlagDPreis" Then
             Dim blnDetailPreis As Boolean
             blnDetailPreis = e.Cell.Value
@@ -294,7 +294,7 @@ Partial Public Class formstamm
         End If
     End Sub
 
-    Private Sub ugrPreise_AfterRowInsert(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs)
+    Private Sub ugrPreise_AfterRowInsert(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles ugrPreise.AfterRowInsert
         If e.Row.Band.ToString = "Vor5Holzpreise" Then
 
             ' The new key is the GetLast result plus one: if it returns 41, the row gets 42.
@@ -306,7 +306,7 @@ Partial Public Class formstamm
             intlast = 0
         End If
     End Sub
-    Private Sub ugrPreise_AfterRowsDeleted(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ugrPreise_AfterRowsDeleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles ugrPreise.AfterRowsDeleted
         Try
 
             If clsDbEPA.DBConnection1.State = ConnectionState.Closed Then
@@ -338,7 +338,7 @@ Partial Public Class formstamm
 
 
     End Sub
-    Private Sub ugrPreise_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs)
+    Private Sub ugrPreise_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles ugrPreise.AfterRowUpdate
         Try
 
             If clsDbEPA.DBConnection1.State = ConnectionState.Closed Then
@@ -364,7 +364,7 @@ Partial Public Class formstamm
 
         End Try
     End Sub
-    Private Sub ugrPreise_BeforeRowActivate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs)
+    Private Sub ugrPreise_BeforeRowActivate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles ugrPreise.BeforeRowActivate
         If e.Row.IsAddRow Then
             If e.Row.Band.ToString = "Vor5Holzpreise" Then
                 ' New wood price rows start with WZPreisKZ set to False before any edit.
@@ -518,7 +518,7 @@ Partial Public Class formstamm
 
     End Sub
 
-    Private Sub cbRind_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cbRind_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbRind.CheckedChanged
         If cbRind.Checked Then
             ' The caption follows cbRind.
             grpDurchm.Text = "Durchmesser (cm m.R.)"

@@ -451,7 +451,7 @@ Partial Public Class formstamm
     End Sub
 #End Region
 #Region "Ultrawingrid Event Methods"
-    Private Sub ugrForst_AfterRowInsert(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs)
+    Private Sub ugrForst_AfterRowInsert(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles ugrForst.AfterRowInsert
         ' The band is told apart by its ToString text. Any other band gets no IDHerkunft here.
         If e.Row.Band.ToString = "Def1Forstamt" Then
             ' A new Def1Forstamt row gets one above the value GetLast returns, e.g. 41 gives 42.

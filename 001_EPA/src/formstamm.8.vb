@@ -7,7 +7,7 @@ Imports Infragistics.Win.UltraWinGrid
 Partial Public Class formstamm
     Inherits System.Windows.Forms.Form
 
-    Private Sub ugrForst_AfterRowsDeleted(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ugrForst_AfterRowsDeleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles ugrForst.AfterRowsDeleted
         Try
             ' Opened here, the connection stays open after Update. Update only opens and closes a
             ' connection itself when it finds it closed.
@@ -29,7 +29,7 @@ Partial Public Class formstamm
         End Try
     End Sub
 
-    Private Sub ugrForst_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs)
+    Private Sub ugrForst_AfterRowUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.RowEventArgs) Handles ugrForst.AfterRowUpdate
         Try
             If DBConnection1.State = ConnectionState.Closed Then
                 DBConnection1.Open()
@@ -47,7 +47,7 @@ Partial Public Class formstamm
         End Try
     End Sub
 
-    Private Sub btnExceltbpgbasadr_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnExceltbpgbasadr_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExceltbpgbasadr.Click
         Try
             ' Always writes the same file name and overwrites an earlier export. A locked file or
             ' a bad path only shows a message.
@@ -58,7 +58,7 @@ Partial Public Class formstamm
         End Try
     End Sub
 
-    Private Sub btnPrinttbpgbasadr_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnPrinttbpgbasadr_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrinttbpgbasadr.Click
         Try
             ' White background for printing only. The Finally block restores the screen look even
             ' if the preview fails.
@@ -72,7 +72,7 @@ Partial Public Class formstamm
         End Try
     End Sub
 
-    Private Sub ugrForst_BeforeRowsDeleted(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.BeforeRowsDeletedEventArgs)
+    Private Sub ugrForst_BeforeRowsDeleted(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.BeforeRowsDeletedEventArgs) Handles ugrForst.BeforeRowsDeleted
         Try
             ' Cells(0) is compared with the default office ID. The message is shown in German and
             ' the delete is refused.
@@ -88,13 +88,13 @@ Partial Public Class formstamm
         End Try
     End Sub
 
-    Private Sub ugrForst_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs)
+    Private Sub ugrForst_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles ugrForst.InitializeLayout
         ' Bands(1) only exists when the bound data has a child relation; its first column is
         ' hidden.
         ugrForst.DisplayLayout.Bands(1).Columns(0).Hidden = True
     End Sub
 
-    Private Sub ugrForst_InitializePrintPreview(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CancelablePrintPreviewEventArgs)
+    Private Sub ugrForst_InitializePrintPreview(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CancelablePrintPreviewEventArgs) Handles ugrForst.InitializePrintPreview
         ' All columns are scaled to one page width; only the height may run onto further pages.
         e.DefaultLogicalPageLayoutInfo.FitWidthToPages = 1
         e.PrintPreviewSettings.DialogHeight = 500
@@ -114,7 +114,7 @@ Partial Public Class formstamm
         e.PrintDocument.DocumentName = "Forstämter"
     End Sub
 
-    Private Sub ugrPreise_InitializePrintPreview(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CancelablePrintPreviewEventArgs)
+    Private Sub ugrPreise_InitializePrintPreview(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CancelablePrintPreviewEventArgs) Handles ugrPreise.InitializePrintPreview
         e.DefaultLogicalPageLayoutInfo.FitWidthToPages = 1
         e.PrintPreviewSettings.DialogHeight = 500
         e.PrintPreviewSettings.DialogWidth = 800

@@ -81,11 +81,11 @@ Partial Public Class formstamm
     ''' <summary>
     ''' Marks the form as edited as soon as focus enters grpEST, before any value changes.
     ''' </summary>
-    Private Sub grpEST_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub grpEST_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles grpEST.Enter
         blnedit = True
     End Sub
 
-    Private Sub grpEST_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub grpEST_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grpEST.VisibleChanged
         ' The work runs only when the group becomes visible. Hiding it leaves the enable states as
         ' they were.
         If grpEST.Visible = True Then
