@@ -1252,7 +1252,7 @@ Partial Class formstamm
         '
         Me.tbctrlsorti.Location = New System.Drawing.Point(6, 80)
         Me.tbctrlsorti.Name = "tbctrlsorti"
-        Me.tbctrlsorti.Size = New System.Drawing.Size(976, 540)
+        Me.tbctrlsorti.Size = New System.Drawing.Size(976, 520)
         Me.tbctrlsorti.TabIndex = 1
         Me.tbpgbassort.Controls.Add(Me.tbctrlsorti)
         '
@@ -1372,7 +1372,7 @@ Partial Class formstamm
         '
         Me.tbpgsortsorti.Location = New System.Drawing.Point(4, 22)
         Me.tbpgsortsorti.Name = "tbpgsortsorti"
-        Me.tbpgsortsorti.Size = New System.Drawing.Size(968, 514)
+        Me.tbpgsortsorti.Size = New System.Drawing.Size(968, 494)
         Me.tbpgsortsorti.TabIndex = 0
         Me.tbpgsortsorti.Text = "Sortimentsdefinition"
         Me.tbctrlsorti.Controls.Add(Me.tbpgsortsorti)
@@ -1381,7 +1381,7 @@ Partial Class formstamm
         '
         Me.grpSorti.Location = New System.Drawing.Point(6, 4)
         Me.grpSorti.Name = "grpSorti"
-        Me.grpSorti.Size = New System.Drawing.Size(956, 78)
+        Me.grpSorti.Size = New System.Drawing.Size(950, 78)
         Me.grpSorti.TabIndex = 0
         Me.grpSorti.Text = "Sortiment"
         Me.grpSorti.Enabled = False
@@ -1391,7 +1391,7 @@ Partial Class formstamm
         '
         Me.grpDefSort.Location = New System.Drawing.Point(6, 84)
         Me.grpDefSort.Name = "grpDefSort"
-        Me.grpDefSort.Size = New System.Drawing.Size(956, 330)
+        Me.grpDefSort.Size = New System.Drawing.Size(950, 300)
         Me.grpDefSort.TabIndex = 1
         Me.grpDefSort.Text = "Sortierung"
         Me.grpDefSort.Enabled = False
@@ -1399,9 +1399,9 @@ Partial Class formstamm
         '
         'grpBem
         '
-        Me.grpBem.Location = New System.Drawing.Point(6, 418)
+        Me.grpBem.Location = New System.Drawing.Point(6, 388)
         Me.grpBem.Name = "grpBem"
-        Me.grpBem.Size = New System.Drawing.Size(470, 90)
+        Me.grpBem.Size = New System.Drawing.Size(470, 96)
         Me.grpBem.TabIndex = 2
         Me.grpBem.Text = "Bemerkung"
         Me.grpBem.Enabled = False
@@ -1409,9 +1409,9 @@ Partial Class formstamm
         '
         'rtbError
         '
-        Me.rtbError.Location = New System.Drawing.Point(484, 418)
+        Me.rtbError.Location = New System.Drawing.Point(484, 392)
         Me.rtbError.Name = "rtbError"
-        Me.rtbError.Size = New System.Drawing.Size(478, 90)
+        Me.rtbError.Size = New System.Drawing.Size(472, 92)
         Me.rtbError.TabIndex = 3
         Me.rtbError.Visible = False
         Me.tbpgsortsorti.Controls.Add(Me.rtbError)
@@ -1550,16 +1550,16 @@ Partial Class formstamm
         '
         Me.grpDurchm.Location = New System.Drawing.Point(644, 18)
         Me.grpDurchm.Name = "grpDurchm"
-        Me.grpDurchm.Size = New System.Drawing.Size(304, 150)
+        Me.grpDurchm.Size = New System.Drawing.Size(298, 140)
         Me.grpDurchm.TabIndex = 4
         Me.grpDurchm.Text = "Durchmesser (cm o.R.)"
         Me.grpDefSort.Controls.Add(Me.grpDurchm)
         '
         'grpVerarb
         '
-        Me.grpVerarb.Location = New System.Drawing.Point(644, 172)
+        Me.grpVerarb.Location = New System.Drawing.Point(644, 162)
         Me.grpVerarb.Name = "grpVerarb"
-        Me.grpVerarb.Size = New System.Drawing.Size(304, 150)
+        Me.grpVerarb.Size = New System.Drawing.Size(298, 130)
         Me.grpVerarb.TabIndex = 5
         Me.grpVerarb.Text = "Verarbeitung"
         Me.grpDefSort.Controls.Add(Me.grpVerarb)
@@ -2133,8 +2133,9 @@ Partial Class formstamm
         '
         Me.txtBemerk.Location = New System.Drawing.Point(8, 18)
         Me.txtBemerk.Name = "txtBemerk"
-        Me.txtBemerk.Size = New System.Drawing.Size(454, 64)
+        Me.txtBemerk.Size = New System.Drawing.Size(454, 70)
         Me.txtBemerk.TabIndex = 0
+        Me.txtBemerk.Multiline = True
         Me.grpBem.Controls.Add(Me.txtBemerk)
         '
         'ugrPreise
@@ -3174,16 +3175,16 @@ Partial Class formstamm
         '
         Me.lblabKlasse.Location = New System.Drawing.Point(6, 19)
         Me.lblabKlasse.Name = "lblabKlasse"
-        Me.lblabKlasse.Size = New System.Drawing.Size(60, 17)
+        Me.lblabKlasse.Size = New System.Drawing.Size(80, 17)
         Me.lblabKlasse.TabIndex = 0
         Me.lblabKlasse.Text = "ab Klasse"
         Me.grpHand.Controls.Add(Me.lblabKlasse)
         '
         'ucbHeKlasse
         '
-        Me.ucbHeKlasse.Location = New System.Drawing.Point(70, 16)
+        Me.ucbHeKlasse.Location = New System.Drawing.Point(90, 16)
         Me.ucbHeKlasse.Name = "ucbHeKlasse"
-        Me.ucbHeKlasse.Size = New System.Drawing.Size(90, 21)
+        Me.ucbHeKlasse.Size = New System.Drawing.Size(80, 21)
         Me.ucbHeKlasse.TabIndex = 1
         Me.grpHand.Controls.Add(Me.ucbHeKlasse)
         '
@@ -3210,16 +3211,16 @@ Partial Class formstamm
         '
         Me.lblaSaft.Location = New System.Drawing.Point(6, 49)
         Me.lblaSaft.Name = "lblaSaft"
-        Me.lblaSaft.Size = New System.Drawing.Size(60, 17)
+        Me.lblaSaft.Size = New System.Drawing.Size(80, 17)
         Me.lblaSaft.TabIndex = 4
         Me.lblaSaft.Text = "außer Saft %"
         Me.grpHand.Controls.Add(Me.lblaSaft)
         '
         'nudaSaft
         '
-        Me.nudaSaft.Location = New System.Drawing.Point(70, 46)
+        Me.nudaSaft.Location = New System.Drawing.Point(90, 46)
         Me.nudaSaft.Name = "nudaSaft"
-        Me.nudaSaft.Size = New System.Drawing.Size(90, 21)
+        Me.nudaSaft.Size = New System.Drawing.Size(80, 21)
         Me.nudaSaft.TabIndex = 5
         Me.nudaSaft.Minimum = New Decimal(0)
         Me.nudaSaft.Maximum = New Decimal(100)
@@ -3943,8 +3944,6 @@ Partial Class formstamm
         '
         'formstamm
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1008, 700)
         Me.Name = "formstamm"
         Me.Text = "Stammdaten"
