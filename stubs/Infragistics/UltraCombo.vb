@@ -48,10 +48,10 @@ Namespace Infragistics.Win.UltraWinGrid
             Return If(v Is Nothing OrElse IsDBNull(v), "", v.ToString())
         End Function
 
-        Friend Function ZeileMitWert(ByVal wert As Object) As UltraGridRow
-            If wert Is Nothing OrElse IsDBNull(wert) Then Return Nothing
+        Friend Function ZeileMitWert(ByVal gesucht As Object) As UltraGridRow
+            If gesucht Is Nothing OrElse IsDBNull(gesucht) Then Return Nothing
             For Each z As UltraGridRow In Zeilen()
-                If FilterConditionsCollection.Vergleichen(Wert(z), wert) = 0 Then Return z
+                If FilterConditionsCollection.Vergleichen(Wert(z), gesucht) = 0 Then Return z
             Next
             Return Nothing
         End Function

@@ -14,6 +14,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event BeforeRowUpdate As CancelableRowEventHandler
         Public Event AfterRowUpdate As RowEventHandler
         Public Event AfterRowInsert As RowEventHandler
+        Public Event BeforeRowActivate As RowEventHandler
         Public Event BeforeRowsDeleted As BeforeRowsDeletedEventHandler
         Public Event AfterRowsDeleted As EventHandler
         Public Event BeforeCellUpdate As BeforeCellUpdateEventHandler
@@ -147,6 +148,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Private Sub Aktivieren(ByVal zeile As UltraGridRow)
             If zeile Is m_aktiv Then Return
             If m_aktiv IsNot Nothing AndAlso Not ZeileAbschliessen(m_aktiv) Then Return
+            If zeile IsNot Nothing Then RaiseEvent BeforeRowActivate(Me, New RowEventArgs(zeile))
             m_aktiv = zeile
             If zeile IsNot Nothing Then Zeigen(zeile)
             RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
