@@ -138,7 +138,8 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
             MyBase.OnSelectionChanged(e)
-            m_grid.AnsichtAuswahl()
+            ' only a selection the user makes (binding and code move the selection too)
+            If ContainsFocus Then m_grid.AnsichtAuswahl()
         End Sub
 
         Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)
