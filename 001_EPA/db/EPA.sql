@@ -802,7 +802,7 @@ CREATE TABLE Vor4Sortimente (IDSortiment SMALLINT PRIMARY KEY, BaID SMALLINT, So
   GueteBisID SMALLINT, NaechstAbschnittGute SMALLINT, Klammerstamm BIT, Baumfallende BIT, KranBaum BIT, KranWipfel BIT, LaengeMin_m REAL, LaengeMax_m REAL,
   ZugBezGrID SMALLINT, ZugabeWert REAL, ZugabeEinheit TEXT, ZugabeMin_cm REAL, LaengeRund_m REAL, EinheitMengeID SMALLINT, BHDMin_cm REAL, BHDMax_cm REAL,
   DmDzmRind BIT, DfMin_cm REAL, DfMax_cm REAL, DmMin_cm REAL, DmMax_cm REAL, DzMin_cm REAL, DzMax_cm REAL, Entrindet BIT, Mittenring BIT, Vermessen BIT,
-  Abgelaengt BIT, Gesetzt BIT, Abgelegt BIT, Bemerkung TEXT, HerkunftID SMALLINT, INAKT BIT, WZSortKZ BIT, WZUsed BIT, WZKombiSatzID SMALLINT);
+  Abgelaengt BIT, Gesetzt BIT, Abgelegt BIT, Bemerkung TEXT, HerkunftID SMALLINT, INAKT BIT DEFAULT 0, WZSortKZ BIT DEFAULT 0, WZUsed BIT DEFAULT 0, WZKombiSatzID SMALLINT);
 INSERT INTO Vor4Sortimente VALUES (1, 1, 'Fichte Stammholz lang', '2024-01-01 00:00:00', 1, 1, 4, 5, 0, 0, 0, 0, 8, 20, 1, 1, '%', 10, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 14, 0, 0, 0, -1, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
 INSERT INTO Vor4Sortimente VALUES (2, 1, 'Fichte Abschnitte 5 m', '2024-01-01 00:00:00', 1, 2, 4, 5, 0, 0, 0, 0, 5, 5, 1, 10, 'cm', 0, 0.1, 1, 0, 0,

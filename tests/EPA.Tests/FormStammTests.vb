@@ -1,0 +1,95 @@
+Imports System.Data.Common
+Imports System.Reflection
+Imports System.Windows.Forms
+
+''' <summary>
+''' formstamm's jobs on a fresh database, driven through the form's own handlers as its buttons
+''' and grids call them; the rows are then looked up in the database.
+''' </summary>
+Public Class FormStammTests
+
+    Private Shared Function Oeffnen(ByVal intTab As Integer) As formstamm
+        TestDb.Frisch()
+        Dim frm As New formstamm
+        frm.Show()
+        frm.tbctrlstamm.SelectedIndex = intTab
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    Private Shared Function Rufe(ByVal frm As formstamm, ByVal strName As String, ParamArray args() As Object) As Object
+        Dim mi As MethodInfo = GetType(formstamm).GetMethod(strName, BindingFlags.NonPublic Or BindingFlags.Instance)
+        If args.Length = 0 AndAlso mi.GetParameters().Length = 2 Then args = New Object() {frm, EventArgs.Empty}
+        Return mi.Invoke(frm, args)
+    End Function
+
+    Private Shared Function Tabelle(ByVal frm As formstamm, ByVal strName As String) As DataTable
+        Dim ds As DataSet = GetType(formstamm).GetField("dsStamm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
+        Return ds.Tables(strName)
+    End Function
+
+    Private Shared Function Befehl(ByVal strSql As String, ByVal werte() As Object) As DbCommand
+        Dim cmd As DbCommand = clsDbEPA.DBConnection1.CreateCommand()
+        cmd.CommandText = strSql
+        For Each wert As Object In werte
+            Dim par As DbParameter = cmd.CreateParameter()
+            par.Value = wert
+            cmd.Parameters.Add(par)
+        Next
+        Return cmd
+    End Function
+
+    Private Shared Function Anzahl(ByVal strSql As String, ParamArray werte() As Object) As Integer
+        Return CInt(Befehl(strSql, werte).ExecuteScalar())
+    End Function
+
+    <Fact>
+    Public Sub Sortimente_SaveChecksIL_DeleteRefusedWhilePricesExist()
+        Dim frm As formstamm = Oeffnen(2)
+        Try
+            Rufe(frm, "btnnewtbpgbassort_Click")
+            Dim intID As Integer = CInt(frm.txtsortiid.Text)
+            frm.txtSorti.Text = "IL Test"
+            frm.ucbBASort.Value = 1
+            frm.ucbHKSSort.Value = 2
+            Rufe(frm, "ucbHKSSort_AfterCloseUp")
+            frm.ucbgutvIL.Value = 5
+            ' industrial wood needs B, K or W: the save is refused and the reason shown
+            Rufe(frm, "btnsavetbpgbassort_Click")
+            Assert.Contains("Keine IL-Angabe", frm.rtbError.Text)
+            Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor4Sortimente WHERE IDSortiment = ?", intID))
+
+            frm.cbB.Checked = True
+            frm.ucbeLMin.Value = 8
+            Rufe(frm, "btnsavetbpgbassort_Click")
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor4Sortimente WHERE IDSortiment = ? AND Baumfallende <> 0", intID))
+
+            ' a WZ price on the assortment blocks its deletion
+            Befehl("INSERT INTO Vor5Holzpreise (IDPreis, IDSortiment, INAKT, WZUsed, WZPreisKZ) VALUES (999, ?, 0, 0, -1)", {intID}).ExecuteNonQuery()
+            Assert.True(Rufe(frm, "proofgutex", intID))
+            Befehl("DELETE FROM Vor5Holzpreise WHERE IDPreis = 999", {}).ExecuteNonQuery()
+            Rufe(frm, "btndeltbpgbassort_Click")
+            Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor4Sortimente WHERE IDSortiment = ?", intID))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Forstaemter_RowSavedAtOnce()
+        Dim frm As formstamm = Oeffnen(0)
+        Try
+            Dim dr As DataRow = Tabelle(frm, "Def1Forstamt").NewRow
+            dr("IDHerkunft") = 2 : dr("IDStaat") = 1 : dr("IDBL") = 1 : dr("IDForstamt") = 2 : dr("ForstamtName") = "Forstamt 2"
+            Tabelle(frm, "Def1Forstamt").Rows.Add(dr)
+            Rufe(frm, "ugrForst_AfterRowUpdate", frm.ugrForst, Nothing)
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Def1Forstamt WHERE IDHerkunft = 2 AND ForstamtName = 'Forstamt 2'"))
+            dr.Delete()
+            Rufe(frm, "ugrForst_AfterRowsDeleted")
+            Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Def1Forstamt WHERE IDHerkunft = 2"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+End Class
