@@ -1,6 +1,7 @@
 ' Stands in for System.Data.OleDb (the Jet 4.0 OLE DB provider) over SQLite (Mono.Data.Sqlite): the data adapter
 ' and the command builder. Fill, FillSchema and Update are System.Data.Common's; the builder writes its INSERT, UPDATE
-' and DELETE with [bracketed] names and ? parameters, as Jet's does.
+' and DELETE with [bracketed] names and ? parameters, as Jet's does, and finds the row by its key alone (SQLite keeps a
+' Single column as a Double, so comparing every value could miss the row).
 Imports System.Data.Common
 
 Namespace Global.System.Data.OleDb
@@ -47,6 +48,7 @@ Namespace Global.System.Data.OleDb
         Public Sub New()
             QuotePrefix = "["
             QuoteSuffix = "]"
+            ConflictOption = ConflictOption.OverwriteChanges
         End Sub
 
         Public Sub New(adapter As OleDbDataAdapter)
