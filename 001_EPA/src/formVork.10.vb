@@ -13,28 +13,7 @@ Partial Public Class formVork
                     clsDbEPA.DBConnection1.Open()
                 End If
 
-                ' Hidden controls are also disabled, so focus and validation skip them.
-                If Me.ucbBA.ActiveRow.Cells("Krone").Value = 0 Then
-                    Me.lblSchaft.Hide()
-                    Me.nudSchaftl.Hide()
-                    Me.ucbEHSchaft.Hide()
-
-                    Me.lblSchaft.Enabled = False
-                    Me.nudSchaftl.Enabled = False
-                    Me.ucbEHSchaft.Enabled = False
-
-                    Me.ugrBHDVert.DisplayLayout.Bands(0).Columns("AstfreieSL_m").Hidden = True
-                Else
-                    Me.lblSchaft.Show()
-                    Me.nudSchaftl.Show()
-                    Me.ucbEHSchaft.Show()
-
-                    Me.lblSchaft.Enabled = True
-                    Me.nudSchaftl.Enabled = True
-                    Me.ucbEHSchaft.Enabled = True
-
-                    Me.ugrBHDVert.DisplayLayout.Bands(0).Columns("AstfreieSL_m").Hidden = True
-                End If
+                showSchaft()
 
                 strsql = " SELECT IDBA, IDFormigkeit FROM IniM0Formigkeit WHERE IDBA = ?"
 
@@ -68,6 +47,34 @@ Partial Public Class formVork
 
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' The stem-length inputs are shown only for species whose "Krone" cell is non-zero.
+    ''' </summary>
+    Private Sub showSchaft()
+        ' Hidden controls are also disabled, so focus and validation skip them.
+        If Me.ucbBA.ActiveRow.Cells("Krone").Value = 0 Then
+            Me.lblSchaft.Hide()
+            Me.nudSchaftl.Hide()
+            Me.ucbEHSchaft.Hide()
+
+            Me.lblSchaft.Enabled = False
+            Me.nudSchaftl.Enabled = False
+            Me.ucbEHSchaft.Enabled = False
+
+            Me.ugrBHDVert.DisplayLayout.Bands(0).Columns("AstfreieSL_m").Hidden = True
+        Else
+            Me.lblSchaft.Show()
+            Me.nudSchaftl.Show()
+            Me.ucbEHSchaft.Show()
+
+            Me.lblSchaft.Enabled = True
+            Me.nudSchaftl.Enabled = True
+            Me.ucbEHSchaft.Enabled = True
+
+            Me.ugrBHDVert.DisplayLayout.Bands(0).Columns("AstfreieSL_m").Hidden = True
+        End If
     End Sub
 
     ''' <summary>

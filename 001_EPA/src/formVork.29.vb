@@ -41,6 +41,13 @@ Partial Public Class formVork
 
     End Sub
 
+    ''' <summary>
+    ''' Selects the harvest chosen in ucbHiebID, as its close-up does.
+    ''' </summary>
+    Private Sub btnSelVorK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelVorK.Click
+        Call Me.loadInfo(ucbHiebID)
+    End Sub
+
     Private Function copyMittBHD() As Boolean
         Try
             copyMittBHD = True

@@ -220,21 +220,7 @@ Partial Public Class formVork
 
             'hier wird der Bestand gesucht
             FillBaKollInfo()
-            ' Types 1 and 4 use the height grid, and type 4 asks for at least ten heights. Types 2
-            ' and 3 hide the grid.
-            Select Case CInt(ucbHoeheart.Value)
-               Case 1
-                  Me.ugrHoehe.Text = "Höhen :"
-                  Me.ugrHoehe.Show()
-               Case 2
-                  Me.ugrHoehe.Hide()
-               Case 3
-                  Me.ugrHoehe.Hide()
-               Case 4
-                  Me.ugrHoehe.Text = "Höhen (mind. 10):"
-                  Me.ugrHoehe.Show()
-               Case Else
-            End Select
+            ucbHoeheart_ValueChanged(ucbHoeheart, EventArgs.Empty)
 
             ' Leaves new mode, so the next save edits the row just written.
             blnnewBHD = False
@@ -256,6 +242,70 @@ Partial Public Class formVork
          clsDbEPA.reader.Close()
          Cursor.Current = Cursors.Default
       End Try
+   End Sub
+
+   ''' <summary>
+   ''' Types 1 and 4 use the height grid, and type 4 asks for at least ten heights. Types 2 and 3
+   ''' hide the grid.
+   ''' </summary>
+   Private Sub ucbHoeheart_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbHoeheart.ValueChanged
+            Select Case CInt(ucbHoeheart.Value)
+               Case 1
+                  Me.ugrHoehe.Text = "Höhen :"
+                  Me.ugrHoehe.Show()
+               Case 2
+                  Me.ugrHoehe.Hide()
+               Case 3
+                  Me.ugrHoehe.Hide()
+               Case 4
+                  Me.ugrHoehe.Text = "Höhen (mind. 10):"
+                  Me.ugrHoehe.Show()
+               Case Else
+            End Select
+   End Sub
+
+   ''' <summary>
+   ''' The reverse of btnSavetbpgBHD_Click: copies the active row of ugrBHDuH (M2BaKoll) into the
+   ''' fields of the BHD tab and shows only that species' and collective's diameters and heights.
+   ''' </summary>
+   Private Sub FillBaKollInfo()
+      Try
+         If ugrBHDuH.ActiveRow Is Nothing Then Exit Sub
+         With ugrBHDuH.ActiveRow
+            Me.ucbBA.Value = .Cells("IDBa").Value
+            Me.lblBaumart.Text = Me.ucbBA.Text
+            Me.lblBASch.Text = Me.ucbBA.Text
+            Me.lblKollv.Text = .Cells("IDKollektiv").Text
+            Me.ucbKoll.Value = .Cells("IDKollektiv").Value
+            Me.ucbHoeheart.Value = IIf(IsDBNull(.Cells("HoehenArtID").Value), Nothing, .Cells("HoehenArtID").Value)
+            Me.nudmBHD.Value = IIf(IsDBNull(.Cells("mBHD_cmmR").Value), 0, .Cells("mBHD_cmmR").Value)
+            Me.nudMHoehe.Value = IIf(IsDBNull(.Cells("mHoehe_m").Value), 0, .Cells("mHoehe_m").Value)
+            Me.nudSchaftl.Value = IIf(IsDBNull(.Cells("SLaenge").Value), 0, .Cells("SLaenge").Value)
+            Me.ucbEHSchaft.Value = .Cells("EinheitSLID").Value
+            Me.ucbHoehest.Value = .Cells("HStufeID").Value
+            Me.ucbFormigkeit.Value = .Cells("FStufeID").Value
+            Me.ucbSchaetz.Value = .Cells("SchaetzartID").Value
+            Me.nudAushieb.Value = IIf(IsDBNull(.Cells("Aushieb").Value), 0, .Cells("Aushieb").Value)
+            Me.ucbEHAusH.Value = .Cells("EinheitAushiebID").Value
+            Me.ucbVertbreit.Value = .Cells("VerteilungsbreiteID").Value
+            ' vertbreit(True) lists the curves of the species and selects the stored KurvenNr.
+            If Not IsDBNull(.Cells("VerteilungsbreiteID").Value) AndAlso .Cells("VerteilungsbreiteID").Value <> 0 Then vertbreit(True)
+            Me.ucbBHDRund.Value = .Cells("BHDAbrundenID").Value
+            Me.ucbMessh.Value = .Cells("MessHoehe_m").Value
+            Me.lblBHDvon.Text = .Cells("BHDvon").Text
+            Me.lblBHDbis.Text = .Cells("BHDbis").Text
+            dsvork.Tables("M2BHD").DefaultView.RowFilter = "IDBa = " & .Cells("IDBa").Value & " AND IDKollektiv = " & .Cells("IDKollektiv").Value
+            dsvork.Tables("M2Hoehe").DefaultView.RowFilter = dsvork.Tables("M2BHD").DefaultView.RowFilter
+         End With
+         showSchaft()
+         ucbHoeheart_ValueChanged(ucbHoeheart, EventArgs.Empty)
+      Catch ex As Exception
+         MsgBox(ex.Message)
+      End Try
+   End Sub
+
+   Private Sub ugrBHDuH_AfterSelectChange(ByVal sender As Object, ByVal e As AfterSelectChangeEventArgs) Handles ugrBHDuH.AfterSelectChange
+      FillBaKollInfo()
    End Sub
 
    ''' <summary>

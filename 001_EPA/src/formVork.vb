@@ -241,6 +241,8 @@ Partial Public Class formVork
 
     Dim ugraktrow As UltraGridRow
     Dim cbadcellen As UltraGridCell
+    Dim cbadcell As UltraGridCell
+    Dim rowakt As UltraGridRow
     ''' <summary>
     ''' This is the only Public field here, so code outside this form can read or replace it.
     ''' </summary>
