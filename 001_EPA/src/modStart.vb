@@ -32,7 +32,7 @@ Module modStart
         clsGlobal.cnnDbWork = clsDbEPA.UserDBConnection1
 
         dtakt = Now
-        strDate = dtakt.ToShortDateString()
+        strDate = dtakt.ToString("yyyy-MM-dd")
         Lib_BELDETEC.readini()
     End Sub
 
