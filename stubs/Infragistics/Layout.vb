@@ -66,12 +66,19 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>The bands of the bound data; before binding those the designer added.</summary>
         Friend Function BandListe() As List(Of UltraGridBand)
             If m_bands.Count > 0 Then Return m_bands
-            If BandsSerializer.Liste.Count = 0 Then BandsSerializer.Add(New UltraGridBand("", -1))
-            For Each b As UltraGridBand In BandsSerializer.Liste
+            Dim liste As List(Of UltraGridBand) = BandsSerializer.Liste
+            If liste.Count = 0 Then
+                ' settings made before binding and before any designer band go to this band
+                If m_vorBand Is Nothing Then m_vorBand = New UltraGridBand("", -1)
+                liste = New List(Of UltraGridBand) From {m_vorBand}
+            End If
+            For Each b As UltraGridBand In liste
                 b.Layout = Me
             Next
-            Return BandsSerializer.Liste
+            Return liste
         End Function
+
+        Private m_vorBand As UltraGridBand
 
         ''' <summary>Builds the bands for a table: band 0 for it, one child band per relation below it.</summary>
         Friend Sub Aufbauen(ByVal tabelle As DataTable)
@@ -106,6 +113,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 For Each b As UltraGridBand In BandsSerializer.Liste
                     If band Is Nothing AndAlso b.ParentIndex < 0 Then band = b
                 Next
+                If band Is Nothing Then band = m_vorBand
             End If
             If band Is Nothing Then band = New UltraGridBand(key, -1)
             m_bekannt(key) = band
@@ -124,7 +132,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>Binds to a DataSet and member path ("Table" or "Table.Relation"), a DataTable or a DataView.</summary>
         Friend Sub Binden(ByVal quelle As Object, ByVal member As String)
             Me.Quelle = quelle
-            Me.Member = If(member, "")
+            Me.Member = If(Bindung.Pfad(quelle, member), "")
             m_zeilen.Clear()
             Aufbauen(Tabelle(quelle, Me.Member))
             Geaendert()
@@ -195,6 +203,12 @@ Namespace Infragistics.Win.UltraWinGrid
                 Return m_rows
             End Get
         End Property
+
+        ''' <summary>AllowAddNew of the band (else of the layout) is neither Default nor No.</summary>
+        Friend Function NeuErlaubt(ByVal band As UltraGridBand) As Boolean
+            Dim a As AllowAddNew = Wert(band, Function(o) o.AllowAddNew, AllowAddNew.No)
+            Return a <> AllowAddNew.No
+        End Function
 
         ''' <summary>A band setting, else the layout's, else the given default.</summary>
         Friend Function Wert(Of T)(ByVal band As UltraGridBand, ByVal lesen As Func(Of UltraGridOverride, T), ByVal standard As T) As T

@@ -48,12 +48,23 @@ Namespace Infragistics.Win.UltraWinGrid
             Return If(v Is Nothing OrElse IsDBNull(v), "", v.ToString())
         End Function
 
-        Friend Function ZeileMitWert(ByVal wert As Object) As UltraGridRow
-            If wert Is Nothing OrElse IsDBNull(wert) Then Return Nothing
+        Friend Function ZeileMitWert(ByVal gesucht As Object) As UltraGridRow
+            If gesucht Is Nothing OrElse IsDBNull(gesucht) Then Return Nothing
             For Each z As UltraGridRow In Zeilen()
-                If FilterConditionsCollection.Vergleichen(Wert(z), wert) = 0 Then Return z
+                If FilterConditionsCollection.Vergleichen(Wert(z), gesucht) = 0 Then Return z
             Next
             Return Nothing
+        End Function
+
+        ''' <summary>The display text for a value, also from a row the filters hide (the value itself when no row holds it).</summary>
+        Friend Function AnzeigeVon(ByVal gesucht As Object) As String
+            If gesucht Is Nothing OrElse IsDBNull(gesucht) Then Return ""
+            Dim liste As IList = Layout.Liste(Layout.BandListe()(0), Nothing)
+            For Each o As Object In liste
+                Dim z As UltraGridRow = Layout.Zeile(Layout.BandListe()(0), o, Nothing)
+                If FilterConditionsCollection.Vergleichen(Wert(z), gesucht) = 0 Then Return Anzeige(z)
+            Next
+            Return gesucht.ToString()
         End Function
 
         Friend Function ZeileMitText(ByVal text As String) As UltraGridRow
@@ -147,10 +158,8 @@ Namespace Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
-        ''' <summary>The display text for a value (the value itself when no row holds it).</summary>
         Friend Function AnzeigeVon(ByVal wert As Object) As Object
-            Dim z As UltraGridRow = m_liste.ZeileMitWert(wert)
-            Return If(z Is Nothing, wert, m_liste.Anzeige(z))
+            Return m_liste.AnzeigeVon(wert)
         End Function
 
         ''' <summary>The value for a display text (the text itself when no row shows it).</summary>
@@ -182,6 +191,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Sub New()
             m_liste = New ListenModell(Me, AddressOf Fuellen)
+            Bindung.Anpassen(Me)
         End Sub
 
         Public ReadOnly Property DisplayLayout As UltraGridLayout
@@ -283,28 +293,37 @@ Namespace Infragistics.Win.UltraWinGrid
         Private Sub Anzeigen()
             m_intern += 1
             Try
-                Dim i As Integer = m_zeilen.IndexOf(m_liste.Aktiv)
-                If SelectedIndex <> i Then SelectedIndex = i
-                If i < 0 AndAlso MyBase.DropDownStyle <> ComboBoxStyle.DropDownList Then
-                    MyBase.Text = If(m_wert Is Nothing OrElse IsDBNull(m_wert), "", m_wert.ToString())
-                End If
+                ' the bound rows may have changed since the list was filled (a table filled anew)
+                Dim jetzt As List(Of UltraGridRow) = m_liste.Zeilen()
+                Dim gleich As Boolean = jetzt.Count = m_zeilen.Count
+                For i As Integer = 0 To jetzt.Count - 1
+                    If gleich AndAlso jetzt(i) IsNot m_zeilen(i) Then gleich = False
+                Next
+                If Not gleich Then Eintraege(jetzt)
+                If m_liste.Aktiv Is Nothing OrElse Not m_zeilen.Contains(m_liste.Aktiv) Then m_liste.Aktiv = m_liste.ZeileMitWert(m_wert)
+                Dim k As Integer = m_zeilen.IndexOf(m_liste.Aktiv)
+                If SelectedIndex <> k Then SelectedIndex = k
+                If k < 0 AndAlso MyBase.DropDownStyle <> ComboBoxStyle.DropDownList Then MyBase.Text = m_liste.AnzeigeVon(m_wert)
             Finally
                 m_intern -= 1
             End Try
+        End Sub
+
+        Private Sub Eintraege(ByVal zeilen As List(Of UltraGridRow))
+            m_zeilen = zeilen
+            BeginUpdate()
+            Items.Clear()
+            For Each z As UltraGridRow In m_zeilen
+                Items.Add(m_liste.Anzeige(z))
+            Next
+            EndUpdate()
         End Sub
 
         ''' <summary>Fills the list from the bound, filtered rows and finds the value's row in it again.</summary>
         Private Sub Fuellen()
             m_intern += 1
             Try
-                m_zeilen = m_liste.Zeilen()
-                BeginUpdate()
-                Items.Clear()
-                For Each z As UltraGridRow In m_zeilen
-                    Items.Add(m_liste.Anzeige(z))
-                Next
-                EndUpdate()
-                If m_liste.Aktiv Is Nothing OrElse Not m_zeilen.Contains(m_liste.Aktiv) Then m_liste.Aktiv = m_liste.ZeileMitWert(m_wert)
+                Eintraege(m_liste.Zeilen())
                 Dim cm As CurrencyManager = If(SyncWithCurrencyManager, m_liste.Layout.Manager(m_liste.Layout.BandListe()(0)), Nothing)
                 If cm IsNot m_sync Then
                     If m_sync IsNot Nothing Then RemoveHandler m_sync.PositionChanged, AddressOf SyncPosition
@@ -349,7 +368,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>Typed text picks the row that shows it; other text becomes the value.</summary>
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
-            If m_intern > 0 OrElse (SelectedIndex >= 0 AndAlso SelectedIndex < m_zeilen.Count AndAlso m_zeilen(SelectedIndex) Is m_liste.Aktiv) Then Return
+            If m_intern > 0 OrElse (m_liste.Aktiv IsNot Nothing AndAlso m_liste.Anzeige(m_liste.Aktiv) = Text) Then Return
             Dim z As UltraGridRow = m_liste.ZeileMitText(Text)
             If z IsNot Nothing Then
                 WertSetzen(m_liste.Wert(z), z, False)
