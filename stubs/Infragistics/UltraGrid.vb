@@ -295,6 +295,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim neu As UltraGridRow = m_layout.Zeile(band, cm.Current, Nothing)
             m_aktiv = neu
             RaiseEvent AfterRowInsert(Me, New RowEventArgs(neu))
+            RaiseEvent BeforeRowActivate(Me, New RowEventArgs(neu))
             RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
             If m_aktiv Is neu Then PerformAction(UltraGridAction.ActivateCell)
             Return True

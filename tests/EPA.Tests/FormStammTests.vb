@@ -8,7 +8,7 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class FormStammTests
 
-    Private Shared Function Oeffnen(ByVal intTab As Integer) As formstamm
+    Friend Shared Function Oeffnen(ByVal intTab As Integer) As formstamm
         TestDb.Frisch()
         Dim frm As New formstamm
         frm.Show()
