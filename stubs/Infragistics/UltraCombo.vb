@@ -31,7 +31,9 @@ Namespace Infragistics.Win.UltraWinGrid
             Return Layout.Rows.Zeilen()
         End Function
 
+        ''' <summary>A member may name its table first ("Table.Column").</summary>
         Private Function Feld(ByVal zeile As UltraGridRow, ByVal member As String) As Object
+            member = member.Substring(member.LastIndexOf("."c) + 1)
             If member = "" Then
                 Dim drv As DataRowView = TryCast(zeile.Objekt, DataRowView)
                 Return If(drv Is Nothing, zeile.Objekt, drv(0))
