@@ -32,6 +32,8 @@ Namespace Global.System.Data.OleDb
             Dim tbl As DataTable = r.GetSchemaTable()
             For Each z As DataRow In tbl.Rows
                 If z("DataType") Is GetType(Long) Then z("DataType") = GetType(Integer)
+                ' Yes/No columns take a NULL and store No (NOT NULL ON CONFLICT REPLACE DEFAULT 0 in the scripts)
+                If z("DataType") Is GetType(Boolean) Then z("AllowDBNull") = True
             Next
             Return tbl
         End Function
