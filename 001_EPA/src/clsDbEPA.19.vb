@@ -519,7 +519,7 @@ Partial Public Class clsDbEPA
 
         Try
             Dim sqlQuery As String = "SELECT IDTeilarbeit, TeilarbeitArtID, LohnformID, EinsatzID, Flaechenanteil_pz, " & _
-                " BegrenzungsartID, Begrenzung, BaID, SeilTarifID, StckTarifID, ZeitTarifID FROM M6Teilarbeit " & _
+                " BegrenzungsartID, Begrenzung, BaID, SeilTarifID, StckTarifID, ZeitTarifID, UnternehmerZu_pz, MwSt_pz FROM M6Teilarbeit " & _
                 "WHERE (IDHieb = ? ) " & _
                 "ORDER BY IDTeilarbeit ; "
 
@@ -539,9 +539,9 @@ Partial Public Class clsDbEPA
                     objTeilarbeit = New clsTeilarbeit
                     With objTeilarbeit
 
-                        ' Every column is read with GetInt16, so each one must be a 16-bit integer
-                        ' column, including Flaechenanteil_pz and Begrenzung. Any other type
-                        ' throws, and the list keeps only the rows read up to that point.
+                        ' The columns up to ZeitTarifID are read with GetInt16, so each must be a
+                        ' 16-bit integer column, including Flaechenanteil_pz and Begrenzung. Any
+                        ' other type throws, and the list keeps only the rows read up to that point.
                         If Not dbRdr.IsDBNull(0) Then .ID = dbRdr.GetInt16(0)
                         If Not dbRdr.IsDBNull(1) Then .TeilarbeitArtID = dbRdr.GetInt16(1)
                         If Not dbRdr.IsDBNull(2) Then .LohnformID = dbRdr.GetInt16(2)
@@ -553,6 +553,8 @@ Partial Public Class clsDbEPA
                         If Not dbRdr.IsDBNull(8) Then .TarifIDSeil = dbRdr.GetInt16(8)
                         If Not dbRdr.IsDBNull(9) Then .TarifIDStueck = dbRdr.GetInt16(9)
                         If Not dbRdr.IsDBNull(10) Then .TarifIDZeit = dbRdr.GetInt16(10)
+                        If Not dbRdr.IsDBNull(11) Then .ZuschlagUnternehmer_pz = dbRdr.GetFloat(11)
+                        If Not dbRdr.IsDBNull(12) Then .MwSt_pz = dbRdr.GetFloat(12)
 
 
                         ' Items are appended to the caller's list, which is not cleared first.

@@ -117,7 +117,7 @@ Partial Public Class clsDbEPA
 
         Try
             strSQLTeilarbeitString = "SELECT IDTeilarbeit, TeilarbeitArtID, LohnformID, EinsatzID, Flaechenanteil_pz, " & _
-                                     " BegrenzungsartID, Begrenzung, BaID, SeilTarifID, StckTarifID, ZeitTarifID " & _
+                                     " BegrenzungsartID, Begrenzung, BaID, SeilTarifID, StckTarifID, ZeitTarifID, UnternehmerZu_pz, MwSt_pz " & _
                                      "FROM M6Teilarbeit " & _
                                      "WHERE (IDHieb = ? AND IDTeilarbeit = ? ) "
 
@@ -153,6 +153,8 @@ Partial Public Class clsDbEPA
                     If Not Reader.IsDBNull(8) Then .TarifIDSeil = Reader.GetInt16(8)
                     If Not Reader.IsDBNull(9) Then .TarifIDStueck = Reader.GetInt16(9)
                     If Not Reader.IsDBNull(10) Then .TarifIDZeit = Reader.GetInt16(10)
+                    If Not Reader.IsDBNull(11) Then .ZuschlagUnternehmer_pz = Reader.GetFloat(11)
+                    If Not Reader.IsDBNull(12) Then .MwSt_pz = Reader.GetFloat(12)
                 End With
             End If
 

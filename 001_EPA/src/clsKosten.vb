@@ -15,6 +15,7 @@ Public Class clsKosten
 
         Public Sub New(ByVal oTeilarbeit As clsTeilarbeit)
             Teilarbeit = oTeilarbeit
+            ZuschlagUnternehmer_pz = oTeilarbeit.ZuschlagUnternehmer_pz
         End Sub
     End Class
 

@@ -154,9 +154,8 @@ Partial Public Class clsM6
                         .FlagTaVolumen = False  'Default setzen
                     End If
 
-                    ' Unit 1 has no case here, so the saw time keeps the duration computed above.
                     Select Case oKosten.EinheitID
-                        Case 2, 9 'efm/Masse ohne Rinde
+                        Case 1, 2, 9 'efm/Masse ohne Rinde
                             locZufktGeneral = locLeistung * locMPFrm / 60
                         Case 8 'Masse mit Rinde
                             locZufktGeneral = locLeistung * result.TAVolumen_EfmmR / 60

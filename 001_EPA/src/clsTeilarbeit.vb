@@ -19,6 +19,7 @@ Public Class clsTeilarbeit
     Public TarifIDStueck As Short
     Public TarifIDZeit As Short
     Public MwSt_pz As Single
+    Public ZuschlagUnternehmer_pz As Single
     Public DatenVeraendert As Boolean
 
     Private mhtLose As New Specialized.OrderedDictionary
