@@ -265,19 +265,25 @@ Namespace Infragistics.Win.UltraWinGrid
             Return Not e.Cancel
         End Function
 
-        ''' <summary>Writes a changed row into its table and raises AfterRowUpdate.</summary>
-        Private Sub ZeileSchreiben(ByVal zeile As UltraGridRow)
-            If Not Geaendert(zeile) Then Return
+        ''' <summary>Writes a changed row into its table and raises AfterRowUpdate. When the table refuses
+        ''' a value (a missing required value, a duplicate key) the row stays as it is: the user is
+        ''' shown why (benutzer), code gets the exception.</summary>
+        Private Function ZeileSchreiben(ByVal zeile As UltraGridRow, ByVal benutzer As Boolean) As Boolean
+            If Not Geaendert(zeile) Then Return True
             Dim drv As DataRowView = TryCast(zeile.Objekt, DataRowView)
-            If drv IsNot Nothing AndAlso (drv.IsNew OrElse drv.IsEdit) Then drv.EndEdit()
+            Try
+                If drv IsNot Nothing AndAlso (drv.IsNew OrElse drv.IsEdit) Then drv.EndEdit()
+            Catch ex As Exception When benutzer
+                MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return False
+            End Try
             zeile.Geaendert = False
             RaiseEvent AfterRowUpdate(Me, New RowEventArgs(zeile))
-        End Sub
-
-        Private Function ZeileAbschliessen(ByVal zeile As UltraGridRow) As Boolean
-            If Not ZeilePruefen(zeile) Then Return False
-            ZeileSchreiben(zeile)
             Return True
+        End Function
+
+        Private Function ZeileAbschliessen(ByVal zeile As UltraGridRow, Optional ByVal benutzer As Boolean = False) As Boolean
+            Return ZeilePruefen(zeile) AndAlso ZeileSchreiben(zeile, benutzer)
         End Function
 
         ''' <summary>Adds a row to the active row's band (band 0 without one) and makes it active.</summary>
@@ -293,6 +299,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 m_intern -= 1
             End Try
             Dim neu As UltraGridRow = m_layout.Zeile(band, cm.Current, Nothing)
+            For Each s As UltraGridColumn In band.Columns.Liste
+                If s.DefaultCellValue IsNot Nothing AndAlso band.Tabelle.Columns.Contains(s.Key) Then neu.Cells(s.Key).Value = s.DefaultCellValue
+            Next
             m_aktiv = neu
             RaiseEvent AfterRowInsert(Me, New RowEventArgs(neu))
             RaiseEvent BeforeRowActivate(Me, New RowEventArgs(neu))
@@ -436,12 +445,11 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim z As UltraGridRow = m_layout.Zeile(a.Band, a.CurrentRow.DataBoundItem, Nothing)
             If z Is m_aktiv Then Return
             Dim alt As UltraGridRow = m_aktiv
-            If alt IsNot Nothing AndAlso Not ZeilePruefen(alt) Then
-                ' BeforeRowUpdate cancelled: the user is taken back to the row
+            If alt IsNot Nothing AndAlso Not ZeileAbschliessen(alt, True) Then
+                ' BeforeRowUpdate cancelled or the table refused the row: the user is taken back to it
                 If IsHandleCreated Then BeginInvoke(New Action(Of UltraGridRow)(AddressOf Zeigen), alt)
                 Return
             End If
-            If alt IsNot Nothing Then ZeileSchreiben(alt)
             If a.Band.Index = 0 AndAlso m_ansichten.Count > 1 Then RaiseEvent BeforeRowExpanded(Me, New CancelableRowEventArgs(z))
             If z Is m_aktiv Then Return
             RaiseEvent BeforeRowActivate(Me, New RowEventArgs(z))
@@ -485,7 +493,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         ''' <summary>Leaving the grid writes the active row (update on lost focus).</summary>
         Protected Overrides Sub OnLeave(ByVal e As EventArgs)
-            If m_aktiv IsNot Nothing Then ZeileAbschliessen(m_aktiv)
+            If m_aktiv IsNot Nothing Then ZeileAbschliessen(m_aktiv, True)
             MyBase.OnLeave(e)
         End Sub
 

@@ -22,6 +22,10 @@ Public Class InfragisticsTests
             Assert.Equal(0, CInt(neu.Cells("HerkunftID").Value))
             Assert.False(CBool(neu.Cells("WZPreisKZ").Value))
             neu.Cells("Baumart").Value = 6
+            ' the yes/no fields a user ticks or clears (the table takes no empty one)
+            neu.Cells("FlagDPreis").Value = False
+            neu.Cells("INAKT").Value = False
+            neu.Cells("WZUsed").Value = False
             neu.Cells("Sortiment").Value = "Buche Brennholz"
             frm.ugrPreise.ActiveRow = frm.ugrPreise.Rows(0)
 
@@ -34,13 +38,22 @@ Public Class InfragisticsTests
         End Try
     End Sub
 
-    ''' <summary>Choosing a time-wage tariff shows only its worker and count figures (the previous
-    ''' tariff's filter is replaced) and switches to the input its time unit needs.</summary>
+    ''' <summary>The work type chooses which time-wage tariffs are offered; a tariff shows only its
+    ''' worker and count figures (the previous tariff's filter is replaced) and its time unit switches
+    ''' between worker and count input.</summary>
     <Fact>
-    Public Sub Zeittarif_FiltertArbeiterUndAnzahl_UndWaehltDieEingabe()
+    Public Sub Teilarbeit_BietetZeittarife_TarifFiltertArbeiterUndAnzahl()
         Dim frm As formstamm = FormStammTests.Oeffnen(4)
         Try
+            ' forwarding is not motor-manual work: only the tariff without motor-manual work
+            frm.ucbTA.Value = 50
+            Assert.Equal(1, frm.ucbLZ.Rows.Count)
+            frm.ucbLZ.Value = "Fällen und Aufarbeiten motormanuell"
             Assert.Equal(5, frm.ucbArbeiter.Rows.Count)
+            Assert.Equal(1, CInt(frm.ucbLEH.Value))
+
+            frm.ucbTA.Value = 10
+            Assert.Equal(1, frm.ucbLZ.Rows.Count)
             frm.ucbLZ.Value = "Rücken mit Forwarder"
             Assert.Equal(3, frm.ucbArbeiter.Rows.Count)
             Assert.Equal(3, frm.ucbAnzahl.Rows.Count)
@@ -48,13 +61,18 @@ Public Class InfragisticsTests
                 Assert.Equal(2, CInt(zeile.Cells("IDTarifNr").Value))
             Next
             Assert.Equal(frm.ucbLZ.ActiveRow.Cells("BezugEinheit").Value, frm.lblBezug.Text)
-            ' the tariff's time unit 11 is a motor-manual one: worker input instead of count input
+            ' time unit 11 is a motor-manual one: worker input
             Assert.Equal(11, CInt(frm.ucbLEH.Value))
             Assert.True(frm.ucbArbeiter.Visible)
             Assert.False(frm.ucbAnzahl.Visible)
 
+            frm.ucbTA.Value = 50
             frm.ucbLZ.Value = "Fällen und Aufarbeiten motormanuell"
-            Assert.Equal(5, frm.ucbArbeiter.Rows.Count)
+            Assert.Equal(5, frm.ucbAnzahl.Rows.Count)
+            ' time unit 1 is a manual one: count input
+            Assert.Equal(1, CInt(frm.ucbLEH.Value))
+            Assert.True(frm.ucbAnzahl.Visible)
+            Assert.False(frm.ucbArbeiter.Visible)
         Finally
             frm.Close()
         End Try
