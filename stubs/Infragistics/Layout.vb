@@ -157,17 +157,42 @@ Namespace Infragistics.Win.UltraWinGrid
             Return Pfad(band.ParentBand) & "." & band.Relation.RelationName
         End Function
 
+        ''' <summary>The CurrencyManager of a band. Nothing while a list its path runs through has no
+        ''' current row: a child list is made only under a current parent row (Mono's BindingContext
+        ''' throws otherwise).</summary>
         Friend Function Manager(ByVal band As UltraGridBand) As CurrencyManager
             If Quelle Is Nothing Then Return Nothing
             Dim bc As BindingContext = If(Besitzer Is Nothing, Nothing, Besitzer.BindingKontext())
-            If bc Is Nothing Then bc = m_leer
-            Return TryCast(bc(Quelle, Pfad(band)), CurrencyManager)
+            Return Manager(If(bc, m_leer), Pfad(band))
+        End Function
+
+        Private Function Manager(ByVal bc As BindingContext, ByVal pfad As String) As CurrencyManager
+            Dim i As Integer = pfad.LastIndexOf("."c)
+            If i > 0 AndAlso Not bc.Contains(Quelle, pfad) Then
+                Dim eltern As CurrencyManager = Manager(bc, pfad.Substring(0, i))
+                If eltern Is Nothing OrElse eltern.Position < 0 Then Return Nothing
+            End If
+            Return TryCast(bc(Quelle, pfad), CurrencyManager)
+        End Function
+
+        ''' <summary>The tables a band's member path runs through (where new rows may let it bind).</summary>
+        Friend Function PfadTabellen(ByVal band As UltraGridBand) As List(Of DataTable)
+            Dim erg As New List(Of DataTable)
+            Dim teile() As String = Pfad(band).Split("."c)
+            For i As Integer = 1 To teile.Length - 1
+                Dim t As DataTable = Tabelle(Quelle, String.Join(".", teile, 0, i))
+                If t IsNot Nothing Then erg.Add(t)
+            Next
+            Return erg
         End Function
 
         ''' <summary>The bound list of a band: the top list, or the child rows of a parent row.</summary>
         Friend Function Liste(ByVal band As UltraGridBand, ByVal eltern As UltraGridRow) As IList
             If Quelle Is Nothing OrElse band.Tabelle Is Nothing Then Return New ArrayList()
-            If eltern Is Nothing Then Return Manager(band).List
+            If eltern Is Nothing Then
+                Dim cm As CurrencyManager = Manager(band)
+                Return If(cm Is Nothing, New ArrayList(), cm.List)
+            End If
             Dim drv As DataRowView = TryCast(eltern.Objekt, DataRowView)
             If drv Is Nothing OrElse band.Relation Is Nothing Then Return New ArrayList()
             Return drv.CreateChildView(band.Relation)

@@ -78,12 +78,18 @@ Namespace Infragistics.Win.UltraWinGrid
 
         ' ---- the DataGridViews, one per band ----
 
+        Private ReadOnly m_pfadTabellen As New List(Of DataTable)
+
         Private Sub AnsichtenAufbauen()
             For Each a As BandAnsicht In m_ansichten
                 Controls.Remove(a)
                 a.Dispose()
             Next
             m_ansichten.Clear()
+            For Each t As DataTable In m_pfadTabellen
+                RemoveHandler t.RowChanged, AddressOf PfadZeileNeu
+            Next
+            m_pfadTabellen.Clear()
             ' unbound, the grid shows the columns the designer gave its first band
             Dim bands As List(Of UltraGridBand) = m_layout.BandListe()
             If m_quelle Is Nothing Then bands = bands.GetRange(0, 1)
@@ -97,16 +103,40 @@ Namespace Infragistics.Win.UltraWinGrid
                 End If
                 m_ansichten.Add(a)
                 Controls.Add(a)
-                If m_quelle Is Nothing Then
+                If Not AnsichtBinden(a) Then
                     For Each s As UltraGridColumn In b.Columns.Liste
                         a.Columns.Add(New DataGridViewTextBoxColumn With {.Name = s.Key, .DataPropertyName = s.Key})
                     Next
-                Else
-                    a.DataSource = m_quelle
-                    a.DataMember = m_layout.Pfad(b)
+                    If m_quelle IsNot Nothing Then
+                        For Each t As DataTable In m_layout.PfadTabellen(b)
+                            If Not m_pfadTabellen.Contains(t) Then
+                                m_pfadTabellen.Add(t)
+                                AddHandler t.RowChanged, AddressOf PfadZeileNeu
+                            End If
+                        Next
+                    End If
                 End If
             Next
             m_ansichten(0).BringToFront()
+        End Sub
+
+        ''' <summary>Binds a view to its band's list; False while that list cannot be made yet.</summary>
+        Private Function AnsichtBinden(ByVal a As BandAnsicht) As Boolean
+            If m_quelle Is Nothing OrElse m_layout.Manager(a.Band) Is Nothing Then Return False
+            a.Columns.Clear()
+            a.DataSource = m_quelle
+            a.DataMember = m_layout.Pfad(a.Band)
+            Return True
+        End Function
+
+        ''' <summary>A row in a table on a waiting view's path: the views that can be bound now are bound.</summary>
+        Private Sub PfadZeileNeu(ByVal sender As Object, ByVal e As DataRowChangeEventArgs)
+            If e.Action <> DataRowAction.Add Then Return
+            Dim gebunden As Boolean = False
+            For Each a As BandAnsicht In m_ansichten
+                If a.DataSource Is Nothing AndAlso AnsichtBinden(a) Then gebunden = True
+            Next
+            If gebunden Then LayoutGeaendert()
         End Sub
 
         Private Function Ansicht(ByVal band As UltraGridBand) As BandAnsicht
