@@ -201,7 +201,7 @@ Partial Public Class formVork
                 dsvork.Relations.Add(myDataRelation)
             End If
 
-            ' The relations and all control bindings are created only on the first load. Later
+            ' The relations and all control bindings are created only once. Later
             ' loads refill the same DataTable objects, so the relations stay valid. Adding a
             ' second binding to the same control property would throw.
             If Not dsvork.Relations.Contains("M3GueteBHDM3GueteStamm") Then
@@ -220,6 +220,10 @@ Partial Public Class formVork
                 ' M3GueteStamm rows with those four values.
                 myDataRelation = New DataRelation("M3GueteBHDM3GueteStamm", parentCol3, childCol3)
                 dsvork.Relations.Add(myDataRelation)
+            End If
+            ' Mono's BindingContext binds a path through a relation only while the parent table has
+            ' a current row, so the bindings wait for the first load with a species-collective.
+            If ugrGute.DataSource Is Nothing AndAlso dsvork.Tables("M2BaKoll").Rows.Count > 0 Then
                 ' The grid and the editors below all use dsvork with paths starting at M2BaKoll.
                 ' BindingContext compares data members without regard to case, so "M2BAKoll" and
                 ' "M2BaKoll" share one position and the editors follow the grid's current row.
