@@ -236,6 +236,7 @@ Module modM2
         Try
             Sng_mittSL = myBaKoll.MittHoehe * myBaKoll.SL * 0.01
             Sng_mittSL = Int(Sng_mittSL * 10 + 0.5) * 0.1
+            myBaKoll.SL = Sng_mittSL
 
             For i = 0 To arlModell.Count - 1
                 myModellBaum = CType(arlModell.Item(i), clsGlobal.ModellBaum)
