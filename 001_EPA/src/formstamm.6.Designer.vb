@@ -23,6 +23,13 @@ Partial Class formstamm
         Dim ucolGute0IDHerkunft As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDHerkunft")
         Dim ucolGute0IDBa As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDBa")
         Dim ucolGute0IDGQual As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDGQual")
+        Dim ugbGute1 As Infragistics.Win.UltraWinGrid.UltraGridBand = New Infragistics.Win.UltraWinGrid.UltraGridBand("Vor3GueteQualBAVor3GueteIL", 0)
+        Dim ugbGute2 As Infragistics.Win.UltraWinGrid.UltraGridBand = New Infragistics.Win.UltraWinGrid.UltraGridBand("Vor3GueteQualBAVor3GueteBHD", 0)
+        Dim ucolGute2IDHerkunft As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDHerkunft")
+        Dim ucolGute2IDBa As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDBa")
+        Dim ucolGute2IDGQual As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDGQual")
+        Dim ucolGute2IDBHD As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDBHD")
+        Dim ugbGute3 As Infragistics.Win.UltraWinGrid.UltraGridBand = New Infragistics.Win.UltraWinGrid.UltraGridBand("Vor3GueteBHDVor3GueteStamm", 2)
         Dim ugbGutIL0 As Infragistics.Win.UltraWinGrid.UltraGridBand = New Infragistics.Win.UltraWinGrid.UltraGridBand("Vor3GueteQualBAVor3GueteIL", -1)
         Dim ucolGutIL0IDHerkunft As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDHerkunft")
         Dim ucolGutIL0IDBa As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDBa")
@@ -58,6 +65,7 @@ Partial Class formstamm
         Dim ucolPreise2IDPreis As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDPreis")
         Dim ucolPreise2Abschlagstyp As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("Abschlagstyp")
         Dim ucolPreise2Abschlag As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("Abschlag")
+        Dim ugbVerf1 As Infragistics.Win.UltraWinGrid.UltraGridBand = New Infragistics.Win.UltraWinGrid.UltraGridBand("VerfahrenTeilarbeit", 0)
         Dim ugbVerf0 As Infragistics.Win.UltraWinGrid.UltraGridBand = New Infragistics.Win.UltraWinGrid.UltraGridBand("Vor6Verfahren", -1)
         Dim ucolVerf0Datum As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("Datum")
         Dim ucolVerf0IDVerfahren As Infragistics.Win.UltraWinGrid.UltraGridColumn = New Infragistics.Win.UltraWinGrid.UltraGridColumn("IDVerfahren")
@@ -607,6 +615,17 @@ Partial Class formstamm
         ucolGute0IDGQual.Header.Caption = "Qualität"
         ugbGute0.Columns.AddRange(New Object() {ucolGute0IDHerkunft, ucolGute0IDBa, ucolGute0IDGQual})
         Me.ugrGute.DisplayLayout.BandsSerializer.Add(ugbGute0)
+        ' the grid shows the diameter classes under each grade; IL shares and collectives have their own fields
+        ugbGute1.Hidden = True
+        Me.ugrGute.DisplayLayout.BandsSerializer.Add(ugbGute1)
+        ucolGute2IDHerkunft.Hidden = True
+        ucolGute2IDBa.Hidden = True
+        ucolGute2IDGQual.Hidden = True
+        ucolGute2IDBHD.Header.Caption = "BHD (cm)"
+        ugbGute2.Columns.AddRange(New Object() {ucolGute2IDHerkunft, ucolGute2IDBa, ucolGute2IDGQual, ucolGute2IDBHD})
+        Me.ugrGute.DisplayLayout.BandsSerializer.Add(ugbGute2)
+        ugbGute3.Hidden = True
+        Me.ugrGute.DisplayLayout.BandsSerializer.Add(ugbGute3)
         Me.ugrGute.DisplayLayout.Override.AllowAddNew = Infragistics.Win.UltraWinGrid.AllowAddNew.No
         Me.ugrGute.DisplayLayout.Override.AllowDelete = Infragistics.Win.DefaultableBoolean.False
         Me.ugrGute.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
@@ -866,7 +885,7 @@ Partial Class formstamm
         '
         Me.lblTeilk.Location = New System.Drawing.Point(4, 4)
         Me.lblTeilk.Name = "lblTeilk"
-        Me.lblTeilk.Size = New System.Drawing.Size(90, 17)
+        Me.lblTeilk.Size = New System.Drawing.Size(44, 17)
         Me.lblTeilk.TabIndex = 0
         Me.lblTeilk.Text = "Teilk."
         Me.Panel1.Controls.Add(Me.lblTeilk)
@@ -2277,6 +2296,9 @@ Partial Class formstamm
         ucolVerf0IDHerkunft.Header.Caption = "Forstamt"
         ugbVerf0.Columns.AddRange(New Object() {ucolVerf0Datum, ucolVerf0IDVerfahren, ucolVerf0Verfahrensname, ucolVerf0Bemerkung, ucolVerf0IDHerkunft})
         Me.ugrVerf.DisplayLayout.BandsSerializer.Add(ugbVerf0)
+        ' the work steps of the chosen procedure show in ugrTA
+        ugbVerf1.Hidden = True
+        Me.ugrVerf.DisplayLayout.BandsSerializer.Add(ugbVerf1)
         Me.ugrVerf.DisplayLayout.Override.AllowAddNew = Infragistics.Win.UltraWinGrid.AllowAddNew.TemplateOnBottom
         Me.ugrVerf.DisplayLayout.Override.AllowDelete = Infragistics.Win.DefaultableBoolean.True
         Me.ugrVerf.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.True

@@ -105,6 +105,12 @@ Namespace Infragistics.Win.UltraWinGrid
             e.Cancel = True
         End Sub
 
+        ''' <summary>Columns the binding makes anew (also when the list is reset) take the band's settings.</summary>
+        Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
+            MyBase.OnDataBindingComplete(e)
+            m_grid.LayoutGeaendert()
+        End Sub
+
         Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
             MyBase.OnCurrentCellChanged(e)
             m_grid.AnsichtZeileGewechselt(Me, False)

@@ -45,6 +45,9 @@ Namespace Infragistics.Win
                 If x Is b Then drin = True
             Next
             If Not drin Then Return
+            ' a binding taken out stays joined to its list in Mono: it passes no values any more
+            b.ControlUpdateMode = ControlUpdateMode.Never
+            b.DataSourceUpdateMode = DataSourceUpdateMode.Never
             bindings.Remove(b)
             bindings.Add(New Binding(b.PropertyName, b.DataSource, pfad, b.FormattingEnabled, b.DataSourceUpdateMode))
         End Sub

@@ -158,21 +158,39 @@ Namespace Infragistics.Win.UltraWinGrid
         End Function
 
         ''' <summary>The CurrencyManager of a band. Nothing while a list its path runs through has no
-        ''' current row: a child list is made only under a current parent row (Mono's BindingContext
-        ''' throws otherwise).</summary>
+        ''' current row: Mono makes a child list only under a current parent row.</summary>
         Friend Function Manager(ByVal band As UltraGridBand) As CurrencyManager
             If Quelle Is Nothing Then Return Nothing
-            Dim bc As BindingContext = If(Besitzer Is Nothing, Nothing, Besitzer.BindingKontext())
-            Return Manager(If(bc, m_leer), Pfad(band))
+            Dim ziel As KeyValuePair(Of Object, String) = Me.Ziel(band)
+            If ziel.Key Is Nothing Then Return Nothing
+            Return TryCast(Kontext()(ziel.Key, ziel.Value), CurrencyManager)
         End Function
 
-        Private Function Manager(ByVal bc As BindingContext, ByVal pfad As String) As CurrencyManager
+        Private Function Kontext() As BindingContext
+            Dim bc As BindingContext = If(Besitzer Is Nothing, Nothing, Besitzer.BindingKontext())
+            Return If(bc, m_leer)
+        End Function
+
+        ''' <summary>The data source and member a band's list is bound through (no source while it
+        ''' cannot be made yet). A path one relation below the table is Mono's related list, which
+        ''' the form's own bindings share; a deeper one is a KindListe, as Mono's related list of a
+        ''' related list throws when its parent list becomes empty.</summary>
+        Friend Function Ziel(ByVal band As UltraGridBand) As KeyValuePair(Of Object, String)
+            Return Ziel(Kontext(), Pfad(band))
+        End Function
+
+        Private Function Ziel(ByVal bc As BindingContext, ByVal pfad As String) As KeyValuePair(Of Object, String)
             Dim i As Integer = pfad.LastIndexOf("."c)
-            If i > 0 AndAlso Not bc.Contains(Quelle, pfad) Then
-                Dim eltern As CurrencyManager = Manager(bc, pfad.Substring(0, i))
-                If eltern Is Nothing OrElse eltern.Position < 0 Then Return Nothing
+            If i < 0 Then Return New KeyValuePair(Of Object, String)(Quelle, pfad)
+            Dim oben As KeyValuePair(Of Object, String) = Ziel(bc, pfad.Substring(0, i))
+            If oben.Key Is Nothing Then Return oben
+            Dim eltern As CurrencyManager = TryCast(bc(oben.Key, oben.Value), CurrencyManager)
+            If pfad.IndexOf("."c) = i Then
+                If Not bc.Contains(Quelle, pfad) AndAlso (eltern Is Nothing OrElse eltern.Position < 0) Then Return Nothing
+                Return New KeyValuePair(Of Object, String)(Quelle, pfad)
             End If
-            Return TryCast(bc(Quelle, pfad), CurrencyManager)
+            Dim rel As DataRelation = Tabelle(Quelle, pfad.Substring(0, i)).ChildRelations(pfad.Substring(i + 1))
+            Return New KeyValuePair(Of Object, String)(KindListe.Holen(bc, Quelle, pfad, eltern, rel).Ansicht, "")
         End Function
 
         ''' <summary>The tables a band's member path runs through (where new rows may let it bind).</summary>

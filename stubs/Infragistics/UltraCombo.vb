@@ -323,26 +323,43 @@ Namespace Infragistics.Win.UltraWinGrid
 
         ''' <summary>Fills the list from the bound, filtered rows and finds the value's row in it again.</summary>
         Private Sub Fuellen()
+            Dim neu As Boolean = False
             m_intern += 1
             Try
                 Eintraege(m_liste.Zeilen())
                 Dim cm As CurrencyManager = If(SyncWithCurrencyManager, m_liste.Layout.Manager(m_liste.Layout.BandListe()(0)), Nothing)
                 If cm IsNot m_sync Then
-                    If m_sync IsNot Nothing Then RemoveHandler m_sync.PositionChanged, AddressOf SyncPosition
+                    If m_sync IsNot Nothing Then
+                        RemoveHandler m_sync.PositionChanged, AddressOf SyncPosition
+                        RemoveHandler m_sync.CurrentChanged, AddressOf SyncPosition
+                    End If
                     m_sync = cm
-                    If m_sync IsNot Nothing Then AddHandler m_sync.PositionChanged, AddressOf SyncPosition
+                    If m_sync IsNot Nothing Then
+                        AddHandler m_sync.PositionChanged, AddressOf SyncPosition
+                        AddHandler m_sync.CurrentChanged, AddressOf SyncPosition
+                        neu = True
+                    End If
                 End If
                 Anzeigen()
             Finally
                 m_intern -= 1
             End Try
+            ' a combo joined to a list takes its current row
+            If neu Then SyncPosition(m_sync, EventArgs.Empty)
         End Sub
 
-        ''' <summary>With SyncWithCurrencyManager the combo follows the position of the list it is bound to.</summary>
+        ''' <summary>With SyncWithCurrencyManager the combo follows the current row of the list it is
+        ''' bound to (also when the list is filled anew); an empty list leaves it without a value.</summary>
         Private Sub SyncPosition(ByVal sender As Object, ByVal e As EventArgs)
-            If m_intern > 0 OrElse m_sync.Position < 0 Then Return
+            If m_intern > 0 Then Return
+            If m_sync.Position < 0 OrElse m_sync.Position >= m_sync.Count Then
+                If m_sync.Count = 0 Then WertSetzen(Nothing, Nothing, True)
+                Return
+            End If
             Dim z As UltraGridRow = m_liste.Layout.Zeile(m_liste.Layout.BandListe()(0), m_sync.Current, Nothing)
-            If z IsNot m_liste.Aktiv AndAlso m_zeilen.Contains(z) Then WertSetzen(m_liste.Wert(z), z, True)
+            If z Is m_liste.Aktiv Then Return
+            If Not m_zeilen.Contains(z) Then Eintraege(m_liste.Zeilen())
+            If m_zeilen.Contains(z) Then WertSetzen(m_liste.Wert(z), z, True)
         End Sub
 
         Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)

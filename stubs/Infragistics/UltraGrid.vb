@@ -123,9 +123,10 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>Binds a view to its band's list; False while that list cannot be made yet.</summary>
         Private Function AnsichtBinden(ByVal a As BandAnsicht) As Boolean
             If m_quelle Is Nothing OrElse m_layout.Manager(a.Band) Is Nothing Then Return False
+            Dim ziel As KeyValuePair(Of Object, String) = m_layout.Ziel(a.Band)
             a.Columns.Clear()
-            a.DataSource = m_quelle
-            a.DataMember = m_layout.Pfad(a.Band)
+            a.DataSource = ziel.Key
+            a.DataMember = ziel.Value
             Return True
         End Function
 

@@ -1,3 +1,4 @@
+Imports Infragistics.Win.UltraWinGrid
 Imports System.Data.Common
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -91,5 +92,76 @@ Public Class FormStammTests
             frm.Close()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Gueten_BrowseNewGradeWithILAndCollectives_EditAndDelete()
+        Dim frm As formstamm = Oeffnen(1)
+        Try
+            Const strStamm As String = "SELECT COUNT(*) FROM Vor3GueteStamm WHERE IDHerkunft = 0 AND IDBa = 1 AND IDGQual = 1 AND IDBHD = 40"
+            ' browsing shows the collectives of the first grade's diameter class
+            Assert.Equal(999, CInt(frm.ucbGutBHD.Value))
+            Assert.Equal(70, CInt(frm.ucbePr1.Value))
+            Assert.Equal(2, CInt(frm.ucbgut11.Value))
+
+            Rufe(frm, "btnNewtbpgbasgut_Click")
+            Assert.True(frm.ucbgutban.Visible And frm.btnIL.Visible And Not frm.grpTeilkoll.Enabled)
+            frm.ucbgutban.Value = 1
+            frm.ucbgutQualn.Value = 1
+            Rufe(frm, "ucbgutQualn_AfterCloseUp")
+            frm.uneBHD.Value = 40
+            frm.ucbePr1.Value = 60 : frm.ucbgut11.Value = 2 : frm.ucbelang11.Value = 4
+            frm.ucbePr2.Value = 40 : frm.ucbgut21.Value = 3
+            ' the shares may add up to exactly 100 %
+            Assert.True(Rufe(frm, "proofsumteilkoll"))
+            Rufe(frm, "btnIL_Click")
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor3GueteQualBA WHERE IDHerkunft = 0 AND IDBa = 1 AND IDGQual = 1"))
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor3GueteBHD WHERE IDHerkunft = 0 AND IDBa = 1 AND IDGQual = 1 AND IDBHD = 40"))
+            Assert.Equal(1, Anzahl(strStamm & " AND IDGueteKoll = 1 AND GueteID1 = 2 AND Laenge1_m = 4 AND StammAnt_PZ = 60"))
+            ' the grid and the selection combos follow the new grade
+            Assert.Equal(40, CInt(frm.ucbGutBHD.Value))
+            Assert.Equal(60, CInt(frm.ucbePr1.Value))
+
+            ' an IL share of the new grade, saved on leaving the row; 100 % is allowed
+            frm.ugrGutIL.PerformAction(UltraGridAction.AppendRow)
+            frm.ugrGutIL.ActiveRow.Cells("IDGuete").Value = 5
+            frm.ugrGutIL.ActiveRow.Cells("StammAnt_pz").Value = 100
+            Rufe(frm, "proofIL")
+            Assert.Null(GetType(formstamm).GetField("cbadcell", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm))
+            frm.ugrGutIL.ActiveRow = Nothing
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor3GueteIL WHERE IDBa = 1 AND IDGQual = 1 AND IDGuete = 5 AND StammAnt_pz = 100"))
+            Rufe(frm, "btnSavetbpgbasgut_Click")
+
+            ' editing: a share of 0 deletes its collective
+            Rufe(frm, "btnworktbpgBasGtu_Click")
+            frm.ucbePr2.Value = 0
+            Rufe(frm, "btnSavetbpgbasgut_Click")
+            Assert.Equal(1, Anzahl(strStamm))
+
+            Rufe(frm, "btnDeltbpgbasgut_Click")
+            Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor3GueteQualBA WHERE IDHerkunft = 0 AND IDBa = 1 AND IDGQual = 1"))
+            Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor3GueteIL WHERE IDBa = 1 AND IDGQual = 1"))
+            Assert.Equal(0, Anzahl(strStamm))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Teilarbeiten_NewSaveDelete()
+        Dim frm As formstamm = Oeffnen(4)
+        Try
+            Const strTA As String = "SELECT COUNT(*) FROM Vor6Teilarbeit"
+            Dim intVorher As Integer = Anzahl(strTA)
+            Rufe(frm, "btnNewtbpgArbeit_Click")
+            Rufe(frm, "btnSavetbpgArbeit_Click")
+            Assert.Equal(intVorher + 1, Anzahl(strTA))
+            frm.ugrTA.ActiveRow = frm.ugrTA.Rows(frm.ugrTA.Rows.Count - 1)
+            Rufe(frm, "btnDeltbpgArbeit_Click")
+            Assert.Equal(intVorher, Anzahl(strTA))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
 
 End Class
