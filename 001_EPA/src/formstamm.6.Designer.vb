@@ -2173,6 +2173,7 @@ Partial Class formstamm
         ucolPreise0EinheitMengeID.ValueList = Me.uddM4EHMeng
         ucolPreise0EinheitMengeID.Header.Caption = "Einheit Menge"
         ucolPreise0FlagDPreis.Header.Caption = "Detailpreis"
+        ucolPreise0FlagDPreis.DefaultCellValue = False
         ucolPreise0Dpreis.Header.Caption = "Preis"
         ucolPreise0Skontopz.Header.Caption = "Skonto %"
         ucolPreise0MwStpz.Header.Caption = "MwSt %"
@@ -2181,7 +2182,9 @@ Partial Class formstamm
         ucolPreise0IDSortiment.Hidden = True
         ucolPreise0ADRID.Hidden = True
         ucolPreise0WZUsed.Hidden = True
+        ucolPreise0WZUsed.DefaultCellValue = False
         ucolPreise0INAKT.Header.Caption = "inaktiv"
+        ucolPreise0INAKT.DefaultCellValue = False
         ucolPreise0HerkunftID.Hidden = True
         ucolPreise0WZPreisKZ.Hidden = True
         ucolPreise0Kaeufer.Header.Caption = "Käufer"

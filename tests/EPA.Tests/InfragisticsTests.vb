@@ -8,7 +8,7 @@ Imports Infragistics.Win.UltraWinGrid
 Public Class InfragisticsTests
 
     ''' <summary>A new wood price row gets the next key and its defaults from the grid's handlers,
-    ''' and leaving the row writes it to the database.</summary>
+    ''' and leaving the row writes it to the database; it can be changed again.</summary>
     <Fact>
     Public Sub Holzpreis_NeueZeileBekommtSchluessel_UndWirdBeimVerlassenGespeichert()
         Dim frm As formstamm = FormStammTests.Oeffnen(3)
@@ -22,17 +22,21 @@ Public Class InfragisticsTests
             Assert.Equal(0, CInt(neu.Cells("HerkunftID").Value))
             Assert.False(CBool(neu.Cells("WZPreisKZ").Value))
             neu.Cells("Baumart").Value = 6
-            ' the yes/no fields a user ticks or clears (the table takes no empty one)
-            neu.Cells("FlagDPreis").Value = False
-            neu.Cells("INAKT").Value = False
-            neu.Cells("WZUsed").Value = False
             neu.Cells("Sortiment").Value = "Buche Brennholz"
             frm.ugrPreise.ActiveRow = frm.ugrPreise.Rows(0)
 
             Assert.Equal(intZeilen + 1, frm.ugrPreise.Rows.Count)
             Dim cmd As Data.Common.DbCommand = clsDbEPA.DBConnection1.CreateCommand()
-            cmd.CommandText = "SELECT Sortiment FROM Vor5Holzpreise WHERE IDPreis = 5 AND HerkunftID = 0"
+            ' its yes/no fields start as No (the grid's defaults)
+            cmd.CommandText = "SELECT Sortiment FROM Vor5Holzpreise WHERE IDPreis = 5 AND HerkunftID = 0 AND FlagDPreis = 0 AND INAKT = 0 AND WZUsed = 0"
             Assert.Equal("Buche Brennholz", CStr(cmd.ExecuteScalar()))
+
+            ' the saved row is taken up and changed again
+            frm.ugrPreise.ActiveRow = neu
+            neu.Cells("Sortiment").Value = "Buche Brennholz lang"
+            frm.ugrPreise.ActiveRow = frm.ugrPreise.Rows(0)
+            cmd.CommandText = "SELECT Sortiment FROM Vor5Holzpreise WHERE IDPreis = 5"
+            Assert.Equal("Buche Brennholz lang", CStr(cmd.ExecuteScalar()))
         Finally
             frm.Close()
         End Try
