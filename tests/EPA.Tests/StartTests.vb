@@ -21,4 +21,15 @@ Public Class StartTests
         Assert.Equal(ConnectionState.Open, clsGlobal.cnnDbWork.State)
     End Sub
 
+    <Fact>
+    Public Sub Menu_OpensTheFormAndDisablesItsItemUntilItCloses()
+        TestDb.Frisch()
+        Dim frmHaupt As form1HE = Global.EPA.My.MyProject.Forms.form1HE
+        frmHaupt.FormStammEPAToolStripMenuItem.PerformClick()
+        Dim frmStammEPA As formStammEPA = Application.OpenForms.OfType(Of formStammEPA)().Single()
+        Assert.False(frmHaupt.StammdatenToolStripMenuItem.Enabled)
+        frmStammEPA.btnZurueck.PerformClick()
+        Assert.True(frmHaupt.StammdatenToolStripMenuItem.Enabled)
+    End Sub
+
 End Class
