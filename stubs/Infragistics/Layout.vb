@@ -529,9 +529,9 @@ Namespace Infragistics.Win.UltraWinGrid
             Header.VisiblePosition = visiblePosition
         End Sub
 
-        Public Sub New(ByVal key As String, ByVal visiblePosition As Integer, ByVal caption As String)
+        Public Sub New(ByVal key As String, ByVal visiblePosition As Integer, ByVal valueList As Object)
             Me.New(key, visiblePosition)
-            If caption IsNot Nothing Then Header.Caption = caption
+            m_valueList = valueList
         End Sub
 
         Public Sub New(ByVal key As String, ByVal visiblePosition As Integer, ByVal valueList As Object, ByVal sortedIndex As Integer, ByVal sortIndicator As SortIndicator, ByVal hidden As Boolean)
@@ -592,9 +592,16 @@ Namespace Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
-        ''' <summary>An UltraDropDown whose DisplayMember the cells show for their value.</summary>
+        ''' <summary>An UltraDropDown whose DisplayMember the cells show for their value; a name (as the designer
+        ''' writes it) stands for the drop-down of that name on the grid's form.</summary>
         Public Property ValueList As Object
             Get
+                Dim ctlGrid As Control = If(Band Is Nothing OrElse Band.Layout Is Nothing, Nothing, TryCast(Band.Layout.Besitzer, Control))
+                If TypeOf m_valueList Is String AndAlso ctlGrid IsNot Nothing AndAlso ctlGrid.FindForm() IsNot Nothing Then
+                    For Each ctl As Control In ctlGrid.FindForm().Controls.Find(CStr(m_valueList), True)
+                        If TypeOf ctl Is UltraDropDown Then Return ctl
+                    Next
+                End If
                 Return m_valueList
             End Get
             Set(ByVal value As Object)

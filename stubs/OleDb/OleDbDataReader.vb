@@ -3,6 +3,7 @@
 ' Int16, INT Int32, REAL Single, FLOAT Double, BIT Boolean, CURRENCY Decimal, DATETIME DateTime); Jet has no 64-bit
 ' integer, so SQLite's integer results (counts, sums) come as Int32. The typed getters convert the value.
 Imports System.Data.Common
+Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
@@ -34,6 +35,7 @@ Namespace Global.System.Data.OleDb
                 If z("DataType") Is GetType(Long) Then z("DataType") = GetType(Integer)
                 ' Yes/No columns take a NULL and store No (NOT NULL ON CONFLICT REPLACE DEFAULT 0 in the scripts)
                 If z("DataType") Is GetType(Boolean) Then z("AllowDBNull") = True
+                z("ColumnName") = GetName(CInt(z("ColumnOrdinal")))
             Next
             Return tbl
         End Function
@@ -118,12 +120,18 @@ Namespace Global.System.Data.OleDb
             Return r.GetDataTypeName(ordinal)
         End Function
 
+        ' A column read through a parenthesised join (which SQLite reads as a subquery) is named "name:n" where two of its
+        ' tables have a column of that name; Jet gives the name.
         Public Overrides Function GetName(ordinal As Integer) As String
-            Return r.GetName(ordinal)
+            Return Regex.Replace(r.GetName(ordinal), ":\d+$", "")
         End Function
 
         Public Overrides Function GetOrdinal(name As String) As Integer
-            Return r.GetOrdinal(name)
+            Dim intSpalte As Integer = r.GetOrdinal(name)
+            For i As Integer = 0 To FieldCount - 1
+                If intSpalte < 0 AndAlso String.Equals(GetName(i), name, StringComparison.OrdinalIgnoreCase) Then intSpalte = i
+            Next
+            Return intSpalte
         End Function
 
         Public Overrides Function IsDBNull(ordinal As Integer) As Boolean

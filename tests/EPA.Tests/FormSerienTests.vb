@@ -10,8 +10,9 @@ Public Class FormSerienTests
     ' Geo rows: IDObjekt; Area_ha; AreaohneBio_ha; BHEID; AltersindexID; Hangneigungsklasse; FoA98ID.
     ' BHE 1 with age index 2 has treatment type 2 and so Hiebskennung 12 (forest office 1).
     Private Const GeoDatei As String = "IDObjekt;Area;AreaohneBio;BHE;Altersindex;Hang;FoA" & vbLf & "1001;3;2;1;2;1;1" & vbLf & "1002;4;4;1;2;2;1" & vbLf
-    ' Stand rows: Kennung; Baumart; BHD; Höhe; Menge; Fläche; Beschreibung
-    Private Const BestandDatei As String = "Kennung;Baumart;BHD;Hoehe;Menge;Flaeche;Beschreibung" & vbLf & "12;1;25;22;40;3;Fichte" & vbLf & "12;6;28;24;10;3;Buche" & vbLf
+    ' Stand rows: Kennung; Baumart; BHD; Höhe; Menge; Fläche; Beschreibung; Kollektiv; Kollektivbeschreibung
+    Private Const BestandDatei As String = "Kennung;Baumart;BHD;Hoehe;Menge;Flaeche;Beschreibung;Koll;KollBeschreibung" & vbLf &
+        "12;1;25;22;40;3;Fichte;1;Hauptbestand" & vbLf & "12;6;28;24;10;3;Buche;1;Hauptbestand" & vbLf
 
     Private Shared Function Oeffnen() As formSerien
         TestDb.Frisch()
@@ -127,6 +128,8 @@ Public Class FormSerienTests
             Application.DoEvents()
             Assert.Equal(1, frm.ugrMozu.Rows.Count)
             Assert.Equal("20 - 35 cm", frm.ugrMozu.Rows(0).Cells("DuBereich").Value)
+            ' the species by name (the designer names uddBaumart as the column's value list)
+            Assert.Equal("Fichte", frm.ugrBaVoll.Rows(0).Cells("BaumartID").Text)
             frm.ugrMozu.Rows(0).Selected = True
             frm.ucbModell.Value = 9003
             frm.pbtZuweisen.PerformClick()
@@ -147,6 +150,62 @@ Public Class FormSerienTests
                 Assert.Equal(0, Zeilen("SELECT * FROM " & strTabelle & " WHERE IDSerie = ?", intSerie).Rows.Count)
             Next
             Assert.Equal(String.Empty, frm.tbSerienNr.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The series calculated from the form on a model pair with its data (the chain tests' harvest): status log, lists,
+    ''' potentials per parcel and sums per object; then shown again on a new form, and exported.
+    ''' </summary>
+    <Fact>
+    Public Sub Berechnung_PotentialeSummenAnzeigeExport()
+        ChainHieb.Speichern()
+        ChainHieb.AlsModell()
+        Dim intSerie As Integer
+        Using frm As New formSerien
+            frm.Show()
+            intSerie = NeueSerie(frm, BestandDatei)
+            frm.tabSerien.SelectedTab = frm.tabpageModellzuweisung
+            frm.btnBerechnungM.PerformClick()
+            ChainHieb.OhneMsgBox(Sub() frm.pbtBerechnung.PerformClick())
+            Assert.Contains("Start Berechnung, Bestand= 12", frm.tbStatus.Text)
+            Assert.Contains("Berechnungsende EPA", frm.tbStatus.Text)
+            Assert.Equal("", frm.tbFehlerListe.Text)
+            Assert.Contains("Bestand erhält neue HiebID=2", frm.tbHinweisListe.Text)
+            Assert.Equal(2, frm.ugrEHPoteniale.Rows.Count)
+        End Using
+        ' per new harvest (the stand and its partner) and parcel: the potential grows with the area without the
+        ' protected part (2 and 4 ha); the high price alone covers the costs
+        Dim dtPot As DataTable = Zeilen("SELECT TechPot_Gesamt_nachEV, TechPot_Gesamt_nachEV_ha, WirtPot_MpsHoch, WirtPot_MpsMittel " &
+                                        "FROM EHPotentiale WHERE IDSerie = ? ORDER BY IDHieb, IDObjekt", intSerie)
+        Assert.Equal(4, dtPot.Rows.Count)
+        Assert.True(CSng(dtPot.Rows(0)(0)) > 0)
+        Assert.Equal(2 * CSng(dtPot.Rows(0)(0)), CSng(dtPot.Rows(1)(0)), 3)
+        Assert.Equal(CSng(dtPot.Rows(0)(1)), CSng(dtPot.Rows(1)(1)), 3)
+        Assert.Equal(CSng(dtPot.Rows(0)(0)), CSng(dtPot.Rows(0)(2)), 3)
+        Assert.Equal(0, CSng(dtPot.Rows(0)(3)))
+        ' the sums per object, their forwarding productivity by the natural logarithm of the mean BHD
+        Dim dtSumme As DataTable = Zeilen("SELECT mBHDBereich, TechPot_DH_NH_nachEV_ha + TechPot_DH_LH_nachEV_ha + TechPot_NDH_NH_nachEV_ha + " &
+                                          "TechPot_NDH_LH_nachEV_ha, Zopfdurchmesser_cm, ProduktivitaetRueckTrag FROM EHResObjektSummen WHERE IDSerie = ?", intSerie)
+        Assert.Equal(4, dtSumme.Rows.Count)
+        With dtSumme.Rows(0)
+            Assert.Equal(6.171 * Math.Log(CDbl(.Item(0))) + 0.021 * CDbl(.Item(1)) + 0.268 * CDbl(.Item(2)) - 15.586, CDbl(.Item(3)), 3)
+        End With
+
+        Using frm As New formSerien
+            frm.Show()
+            frm.ucbSerienNr.Value = intSerie
+            frm.pbtAnzeigenErgebnis.PerformClick()
+            Assert.Equal(2, frm.ugrEHTheorie.Rows.Count)
+            frm.rbSumme.Checked = True
+            Assert.True(frm.dgvSummen.Visible)
+            Assert.Equal(CSng(dtPot.Rows(0)(2)) + CSng(dtPot.Rows(1)(2)), CSng(frm.dgvSummen.Rows(0).Cells("WirtPot_MpsHoch").Value), 3)
+            frm.rbWirtschaft.Checked = True
+            frm.btnExcelEPA.PerformClick()
+            Using datei As New FileStream(Path.Combine(clsDbEPA.strEXCELExportPath, "EPA_Serie" & intSerie & ".xls"), FileMode.Open)
+                Dim blatt As NPOI.SS.UserModel.ISheet = New NPOI.HSSF.UserModel.HSSFWorkbook(datei).GetSheetAt(0)
+                Assert.Equal(2, blatt.LastRowNum)
+            End Using
         End Using
     End Sub
 
