@@ -14,6 +14,7 @@ Partial Public Class formSerien
     Private dtModell As DataTable
     Private dtZuordnung As DataTable
     Private blnNeu As Boolean
+    Private rectErgebnis As Rectangle
     Private WithEvents oSerieEPA As clsSerieEPA
 
     ''' <summary>
@@ -31,6 +32,8 @@ Partial Public Class formSerien
         Dim dtListe As DataTable
         Try
             LadeSerien()
+            ' the species tables the calculation chain reads, as formVork_Load reads them
+            If clsGlobal.ghtBAGerm.Count = 0 Then clsDbEPA.ReadDef1BaZuordnung()
             clsDbEPA.AddTableToDS(ds, "Herkunft", clsGlobal.cnnDbHieb, "SELECT IDHerkunft, ForstamtName FROM Def1Forstamt ORDER BY IDHerkunft")
             ucbHerkunft.DataSource = ds.Tables("Herkunft")
             ucbHerkunft.ValueMember = "IDHerkunft"

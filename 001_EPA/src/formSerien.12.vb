@@ -192,9 +192,12 @@ Partial Public Class formSerien
         Handles rbAlle.CheckedChanged, rbTheorie.CheckedChanged, rbTechnisch.CheckedChanged, rbWirtschaft.CheckedChanged, rbSumme.CheckedChanged
         Dim rbAuswahl() As RadioButton = {rbAlle, rbTheorie, rbTechnisch, rbWirtschaft, rbSumme}
         Dim ctlErgebnis() As Control = {ugrEHPoteniale, ugrEHTheorie, ugrEHTechnisch, ugrEHWirtschaft, dgvSummen}
+        ' the area the five views share in the designer, scaled with the form's font (so not before the form is laid out)
+        If Not IsHandleCreated Then Exit Sub
+        If rectErgebnis.IsEmpty Then rectErgebnis = Rectangle.Union(Rectangle.Union(ugrEHPoteniale.Bounds, ugrEHTheorie.Bounds), dgvSummen.Bounds)
         For i As Integer = 0 To rbAuswahl.Length - 1
             ctlErgebnis(i).Visible = rbAuswahl(i).Checked
-            ctlErgebnis(i).SetBounds(474, 19, 471, 439)
+            ctlErgebnis(i).Bounds = rectErgebnis
         Next
     End Sub
 
@@ -219,13 +222,16 @@ Partial Public Class formSerien
     End Sub
 
     ''' <summary>
-    ''' Die Listen liegen unterhalb des Fensters; der Knopf holt sie groß herein und wieder weg.
+    ''' Die Listen liegen unterhalb des Fensters; der Knopf holt sie so groß wie ihr Textfeld herein und
+    ''' wieder an ihren Platz (Tag).
     ''' </summary>
     Private Sub ZeigeListe(ByVal grpListe As GroupBox)
-        If grpListe.Top = 80 Then
-            grpListe.Top = 694
+        If grpListe.Tag IsNot Nothing Then
+            grpListe.Top = CInt(grpListe.Tag)
+            grpListe.Tag = Nothing
         Else
-            grpListe.SetBounds(grpListe.Left, 80, 422, 540)
+            grpListe.Tag = grpListe.Top
+            grpListe.SetBounds(grpListe.Left, tabSerien.Top, grpListe.Width, grpListe.Controls(0).Bottom + 8)
             grpListe.BringToFront()
         End If
     End Sub

@@ -161,6 +161,8 @@ Public Class FormSerienTests
     Public Sub Berechnung_PotentialeSummenAnzeigeExport()
         ChainHieb.Speichern()
         ChainHieb.AlsModell()
+        ' the program's start has read no species tables (formVork does when it loads)
+        clsGlobal.DeleteBAHashtables()
         Dim intSerie As Integer
         Using frm As New formSerien
             frm.Show()
@@ -173,6 +175,8 @@ Public Class FormSerienTests
             Assert.Equal("", frm.tbFehlerListe.Text)
             Assert.Contains("Bestand erhält neue HiebID=2", frm.tbHinweisListe.Text)
             Assert.Equal(2, frm.ugrEHPoteniale.Rows.Count)
+            ' the results beside the status log, not over it
+            Assert.True(frm.grpBerEnde.Left + frm.ugrEHPoteniale.Left >= frm.grpStatus.Right)
         End Using
         ' per new harvest (the stand and its partner) and parcel: the potential grows with the area without the
         ' protected part (2 and 4 ha); the high price alone covers the costs
