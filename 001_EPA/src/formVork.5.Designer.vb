@@ -714,7 +714,7 @@ Partial Class formVork
         '
         Me.ugrBHDuH.Location = New System.Drawing.Point(8, 8)
         Me.ugrBHDuH.Name = "ugrBHDuH"
-        Me.ugrBHDuH.Size = New System.Drawing.Size(760, 120)
+        Me.ugrBHDuH.Size = New System.Drawing.Size(700, 120)
         Me.ugrBHDuH.TabIndex = 0
         Me.ugrBHDuH.Text = "Baumarten / Kollektive"
         '
@@ -1182,9 +1182,9 @@ Partial Class formVork
         '
         'btnSavetbpgBHD
         '
-        Me.btnSavetbpgBHD.Location = New System.Drawing.Point(880, 8)
+        Me.btnSavetbpgBHD.Location = New System.Drawing.Point(852, 8)
         Me.btnSavetbpgBHD.Name = "btnSavetbpgBHD"
-        Me.btnSavetbpgBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnSavetbpgBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnSavetbpgBHD.TabIndex = 6
         Me.btnSavetbpgBHD.Text = "&Speichern"
         '
@@ -1198,17 +1198,17 @@ Partial Class formVork
         '
         'btnNewtbpgBHD
         '
-        Me.btnNewtbpgBHD.Location = New System.Drawing.Point(776, 8)
+        Me.btnNewtbpgBHD.Location = New System.Drawing.Point(716, 8)
         Me.btnNewtbpgBHD.Name = "btnNewtbpgBHD"
-        Me.btnNewtbpgBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnNewtbpgBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnNewtbpgBHD.TabIndex = 7
         Me.btnNewtbpgBHD.Text = "&Neu"
         '
         'btnDeltbpgBHD
         '
-        Me.btnDeltbpgBHD.Location = New System.Drawing.Point(776, 38)
+        Me.btnDeltbpgBHD.Location = New System.Drawing.Point(716, 38)
         Me.btnDeltbpgBHD.Name = "btnDeltbpgBHD"
-        Me.btnDeltbpgBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnDeltbpgBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnDeltbpgBHD.TabIndex = 8
         Me.btnDeltbpgBHD.Text = "Baumart löschen"
         '
@@ -1278,9 +1278,9 @@ Partial Class formVork
         '
         'grpTeilkoll
         '
-        Me.grpTeilkoll.Location = New System.Drawing.Point(8, 214)
+        Me.grpTeilkoll.Location = New System.Drawing.Point(8, 324)
         Me.grpTeilkoll.Name = "grpTeilkoll"
-        Me.grpTeilkoll.Size = New System.Drawing.Size(560, 180)
+        Me.grpTeilkoll.Size = New System.Drawing.Size(560, 170)
         Me.grpTeilkoll.TabIndex = 0
         Me.grpTeilkoll.Text = "Teilkollektive Stammholz"
         Me.grpTeilkoll.Controls.Add(Me.lblTeilk)
@@ -1355,6 +1355,8 @@ Partial Class formVork
         Me.ucbgut12.Name = "ucbgut12"
         Me.ucbgut12.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut12.TabIndex = 2
+        Me.ucbgut12.DisplayMember = "Guete"
+        Me.ucbgut12.ValueMember = "IDGuete"
         '
         'ucbgut11
         '
@@ -1362,6 +1364,8 @@ Partial Class formVork
         Me.ucbgut11.Name = "ucbgut11"
         Me.ucbgut11.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut11.TabIndex = 3
+        Me.ucbgut11.DisplayMember = "Guete"
+        Me.ucbgut11.ValueMember = "IDGuete"
         '
         'ucbgut13
         '
@@ -1369,6 +1373,8 @@ Partial Class formVork
         Me.ucbgut13.Name = "ucbgut13"
         Me.ucbgut13.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut13.TabIndex = 4
+        Me.ucbgut13.DisplayMember = "Guete"
+        Me.ucbgut13.ValueMember = "IDGuete"
         '
         'ucbePr1
         '
@@ -1473,16 +1479,16 @@ Partial Class formVork
         '
         'txtSorti
         '
-        Me.txtSorti.Location = New System.Drawing.Point(70, 48)
+        Me.txtSorti.Location = New System.Drawing.Point(76, 48)
         Me.txtSorti.Name = "txtSorti"
-        Me.txtSorti.Size = New System.Drawing.Size(296, 20)
+        Me.txtSorti.Size = New System.Drawing.Size(290, 20)
         Me.txtSorti.TabIndex = 1
         '
         'lblSorti
         '
         Me.lblSorti.Location = New System.Drawing.Point(8, 51)
         Me.lblSorti.Name = "lblSorti"
-        Me.lblSorti.Size = New System.Drawing.Size(62, 17)
+        Me.lblSorti.Size = New System.Drawing.Size(66, 17)
         Me.lblSorti.TabIndex = 2
         Me.lblSorti.Text = "Sortiment :"
         '
@@ -2521,6 +2527,8 @@ Partial Class formVork
         Me.ucbgut43.Name = "ucbgut43"
         Me.ucbgut43.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut43.TabIndex = 22
+        Me.ucbgut43.DisplayMember = "Guete"
+        Me.ucbgut43.ValueMember = "IDGuete"
         '
         'ucbgut33
         '
@@ -2528,6 +2536,8 @@ Partial Class formVork
         Me.ucbgut33.Name = "ucbgut33"
         Me.ucbgut33.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut33.TabIndex = 23
+        Me.ucbgut33.DisplayMember = "Guete"
+        Me.ucbgut33.ValueMember = "IDGuete"
         '
         'ucbgut21
         '
@@ -2535,6 +2545,8 @@ Partial Class formVork
         Me.ucbgut21.Name = "ucbgut21"
         Me.ucbgut21.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut21.TabIndex = 24
+        Me.ucbgut21.DisplayMember = "Guete"
+        Me.ucbgut21.ValueMember = "IDGuete"
         '
         'ucbgut23
         '
@@ -2542,6 +2554,8 @@ Partial Class formVork
         Me.ucbgut23.Name = "ucbgut23"
         Me.ucbgut23.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut23.TabIndex = 25
+        Me.ucbgut23.DisplayMember = "Guete"
+        Me.ucbgut23.ValueMember = "IDGuete"
         '
         'ucbgut42
         '
@@ -2549,6 +2563,8 @@ Partial Class formVork
         Me.ucbgut42.Name = "ucbgut42"
         Me.ucbgut42.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut42.TabIndex = 26
+        Me.ucbgut42.DisplayMember = "Guete"
+        Me.ucbgut42.ValueMember = "IDGuete"
         '
         'ucbgut31
         '
@@ -2556,6 +2572,8 @@ Partial Class formVork
         Me.ucbgut31.Name = "ucbgut31"
         Me.ucbgut31.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut31.TabIndex = 27
+        Me.ucbgut31.DisplayMember = "Guete"
+        Me.ucbgut31.ValueMember = "IDGuete"
         '
         'ucbgut41
         '
@@ -2563,6 +2581,8 @@ Partial Class formVork
         Me.ucbgut41.Name = "ucbgut41"
         Me.ucbgut41.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut41.TabIndex = 28
+        Me.ucbgut41.DisplayMember = "Guete"
+        Me.ucbgut41.ValueMember = "IDGuete"
         '
         'ucbgut32
         '
@@ -2570,6 +2590,8 @@ Partial Class formVork
         Me.ucbgut32.Name = "ucbgut32"
         Me.ucbgut32.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut32.TabIndex = 29
+        Me.ucbgut32.DisplayMember = "Guete"
+        Me.ucbgut32.ValueMember = "IDGuete"
         '
         'ucbgut22
         '
@@ -2577,6 +2599,8 @@ Partial Class formVork
         Me.ucbgut22.Name = "ucbgut22"
         Me.ucbgut22.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut22.TabIndex = 30
+        Me.ucbgut22.DisplayMember = "Guete"
+        Me.ucbgut22.ValueMember = "IDGuete"
         '
         'ucbePr4
         '
@@ -2633,9 +2657,9 @@ Partial Class formVork
         '
         'ugrGutIL
         '
-        Me.ugrGutIL.Location = New System.Drawing.Point(576, 218)
+        Me.ugrGutIL.Location = New System.Drawing.Point(576, 378)
         Me.ugrGutIL.Name = "ugrGutIL"
-        Me.ugrGutIL.Size = New System.Drawing.Size(408, 330)
+        Me.ugrGutIL.Size = New System.Drawing.Size(408, 170)
         Me.ugrGutIL.TabIndex = 13
         Me.ugrGutIL.Text = "IL-Anteile (%)"
         '
@@ -2666,7 +2690,7 @@ Partial Class formVork
         '
         Me.ugrGute.Location = New System.Drawing.Point(8, 8)
         Me.ugrGute.Name = "ugrGute"
-        Me.ugrGute.Size = New System.Drawing.Size(560, 200)
+        Me.ugrGute.Size = New System.Drawing.Size(560, 310)
         Me.ugrGute.TabIndex = 16
         Me.ugrGute.Text = "Güte-Ansprache"
         '
@@ -2688,9 +2712,9 @@ Partial Class formVork
         '
         'grpAushaltung
         '
-        Me.grpAushaltung.Location = New System.Drawing.Point(8, 400)
+        Me.grpAushaltung.Location = New System.Drawing.Point(576, 218)
         Me.grpAushaltung.Name = "grpAushaltung"
-        Me.grpAushaltung.Size = New System.Drawing.Size(560, 150)
+        Me.grpAushaltung.Size = New System.Drawing.Size(408, 154)
         Me.grpAushaltung.TabIndex = 18
         Me.grpAushaltung.Text = "Aushaltung"
         Me.grpAushaltung.Controls.Add(Me.lblStamm)
@@ -2721,64 +2745,64 @@ Partial Class formVork
         '
         'lblAufarbz
         '
-        Me.lblAufarbz.Location = New System.Drawing.Point(120, 19)
+        Me.lblAufarbz.Location = New System.Drawing.Point(112, 19)
         Me.lblAufarbz.Name = "lblAufarbz"
-        Me.lblAufarbz.Size = New System.Drawing.Size(150, 17)
+        Me.lblAufarbz.Size = New System.Drawing.Size(90, 17)
         Me.lblAufarbz.TabIndex = 0
-        Me.lblAufarbz.Text = "Aufarbeitungszopf (cm)"
+        Me.lblAufarbz.Text = "Zopf (cm)"
         '
         'lblbBHD1
         '
         Me.lblbBHD1.Location = New System.Drawing.Point(8, 43)
         Me.lblbBHD1.Name = "lblbBHD1"
-        Me.lblbBHD1.Size = New System.Drawing.Size(110, 17)
+        Me.lblbBHD1.Size = New System.Drawing.Size(72, 17)
         Me.lblbBHD1.TabIndex = 1
-        Me.lblbBHD1.Text = "bei BHD von :"
+        Me.lblbBHD1.Text = "bei BHD von"
         '
         'lblbBHD2
         '
         Me.lblbBHD2.Location = New System.Drawing.Point(8, 71)
         Me.lblbBHD2.Name = "lblbBHD2"
-        Me.lblbBHD2.Size = New System.Drawing.Size(110, 17)
+        Me.lblbBHD2.Size = New System.Drawing.Size(72, 17)
         Me.lblbBHD2.TabIndex = 2
-        Me.lblbBHD2.Text = "bei BHD bis :"
+        Me.lblbBHD2.Text = "bei BHD bis"
         '
         'lblKroneNz
         '
         Me.lblKroneNz.Location = New System.Drawing.Point(8, 127)
         Me.lblKroneNz.Name = "lblKroneNz"
-        Me.lblKroneNz.Size = New System.Drawing.Size(150, 17)
+        Me.lblKroneNz.Size = New System.Drawing.Size(102, 17)
         Me.lblKroneNz.TabIndex = 3
-        Me.lblKroneNz.Text = "Kronen-Nutzung (%) :"
+        Me.lblKroneNz.Text = "Kronennutz. (%)"
         '
         'lblStPr
         '
-        Me.lblStPr.Location = New System.Drawing.Point(280, 71)
+        Me.lblStPr.Location = New System.Drawing.Point(206, 71)
         Me.lblStPr.Name = "lblStPr"
-        Me.lblStPr.Size = New System.Drawing.Size(140, 17)
+        Me.lblStPr.Size = New System.Drawing.Size(102, 17)
         Me.lblStPr.TabIndex = 4
-        Me.lblStPr.Text = "Anteil :"
+        Me.lblStPr.Text = "Anteil"
         '
         'ucbeTransl
         '
-        Me.ucbeTransl.Location = New System.Drawing.Point(170, 96)
+        Me.ucbeTransl.Location = New System.Drawing.Point(112, 96)
         Me.ucbeTransl.Name = "ucbeTransl"
         Me.ucbeTransl.Size = New System.Drawing.Size(60, 22)
         Me.ucbeTransl.TabIndex = 5
         '
         'lblxLangbis
         '
-        Me.lblxLangbis.Location = New System.Drawing.Point(280, 43)
+        Me.lblxLangbis.Location = New System.Drawing.Point(206, 43)
         Me.lblxLangbis.Name = "lblxLangbis"
-        Me.lblxLangbis.Size = New System.Drawing.Size(140, 17)
+        Me.lblxLangbis.Size = New System.Drawing.Size(102, 17)
         Me.lblxLangbis.TabIndex = 6
-        Me.lblxLangbis.Text = "lang bis BHD :"
+        Me.lblxLangbis.Text = "lang bis BHD"
         '
         'lblXHolz
         '
-        Me.lblXHolz.Location = New System.Drawing.Point(280, 19)
+        Me.lblXHolz.Location = New System.Drawing.Point(206, 19)
         Me.lblXHolz.Name = "lblXHolz"
-        Me.lblXHolz.Size = New System.Drawing.Size(150, 17)
+        Me.lblXHolz.Size = New System.Drawing.Size(100, 17)
         Me.lblXHolz.TabIndex = 7
         Me.lblXHolz.Text = "X-Holz"
         '
@@ -2786,44 +2810,44 @@ Partial Class formVork
         '
         Me.lblTransp.Location = New System.Drawing.Point(8, 99)
         Me.lblTransp.Name = "lblTransp"
-        Me.lblTransp.Size = New System.Drawing.Size(150, 17)
+        Me.lblTransp.Size = New System.Drawing.Size(102, 17)
         Me.lblTransp.TabIndex = 8
-        Me.lblTransp.Text = "Transportlänge (m) :"
+        Me.lblTransp.Text = "Transportl. (m)"
         '
         'ucbeKroneNz
         '
-        Me.ucbeKroneNz.Location = New System.Drawing.Point(170, 124)
+        Me.ucbeKroneNz.Location = New System.Drawing.Point(112, 124)
         Me.ucbeKroneNz.Name = "ucbeKroneNz"
         Me.ucbeKroneNz.Size = New System.Drawing.Size(60, 22)
         Me.ucbeKroneNz.TabIndex = 9
         '
         'ucbeBHDb
         '
-        Me.ucbeBHDb.Location = New System.Drawing.Point(170, 68)
+        Me.ucbeBHDb.Location = New System.Drawing.Point(112, 68)
         Me.ucbeBHDb.Name = "ucbeBHDb"
         Me.ucbeBHDb.Size = New System.Drawing.Size(60, 22)
         Me.ucbeBHDb.TabIndex = 10
         '
         'ucbeBHDv
         '
-        Me.ucbeBHDv.Location = New System.Drawing.Point(170, 40)
+        Me.ucbeBHDv.Location = New System.Drawing.Point(112, 40)
         Me.ucbeBHDv.Name = "ucbeBHDv"
         Me.ucbeBHDv.Size = New System.Drawing.Size(60, 22)
         Me.ucbeBHDv.TabIndex = 11
         '
         'lblBHDbG
         '
-        Me.lblBHDbG.Location = New System.Drawing.Point(120, 71)
+        Me.lblBHDbG.Location = New System.Drawing.Point(80, 71)
         Me.lblBHDbG.Name = "lblBHDbG"
-        Me.lblBHDbG.Size = New System.Drawing.Size(44, 17)
+        Me.lblBHDbG.Size = New System.Drawing.Size(30, 17)
         Me.lblBHDbG.TabIndex = 12
         Me.lblBHDbG.Text = "0"
         '
         'lblBHDvG
         '
-        Me.lblBHDvG.Location = New System.Drawing.Point(120, 43)
+        Me.lblBHDvG.Location = New System.Drawing.Point(80, 43)
         Me.lblBHDvG.Name = "lblBHDvG"
-        Me.lblBHDvG.Size = New System.Drawing.Size(44, 17)
+        Me.lblBHDvG.Size = New System.Drawing.Size(30, 17)
         Me.lblBHDvG.TabIndex = 13
         Me.lblBHDvG.Text = "0"
         '
@@ -2831,13 +2855,13 @@ Partial Class formVork
         '
         Me.lblStamm.Location = New System.Drawing.Point(8, 19)
         Me.lblStamm.Name = "lblStamm"
-        Me.lblStamm.Size = New System.Drawing.Size(110, 17)
+        Me.lblStamm.Size = New System.Drawing.Size(100, 17)
         Me.lblStamm.TabIndex = 14
         Me.lblStamm.Text = "Stammholz"
         '
         'lblkrpr
         '
-        Me.lblkrpr.Location = New System.Drawing.Point(484, 127)
+        Me.lblkrpr.Location = New System.Drawing.Point(372, 127)
         Me.lblkrpr.Name = "lblkrpr"
         Me.lblkrpr.Size = New System.Drawing.Size(30, 17)
         Me.lblkrpr.TabIndex = 15
@@ -2845,44 +2869,44 @@ Partial Class formVork
         '
         'lblKronbr
         '
-        Me.lblKronbr.Location = New System.Drawing.Point(280, 127)
+        Me.lblKronbr.Location = New System.Drawing.Point(206, 127)
         Me.lblKronbr.Name = "lblKronbr"
-        Me.lblKronbr.Size = New System.Drawing.Size(140, 17)
+        Me.lblKronbr.Size = New System.Drawing.Size(102, 17)
         Me.lblKronbr.TabIndex = 16
-        Me.lblKronbr.Text = "Kronenbruch :"
+        Me.lblKronbr.Text = "Kronenbruch"
         '
         'ucbeStpr
         '
-        Me.ucbeStpr.Location = New System.Drawing.Point(420, 68)
+        Me.ucbeStpr.Location = New System.Drawing.Point(310, 68)
         Me.ucbeStpr.Name = "ucbeStpr"
         Me.ucbeStpr.Size = New System.Drawing.Size(60, 22)
         Me.ucbeStpr.TabIndex = 17
         '
         'ucbeStLang
         '
-        Me.ucbeStLang.Location = New System.Drawing.Point(420, 96)
+        Me.ucbeStLang.Location = New System.Drawing.Point(310, 96)
         Me.ucbeStLang.Name = "ucbeStLang"
         Me.ucbeStLang.Size = New System.Drawing.Size(60, 22)
         Me.ucbeStLang.TabIndex = 18
         '
         'lblStLang
         '
-        Me.lblStLang.Location = New System.Drawing.Point(280, 99)
+        Me.lblStLang.Location = New System.Drawing.Point(206, 99)
         Me.lblStLang.Name = "lblStLang"
-        Me.lblStLang.Size = New System.Drawing.Size(140, 17)
+        Me.lblStLang.Size = New System.Drawing.Size(102, 17)
         Me.lblStLang.TabIndex = 19
-        Me.lblStLang.Text = "Länge :"
+        Me.lblStLang.Text = "Länge"
         '
         'ucbexlang
         '
-        Me.ucbexlang.Location = New System.Drawing.Point(420, 40)
+        Me.ucbexlang.Location = New System.Drawing.Point(310, 40)
         Me.ucbexlang.Name = "ucbexlang"
         Me.ucbexlang.Size = New System.Drawing.Size(60, 22)
         Me.ucbexlang.TabIndex = 20
         '
         'Label1
         '
-        Me.Label1.Location = New System.Drawing.Point(484, 71)
+        Me.Label1.Location = New System.Drawing.Point(372, 71)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(30, 17)
         Me.Label1.TabIndex = 21
@@ -2890,7 +2914,7 @@ Partial Class formVork
         '
         'Label2
         '
-        Me.Label2.Location = New System.Drawing.Point(484, 99)
+        Me.Label2.Location = New System.Drawing.Point(372, 99)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(30, 17)
         Me.Label2.TabIndex = 22
@@ -2898,7 +2922,7 @@ Partial Class formVork
         '
         'Label3
         '
-        Me.Label3.Location = New System.Drawing.Point(484, 43)
+        Me.Label3.Location = New System.Drawing.Point(372, 43)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(30, 17)
         Me.Label3.TabIndex = 23
@@ -2906,7 +2930,7 @@ Partial Class formVork
         '
         'ucbeKrBr
         '
-        Me.ucbeKrBr.Location = New System.Drawing.Point(420, 124)
+        Me.ucbeKrBr.Location = New System.Drawing.Point(310, 124)
         Me.ucbeKrBr.Name = "ucbeKrBr"
         Me.ucbeKrBr.Size = New System.Drawing.Size(60, 22)
         Me.ucbeKrBr.TabIndex = 24
@@ -3000,17 +3024,17 @@ Partial Class formVork
         '
         'btnExceltbpgvorkBHD
         '
-        Me.btnExceltbpgvorkBHD.Location = New System.Drawing.Point(776, 68)
+        Me.btnExceltbpgvorkBHD.Location = New System.Drawing.Point(716, 68)
         Me.btnExceltbpgvorkBHD.Name = "btnExceltbpgvorkBHD"
-        Me.btnExceltbpgvorkBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnExceltbpgvorkBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnExceltbpgvorkBHD.TabIndex = 10
         Me.btnExceltbpgvorkBHD.Text = "&Excel"
         '
         'btnPrinttbpgvorkBHD
         '
-        Me.btnPrinttbpgvorkBHD.Location = New System.Drawing.Point(880, 68)
+        Me.btnPrinttbpgvorkBHD.Location = New System.Drawing.Point(852, 68)
         Me.btnPrinttbpgvorkBHD.Name = "btnPrinttbpgvorkBHD"
-        Me.btnPrinttbpgvorkBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnPrinttbpgvorkBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnPrinttbpgvorkBHD.TabIndex = 11
         Me.btnPrinttbpgvorkBHD.Text = "&Drucken"
         '
@@ -3638,9 +3662,9 @@ Partial Class formVork
         '
         'btnDelBaKolltbpgBHD
         '
-        Me.btnDelBaKolltbpgBHD.Location = New System.Drawing.Point(880, 38)
+        Me.btnDelBaKolltbpgBHD.Location = New System.Drawing.Point(852, 38)
         Me.btnDelBaKolltbpgBHD.Name = "btnDelBaKolltbpgBHD"
-        Me.btnDelBaKolltbpgBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnDelBaKolltbpgBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnDelBaKolltbpgBHD.TabIndex = 12
         Me.btnDelBaKolltbpgBHD.Text = "Kollektiv löschen"
         '

@@ -224,6 +224,7 @@ Partial Public Class formVork
 
             ' Leaves new mode, so the next save edits the row just written.
             blnnewBHD = False
+            Me.grpvorb.Enabled = True
             Me.btnNewtbpgBHD.Enabled = True
             Me.btnDeltbpgBHD.Enabled = True
             Me.btnDelBaKolltbpgBHD.Enabled = True
