@@ -599,7 +599,6 @@ Partial Class formVork
         Me.pnlAdr.Controls.Add(Me.lblHiebID)
         Me.pnlAdr.Controls.Add(Me.ucbHiebID)
         Me.pnlAdr.Controls.Add(Me.txtIDHieb)
-        Me.pnlAdr.Controls.Add(Me.btnSelVorK)
         Me.pnlAdr.Controls.Add(Me.btnNewVork)
         Me.pnlAdr.Controls.Add(Me.btncopyVork)
         Me.pnlAdr.Controls.Add(Me.btnworkVork)
@@ -1148,18 +1147,18 @@ Partial Class formVork
         '
         'btnSelVorK
         '
-        Me.btnSelVorK.Location = New System.Drawing.Point(700, 6)
+        Me.btnSelVorK.Location = New System.Drawing.Point(128, 662)
         Me.btnSelVorK.Name = "btnSelVorK"
-        Me.btnSelVorK.Size = New System.Drawing.Size(95, 26)
-        Me.btnSelVorK.TabIndex = 10
-        Me.btnSelVorK.Text = "&Auswählen"
+        Me.btnSelVorK.Size = New System.Drawing.Size(120, 26)
+        Me.btnSelVorK.TabIndex = 11
+        Me.btnSelVorK.Text = "Hieb &auswählen"
         '
         'btnworkVork
         '
         Me.btnworkVork.Location = New System.Drawing.Point(700, 36)
         Me.btnworkVork.Name = "btnworkVork"
         Me.btnworkVork.Size = New System.Drawing.Size(95, 26)
-        Me.btnworkVork.TabIndex = 11
+        Me.btnworkVork.TabIndex = 10
         Me.btnworkVork.Text = "   &bearbeiten"
         '
         'btnclearVork
@@ -1167,7 +1166,7 @@ Partial Class formVork
         Me.btnclearVork.Location = New System.Drawing.Point(800, 36)
         Me.btnclearVork.Name = "btnclearVork"
         Me.btnclearVork.Size = New System.Drawing.Size(95, 26)
-        Me.btnclearVork.TabIndex = 12
+        Me.btnclearVork.TabIndex = 11
         Me.btnclearVork.Text = "Zu&rücksetzen"
         '
         'grpMess
@@ -1266,7 +1265,7 @@ Partial Class formVork
         Me.btntoggleVork.Location = New System.Drawing.Point(4, 662)
         Me.btntoggleVork.Name = "btntoggleVork"
         Me.btntoggleVork.Size = New System.Drawing.Size(120, 26)
-        Me.btntoggleVork.TabIndex = 11
+        Me.btntoggleVork.TabIndex = 12
         Me.btntoggleVork.Text = "Fehlerliste"
         '
         'ucbeStufenbr
@@ -1921,23 +1920,23 @@ Partial Class formVork
         Me.uddEHbegr.Location = New System.Drawing.Point(0, 0)
         Me.uddEHbegr.Name = "uddEHbegr"
         Me.uddEHbegr.Size = New System.Drawing.Size(200, 100)
-        Me.uddEHbegr.TabIndex = 12
+        Me.uddEHbegr.TabIndex = 13
         Me.uddEHbegr.Visible = False
         '
         'btnNewVork
         '
-        Me.btnNewVork.Location = New System.Drawing.Point(800, 6)
+        Me.btnNewVork.Location = New System.Drawing.Point(700, 6)
         Me.btnNewVork.Name = "btnNewVork"
         Me.btnNewVork.Size = New System.Drawing.Size(95, 26)
-        Me.btnNewVork.TabIndex = 13
+        Me.btnNewVork.TabIndex = 12
         Me.btnNewVork.Text = "&Neu"
         '
         'btncopyVork
         '
-        Me.btncopyVork.Location = New System.Drawing.Point(900, 6)
+        Me.btncopyVork.Location = New System.Drawing.Point(800, 6)
         Me.btncopyVork.Name = "btncopyVork"
         Me.btncopyVork.Size = New System.Drawing.Size(95, 26)
-        Me.btncopyVork.TabIndex = 14
+        Me.btncopyVork.TabIndex = 13
         Me.btncopyVork.Text = "&Kopieren"
         '
         'uceHieb
@@ -1945,7 +1944,7 @@ Partial Class formVork
         Me.uceHieb.Location = New System.Drawing.Point(50, 38)
         Me.uceHieb.Name = "uceHieb"
         Me.uceHieb.Size = New System.Drawing.Size(340, 22)
-        Me.uceHieb.TabIndex = 15
+        Me.uceHieb.TabIndex = 14
         Me.uceHieb.Visible = False
         '
         'txtIDHieb
@@ -1953,7 +1952,7 @@ Partial Class formVork
         Me.txtIDHieb.Location = New System.Drawing.Point(480, 38)
         Me.txtIDHieb.Name = "txtIDHieb"
         Me.txtIDHieb.Size = New System.Drawing.Size(100, 20)
-        Me.txtIDHieb.TabIndex = 16
+        Me.txtIDHieb.TabIndex = 15
         Me.txtIDHieb.Visible = False
         '
         'btncopyLosetbpgvorPreis
@@ -2274,7 +2273,7 @@ Partial Class formVork
         Me.rtbError.Location = New System.Drawing.Point(657, 76)
         Me.rtbError.Name = "rtbError"
         Me.rtbError.Size = New System.Drawing.Size(335, 580)
-        Me.rtbError.TabIndex = 13
+        Me.rtbError.TabIndex = 14
         Me.rtbError.Visible = False
         '
         'uddBA
@@ -2282,7 +2281,7 @@ Partial Class formVork
         Me.uddBA.Location = New System.Drawing.Point(0, 0)
         Me.uddBA.Name = "uddBA"
         Me.uddBA.Size = New System.Drawing.Size(200, 100)
-        Me.uddBA.TabIndex = 14
+        Me.uddBA.TabIndex = 15
         Me.uddBA.Visible = False
         '
         'grpModellCopy
@@ -2683,7 +2682,7 @@ Partial Class formVork
         Me.uddGutIL.Location = New System.Drawing.Point(0, 0)
         Me.uddGutIL.Name = "uddGutIL"
         Me.uddGutIL.Size = New System.Drawing.Size(200, 100)
-        Me.uddGutIL.TabIndex = 15
+        Me.uddGutIL.TabIndex = 16
         Me.uddGutIL.Visible = False
         '
         'ugrGute
@@ -2699,7 +2698,7 @@ Partial Class formVork
         Me.uddGutGuete.Location = New System.Drawing.Point(0, 0)
         Me.uddGutGuete.Name = "uddGutGuete"
         Me.uddGutGuete.Size = New System.Drawing.Size(200, 100)
-        Me.uddGutGuete.TabIndex = 16
+        Me.uddGutGuete.TabIndex = 17
         Me.uddGutGuete.Visible = False
         '
         'lblBag
@@ -3347,7 +3346,7 @@ Partial Class formVork
         Me.uddHKSSorte.Location = New System.Drawing.Point(0, 0)
         Me.uddHKSSorte.Name = "uddHKSSorte"
         Me.uddHKSSorte.Size = New System.Drawing.Size(200, 100)
-        Me.uddHKSSorte.TabIndex = 17
+        Me.uddHKSSorte.TabIndex = 18
         Me.uddHKSSorte.Visible = False
         '
         'uddZugBezGr
@@ -3355,7 +3354,7 @@ Partial Class formVork
         Me.uddZugBezGr.Location = New System.Drawing.Point(0, 0)
         Me.uddZugBezGr.Name = "uddZugBezGr"
         Me.uddZugBezGr.Size = New System.Drawing.Size(200, 100)
-        Me.uddZugBezGr.TabIndex = 18
+        Me.uddZugBezGr.TabIndex = 19
         Me.uddZugBezGr.Visible = False
         '
         'lbllosNr
@@ -3411,7 +3410,7 @@ Partial Class formVork
         Me.uddBaGr.Location = New System.Drawing.Point(0, 0)
         Me.uddBaGr.Name = "uddBaGr"
         Me.uddBaGr.Size = New System.Drawing.Size(200, 100)
-        Me.uddBaGr.TabIndex = 19
+        Me.uddBaGr.TabIndex = 20
         Me.uddBaGr.Visible = False
         '
         'uddallguete
@@ -3419,7 +3418,7 @@ Partial Class formVork
         Me.uddallguete.Location = New System.Drawing.Point(0, 0)
         Me.uddallguete.Name = "uddallguete"
         Me.uddallguete.Size = New System.Drawing.Size(200, 100)
-        Me.uddallguete.TabIndex = 20
+        Me.uddallguete.TabIndex = 21
         Me.uddallguete.Visible = False
         '
         'uddDArt
@@ -3427,7 +3426,7 @@ Partial Class formVork
         Me.uddDArt.Location = New System.Drawing.Point(0, 0)
         Me.uddDArt.Name = "uddDArt"
         Me.uddDArt.Size = New System.Drawing.Size(200, 100)
-        Me.uddDArt.TabIndex = 21
+        Me.uddDArt.TabIndex = 22
         Me.uddDArt.Visible = False
         '
         'uddgutall
@@ -3435,7 +3434,7 @@ Partial Class formVork
         Me.uddgutall.Location = New System.Drawing.Point(0, 0)
         Me.uddgutall.Name = "uddgutall"
         Me.uddgutall.Size = New System.Drawing.Size(200, 100)
-        Me.uddgutall.TabIndex = 22
+        Me.uddgutall.TabIndex = 23
         Me.uddgutall.Visible = False
         '
         'uddKaeufer
@@ -3443,7 +3442,7 @@ Partial Class formVork
         Me.uddKaeufer.Location = New System.Drawing.Point(0, 0)
         Me.uddKaeufer.Name = "uddKaeufer"
         Me.uddKaeufer.Size = New System.Drawing.Size(200, 100)
-        Me.uddKaeufer.TabIndex = 23
+        Me.uddKaeufer.TabIndex = 24
         Me.uddKaeufer.Visible = False
         '
         'uddWerteinheit
@@ -3451,7 +3450,7 @@ Partial Class formVork
         Me.uddWerteinheit.Location = New System.Drawing.Point(0, 0)
         Me.uddWerteinheit.Name = "uddWerteinheit"
         Me.uddWerteinheit.Size = New System.Drawing.Size(200, 100)
-        Me.uddWerteinheit.TabIndex = 24
+        Me.uddWerteinheit.TabIndex = 25
         Me.uddWerteinheit.Visible = False
         '
         'uddHKSKlasse
@@ -3459,7 +3458,7 @@ Partial Class formVork
         Me.uddHKSKlasse.Location = New System.Drawing.Point(0, 0)
         Me.uddHKSKlasse.Name = "uddHKSKlasse"
         Me.uddHKSKlasse.Size = New System.Drawing.Size(200, 100)
-        Me.uddHKSKlasse.TabIndex = 25
+        Me.uddHKSKlasse.TabIndex = 26
         Me.uddHKSKlasse.Visible = False
         '
         'btnExceltbpgvorPreis
@@ -3526,7 +3525,7 @@ Partial Class formVork
         Me.uddZuAbschlag.Location = New System.Drawing.Point(0, 0)
         Me.uddZuAbschlag.Name = "uddZuAbschlag"
         Me.uddZuAbschlag.Size = New System.Drawing.Size(200, 100)
-        Me.uddZuAbschlag.TabIndex = 26
+        Me.uddZuAbschlag.TabIndex = 27
         Me.uddZuAbschlag.Visible = False
         '
         'btnbertbpgvorPreis
@@ -3689,7 +3688,7 @@ Partial Class formVork
         Me.uddGuetelang.Location = New System.Drawing.Point(0, 0)
         Me.uddGuetelang.Name = "uddGuetelang"
         Me.uddGuetelang.Size = New System.Drawing.Size(200, 100)
-        Me.uddGuetelang.TabIndex = 27
+        Me.uddGuetelang.TabIndex = 28
         Me.uddGuetelang.Visible = False
         '
         'uneKollG
@@ -3716,10 +3715,10 @@ Partial Class formVork
         '
         'ProgressBar1
         '
-        Me.ProgressBar1.Location = New System.Drawing.Point(132, 666)
+        Me.ProgressBar1.Location = New System.Drawing.Point(256, 666)
         Me.ProgressBar1.Name = "ProgressBar1"
         Me.ProgressBar1.Size = New System.Drawing.Size(400, 18)
-        Me.ProgressBar1.TabIndex = 28
+        Me.ProgressBar1.TabIndex = 29
         Me.ProgressBar1.Maximum = 100
         Me.ProgressBar1.Visible = False
         '
@@ -3890,6 +3889,7 @@ Partial Class formVork
         Me.Controls.Add(Me.pnlAdr)
         Me.Controls.Add(Me.tbctrlVork)
         Me.Controls.Add(Me.btntoggleVork)
+        Me.Controls.Add(Me.btnSelVorK)
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.btnZurVork)
         Me.Controls.Add(Me.uddEHSchaft)

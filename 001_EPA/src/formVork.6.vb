@@ -309,10 +309,13 @@ Partial Public Class formVork
 
                 End If
 
-                ' These two lines run whether or not loadBHDH succeeded.
+                ' These lines run whether or not loadBHDH succeeded. The harvest exists now, so the
+                ' next click opens it instead of creating or copying it again.
                 btnSelVorK.Enabled = True
 
                 blnfirstload = True
+                blnnewHieb = False
+                blncopyHieb = False
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
