@@ -78,12 +78,18 @@ Namespace Infragistics.Win.UltraWinGrid
 
         ' ---- the DataGridViews, one per band ----
 
+        Private ReadOnly m_pfadTabellen As New List(Of DataTable)
+
         Private Sub AnsichtenAufbauen()
             For Each a As BandAnsicht In m_ansichten
                 Controls.Remove(a)
                 a.Dispose()
             Next
             m_ansichten.Clear()
+            For Each t As DataTable In m_pfadTabellen
+                RemoveHandler t.RowChanged, AddressOf PfadZeileNeu
+            Next
+            m_pfadTabellen.Clear()
             ' unbound, the grid shows the columns the designer gave its first band
             Dim bands As List(Of UltraGridBand) = m_layout.BandListe()
             If m_quelle Is Nothing Then bands = bands.GetRange(0, 1)
@@ -97,16 +103,41 @@ Namespace Infragistics.Win.UltraWinGrid
                 End If
                 m_ansichten.Add(a)
                 Controls.Add(a)
-                If m_quelle Is Nothing Then
+                If Not AnsichtBinden(a) Then
                     For Each s As UltraGridColumn In b.Columns.Liste
                         a.Columns.Add(New DataGridViewTextBoxColumn With {.Name = s.Key, .DataPropertyName = s.Key})
                     Next
-                Else
-                    a.DataSource = m_quelle
-                    a.DataMember = m_layout.Pfad(b)
+                    If m_quelle IsNot Nothing Then
+                        For Each t As DataTable In m_layout.PfadTabellen(b)
+                            If Not m_pfadTabellen.Contains(t) Then
+                                m_pfadTabellen.Add(t)
+                                AddHandler t.RowChanged, AddressOf PfadZeileNeu
+                            End If
+                        Next
+                    End If
                 End If
             Next
             m_ansichten(0).BringToFront()
+        End Sub
+
+        ''' <summary>Binds a view to its band's list; False while that list cannot be made yet.</summary>
+        Private Function AnsichtBinden(ByVal a As BandAnsicht) As Boolean
+            If m_quelle Is Nothing OrElse m_layout.Manager(a.Band) Is Nothing Then Return False
+            Dim ziel As KeyValuePair(Of Object, String) = m_layout.Ziel(a.Band)
+            a.Columns.Clear()
+            a.DataSource = ziel.Key
+            a.DataMember = ziel.Value
+            Return True
+        End Function
+
+        ''' <summary>A row in a table on a waiting view's path: the views that can be bound now are bound.</summary>
+        Private Sub PfadZeileNeu(ByVal sender As Object, ByVal e As DataRowChangeEventArgs)
+            If e.Action <> DataRowAction.Add Then Return
+            Dim gebunden As Boolean = False
+            For Each a As BandAnsicht In m_ansichten
+                If a.DataSource Is Nothing AndAlso AnsichtBinden(a) Then gebunden = True
+            Next
+            If gebunden Then LayoutGeaendert()
         End Sub
 
         Private Function Ansicht(ByVal band As UltraGridBand) As BandAnsicht
@@ -265,19 +296,25 @@ Namespace Infragistics.Win.UltraWinGrid
             Return Not e.Cancel
         End Function
 
-        ''' <summary>Writes a changed row into its table and raises AfterRowUpdate.</summary>
-        Private Sub ZeileSchreiben(ByVal zeile As UltraGridRow)
-            If Not Geaendert(zeile) Then Return
+        ''' <summary>Writes a changed row into its table and raises AfterRowUpdate. When the table refuses
+        ''' a value (a missing required value, a duplicate key) the row stays as it is: the user is
+        ''' shown why (benutzer), code gets the exception.</summary>
+        Private Function ZeileSchreiben(ByVal zeile As UltraGridRow, ByVal benutzer As Boolean) As Boolean
+            If Not Geaendert(zeile) Then Return True
             Dim drv As DataRowView = TryCast(zeile.Objekt, DataRowView)
-            If drv IsNot Nothing AndAlso (drv.IsNew OrElse drv.IsEdit) Then drv.EndEdit()
+            Try
+                If drv IsNot Nothing AndAlso (drv.IsNew OrElse drv.IsEdit) Then drv.EndEdit()
+            Catch ex As Exception When benutzer
+                MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return False
+            End Try
             zeile.Geaendert = False
             RaiseEvent AfterRowUpdate(Me, New RowEventArgs(zeile))
-        End Sub
-
-        Private Function ZeileAbschliessen(ByVal zeile As UltraGridRow) As Boolean
-            If Not ZeilePruefen(zeile) Then Return False
-            ZeileSchreiben(zeile)
             Return True
+        End Function
+
+        Private Function ZeileAbschliessen(ByVal zeile As UltraGridRow, Optional ByVal benutzer As Boolean = False) As Boolean
+            Return ZeilePruefen(zeile) AndAlso ZeileSchreiben(zeile, benutzer)
         End Function
 
         ''' <summary>Adds a row to the active row's band (band 0 without one) and makes it active.</summary>
@@ -293,6 +330,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 m_intern -= 1
             End Try
             Dim neu As UltraGridRow = m_layout.Zeile(band, cm.Current, Nothing)
+            For Each s As UltraGridColumn In band.Columns.Liste
+                If s.DefaultCellValue IsNot Nothing AndAlso band.Tabelle.Columns.Contains(s.Key) Then neu.Cells(s.Key).Value = s.DefaultCellValue
+            Next
             m_aktiv = neu
             RaiseEvent AfterRowInsert(Me, New RowEventArgs(neu))
             RaiseEvent BeforeRowActivate(Me, New RowEventArgs(neu))
@@ -436,12 +476,11 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim z As UltraGridRow = m_layout.Zeile(a.Band, a.CurrentRow.DataBoundItem, Nothing)
             If z Is m_aktiv Then Return
             Dim alt As UltraGridRow = m_aktiv
-            If alt IsNot Nothing AndAlso Not ZeilePruefen(alt) Then
-                ' BeforeRowUpdate cancelled: the user is taken back to the row
+            If alt IsNot Nothing AndAlso Not ZeileAbschliessen(alt, True) Then
+                ' BeforeRowUpdate cancelled or the table refused the row: the user is taken back to it
                 If IsHandleCreated Then BeginInvoke(New Action(Of UltraGridRow)(AddressOf Zeigen), alt)
                 Return
             End If
-            If alt IsNot Nothing Then ZeileSchreiben(alt)
             If a.Band.Index = 0 AndAlso m_ansichten.Count > 1 Then RaiseEvent BeforeRowExpanded(Me, New CancelableRowEventArgs(z))
             If z Is m_aktiv Then Return
             RaiseEvent BeforeRowActivate(Me, New RowEventArgs(z))
@@ -485,7 +524,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         ''' <summary>Leaving the grid writes the active row (update on lost focus).</summary>
         Protected Overrides Sub OnLeave(ByVal e As EventArgs)
-            If m_aktiv IsNot Nothing Then ZeileAbschliessen(m_aktiv)
+            If m_aktiv IsNot Nothing Then ZeileAbschliessen(m_aktiv, True)
             MyBase.OnLeave(e)
         End Sub
 

@@ -8,7 +8,7 @@ Imports Infragistics.Win.UltraWinGrid
 Public Class InfragisticsTests
 
     ''' <summary>A new wood price row gets the next key and its defaults from the grid's handlers,
-    ''' and leaving the row writes it to the database.</summary>
+    ''' and leaving the row writes it to the database; it can be changed again.</summary>
     <Fact>
     Public Sub Holzpreis_NeueZeileBekommtSchluessel_UndWirdBeimVerlassenGespeichert()
         Dim frm As formstamm = FormStammTests.Oeffnen(3)
@@ -27,20 +27,37 @@ Public Class InfragisticsTests
 
             Assert.Equal(intZeilen + 1, frm.ugrPreise.Rows.Count)
             Dim cmd As Data.Common.DbCommand = clsDbEPA.DBConnection1.CreateCommand()
-            cmd.CommandText = "SELECT Sortiment FROM Vor5Holzpreise WHERE IDPreis = 5 AND HerkunftID = 0"
+            ' its yes/no fields start as No (the grid's defaults)
+            cmd.CommandText = "SELECT Sortiment FROM Vor5Holzpreise WHERE IDPreis = 5 AND HerkunftID = 0 AND FlagDPreis = 0 AND INAKT = 0 AND WZUsed = 0"
             Assert.Equal("Buche Brennholz", CStr(cmd.ExecuteScalar()))
+
+            ' the saved row is taken up and changed again
+            frm.ugrPreise.ActiveRow = neu
+            neu.Cells("Sortiment").Value = "Buche Brennholz lang"
+            frm.ugrPreise.ActiveRow = frm.ugrPreise.Rows(0)
+            cmd.CommandText = "SELECT Sortiment FROM Vor5Holzpreise WHERE IDPreis = 5"
+            Assert.Equal("Buche Brennholz lang", CStr(cmd.ExecuteScalar()))
         Finally
             frm.Close()
         End Try
     End Sub
 
-    ''' <summary>Choosing a time-wage tariff shows only its worker and count figures (the previous
-    ''' tariff's filter is replaced) and switches to the input its time unit needs.</summary>
+    ''' <summary>The work type chooses which time-wage tariffs are offered; a tariff shows only its
+    ''' worker and count figures (the previous tariff's filter is replaced) and its time unit switches
+    ''' between worker and count input.</summary>
     <Fact>
-    Public Sub Zeittarif_FiltertArbeiterUndAnzahl_UndWaehltDieEingabe()
+    Public Sub Teilarbeit_BietetZeittarife_TarifFiltertArbeiterUndAnzahl()
         Dim frm As formstamm = FormStammTests.Oeffnen(4)
         Try
+            ' forwarding is not motor-manual work: only the tariff without motor-manual work
+            frm.ucbTA.Value = 50
+            Assert.Equal(1, frm.ucbLZ.Rows.Count)
+            frm.ucbLZ.Value = "Fällen und Aufarbeiten motormanuell"
             Assert.Equal(5, frm.ucbArbeiter.Rows.Count)
+            Assert.Equal(1, CInt(frm.ucbLEH.Value))
+
+            frm.ucbTA.Value = 10
+            Assert.Equal(1, frm.ucbLZ.Rows.Count)
             frm.ucbLZ.Value = "Rücken mit Forwarder"
             Assert.Equal(3, frm.ucbArbeiter.Rows.Count)
             Assert.Equal(3, frm.ucbAnzahl.Rows.Count)
@@ -48,13 +65,18 @@ Public Class InfragisticsTests
                 Assert.Equal(2, CInt(zeile.Cells("IDTarifNr").Value))
             Next
             Assert.Equal(frm.ucbLZ.ActiveRow.Cells("BezugEinheit").Value, frm.lblBezug.Text)
-            ' the tariff's time unit 11 is a motor-manual one: worker input instead of count input
+            ' time unit 11 is a motor-manual one: worker input
             Assert.Equal(11, CInt(frm.ucbLEH.Value))
             Assert.True(frm.ucbArbeiter.Visible)
             Assert.False(frm.ucbAnzahl.Visible)
 
+            frm.ucbTA.Value = 50
             frm.ucbLZ.Value = "Fällen und Aufarbeiten motormanuell"
-            Assert.Equal(5, frm.ucbArbeiter.Rows.Count)
+            Assert.Equal(5, frm.ucbAnzahl.Rows.Count)
+            ' time unit 1 is a manual one: count input
+            Assert.Equal(1, CInt(frm.ucbLEH.Value))
+            Assert.True(frm.ucbAnzahl.Visible)
+            Assert.False(frm.ucbArbeiter.Visible)
         Finally
             frm.Close()
         End Try
