@@ -599,7 +599,6 @@ Partial Class formVork
         Me.pnlAdr.Controls.Add(Me.lblHiebID)
         Me.pnlAdr.Controls.Add(Me.ucbHiebID)
         Me.pnlAdr.Controls.Add(Me.txtIDHieb)
-        Me.pnlAdr.Controls.Add(Me.btnSelVorK)
         Me.pnlAdr.Controls.Add(Me.btnNewVork)
         Me.pnlAdr.Controls.Add(Me.btncopyVork)
         Me.pnlAdr.Controls.Add(Me.btnworkVork)
@@ -714,7 +713,7 @@ Partial Class formVork
         '
         Me.ugrBHDuH.Location = New System.Drawing.Point(8, 8)
         Me.ugrBHDuH.Name = "ugrBHDuH"
-        Me.ugrBHDuH.Size = New System.Drawing.Size(760, 120)
+        Me.ugrBHDuH.Size = New System.Drawing.Size(700, 120)
         Me.ugrBHDuH.TabIndex = 0
         Me.ugrBHDuH.Text = "Baumarten / Kollektive"
         '
@@ -1148,18 +1147,18 @@ Partial Class formVork
         '
         'btnSelVorK
         '
-        Me.btnSelVorK.Location = New System.Drawing.Point(700, 6)
+        Me.btnSelVorK.Location = New System.Drawing.Point(128, 662)
         Me.btnSelVorK.Name = "btnSelVorK"
-        Me.btnSelVorK.Size = New System.Drawing.Size(95, 26)
-        Me.btnSelVorK.TabIndex = 10
-        Me.btnSelVorK.Text = "&Auswählen"
+        Me.btnSelVorK.Size = New System.Drawing.Size(120, 26)
+        Me.btnSelVorK.TabIndex = 11
+        Me.btnSelVorK.Text = "Hieb &auswählen"
         '
         'btnworkVork
         '
         Me.btnworkVork.Location = New System.Drawing.Point(700, 36)
         Me.btnworkVork.Name = "btnworkVork"
         Me.btnworkVork.Size = New System.Drawing.Size(95, 26)
-        Me.btnworkVork.TabIndex = 11
+        Me.btnworkVork.TabIndex = 10
         Me.btnworkVork.Text = "   &bearbeiten"
         '
         'btnclearVork
@@ -1167,7 +1166,7 @@ Partial Class formVork
         Me.btnclearVork.Location = New System.Drawing.Point(800, 36)
         Me.btnclearVork.Name = "btnclearVork"
         Me.btnclearVork.Size = New System.Drawing.Size(95, 26)
-        Me.btnclearVork.TabIndex = 12
+        Me.btnclearVork.TabIndex = 11
         Me.btnclearVork.Text = "Zu&rücksetzen"
         '
         'grpMess
@@ -1182,9 +1181,9 @@ Partial Class formVork
         '
         'btnSavetbpgBHD
         '
-        Me.btnSavetbpgBHD.Location = New System.Drawing.Point(880, 8)
+        Me.btnSavetbpgBHD.Location = New System.Drawing.Point(852, 8)
         Me.btnSavetbpgBHD.Name = "btnSavetbpgBHD"
-        Me.btnSavetbpgBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnSavetbpgBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnSavetbpgBHD.TabIndex = 6
         Me.btnSavetbpgBHD.Text = "&Speichern"
         '
@@ -1198,17 +1197,17 @@ Partial Class formVork
         '
         'btnNewtbpgBHD
         '
-        Me.btnNewtbpgBHD.Location = New System.Drawing.Point(776, 8)
+        Me.btnNewtbpgBHD.Location = New System.Drawing.Point(716, 8)
         Me.btnNewtbpgBHD.Name = "btnNewtbpgBHD"
-        Me.btnNewtbpgBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnNewtbpgBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnNewtbpgBHD.TabIndex = 7
         Me.btnNewtbpgBHD.Text = "&Neu"
         '
         'btnDeltbpgBHD
         '
-        Me.btnDeltbpgBHD.Location = New System.Drawing.Point(776, 38)
+        Me.btnDeltbpgBHD.Location = New System.Drawing.Point(716, 38)
         Me.btnDeltbpgBHD.Name = "btnDeltbpgBHD"
-        Me.btnDeltbpgBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnDeltbpgBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnDeltbpgBHD.TabIndex = 8
         Me.btnDeltbpgBHD.Text = "Baumart löschen"
         '
@@ -1266,7 +1265,7 @@ Partial Class formVork
         Me.btntoggleVork.Location = New System.Drawing.Point(4, 662)
         Me.btntoggleVork.Name = "btntoggleVork"
         Me.btntoggleVork.Size = New System.Drawing.Size(120, 26)
-        Me.btntoggleVork.TabIndex = 11
+        Me.btntoggleVork.TabIndex = 12
         Me.btntoggleVork.Text = "Fehlerliste"
         '
         'ucbeStufenbr
@@ -1278,9 +1277,9 @@ Partial Class formVork
         '
         'grpTeilkoll
         '
-        Me.grpTeilkoll.Location = New System.Drawing.Point(8, 214)
+        Me.grpTeilkoll.Location = New System.Drawing.Point(8, 324)
         Me.grpTeilkoll.Name = "grpTeilkoll"
-        Me.grpTeilkoll.Size = New System.Drawing.Size(560, 180)
+        Me.grpTeilkoll.Size = New System.Drawing.Size(560, 170)
         Me.grpTeilkoll.TabIndex = 0
         Me.grpTeilkoll.Text = "Teilkollektive Stammholz"
         Me.grpTeilkoll.Controls.Add(Me.lblTeilk)
@@ -1355,6 +1354,8 @@ Partial Class formVork
         Me.ucbgut12.Name = "ucbgut12"
         Me.ucbgut12.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut12.TabIndex = 2
+        Me.ucbgut12.DisplayMember = "Guete"
+        Me.ucbgut12.ValueMember = "IDGuete"
         '
         'ucbgut11
         '
@@ -1362,6 +1363,8 @@ Partial Class formVork
         Me.ucbgut11.Name = "ucbgut11"
         Me.ucbgut11.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut11.TabIndex = 3
+        Me.ucbgut11.DisplayMember = "Guete"
+        Me.ucbgut11.ValueMember = "IDGuete"
         '
         'ucbgut13
         '
@@ -1369,6 +1372,8 @@ Partial Class formVork
         Me.ucbgut13.Name = "ucbgut13"
         Me.ucbgut13.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut13.TabIndex = 4
+        Me.ucbgut13.DisplayMember = "Guete"
+        Me.ucbgut13.ValueMember = "IDGuete"
         '
         'ucbePr1
         '
@@ -1473,16 +1478,16 @@ Partial Class formVork
         '
         'txtSorti
         '
-        Me.txtSorti.Location = New System.Drawing.Point(70, 48)
+        Me.txtSorti.Location = New System.Drawing.Point(76, 48)
         Me.txtSorti.Name = "txtSorti"
-        Me.txtSorti.Size = New System.Drawing.Size(296, 20)
+        Me.txtSorti.Size = New System.Drawing.Size(290, 20)
         Me.txtSorti.TabIndex = 1
         '
         'lblSorti
         '
         Me.lblSorti.Location = New System.Drawing.Point(8, 51)
         Me.lblSorti.Name = "lblSorti"
-        Me.lblSorti.Size = New System.Drawing.Size(62, 17)
+        Me.lblSorti.Size = New System.Drawing.Size(66, 17)
         Me.lblSorti.TabIndex = 2
         Me.lblSorti.Text = "Sortiment :"
         '
@@ -1915,23 +1920,23 @@ Partial Class formVork
         Me.uddEHbegr.Location = New System.Drawing.Point(0, 0)
         Me.uddEHbegr.Name = "uddEHbegr"
         Me.uddEHbegr.Size = New System.Drawing.Size(200, 100)
-        Me.uddEHbegr.TabIndex = 12
+        Me.uddEHbegr.TabIndex = 13
         Me.uddEHbegr.Visible = False
         '
         'btnNewVork
         '
-        Me.btnNewVork.Location = New System.Drawing.Point(800, 6)
+        Me.btnNewVork.Location = New System.Drawing.Point(700, 6)
         Me.btnNewVork.Name = "btnNewVork"
         Me.btnNewVork.Size = New System.Drawing.Size(95, 26)
-        Me.btnNewVork.TabIndex = 13
+        Me.btnNewVork.TabIndex = 12
         Me.btnNewVork.Text = "&Neu"
         '
         'btncopyVork
         '
-        Me.btncopyVork.Location = New System.Drawing.Point(900, 6)
+        Me.btncopyVork.Location = New System.Drawing.Point(800, 6)
         Me.btncopyVork.Name = "btncopyVork"
         Me.btncopyVork.Size = New System.Drawing.Size(95, 26)
-        Me.btncopyVork.TabIndex = 14
+        Me.btncopyVork.TabIndex = 13
         Me.btncopyVork.Text = "&Kopieren"
         '
         'uceHieb
@@ -1939,7 +1944,7 @@ Partial Class formVork
         Me.uceHieb.Location = New System.Drawing.Point(50, 38)
         Me.uceHieb.Name = "uceHieb"
         Me.uceHieb.Size = New System.Drawing.Size(340, 22)
-        Me.uceHieb.TabIndex = 15
+        Me.uceHieb.TabIndex = 14
         Me.uceHieb.Visible = False
         '
         'txtIDHieb
@@ -1947,7 +1952,7 @@ Partial Class formVork
         Me.txtIDHieb.Location = New System.Drawing.Point(480, 38)
         Me.txtIDHieb.Name = "txtIDHieb"
         Me.txtIDHieb.Size = New System.Drawing.Size(100, 20)
-        Me.txtIDHieb.TabIndex = 16
+        Me.txtIDHieb.TabIndex = 15
         Me.txtIDHieb.Visible = False
         '
         'btncopyLosetbpgvorPreis
@@ -2268,7 +2273,7 @@ Partial Class formVork
         Me.rtbError.Location = New System.Drawing.Point(657, 76)
         Me.rtbError.Name = "rtbError"
         Me.rtbError.Size = New System.Drawing.Size(335, 580)
-        Me.rtbError.TabIndex = 13
+        Me.rtbError.TabIndex = 14
         Me.rtbError.Visible = False
         '
         'uddBA
@@ -2276,7 +2281,7 @@ Partial Class formVork
         Me.uddBA.Location = New System.Drawing.Point(0, 0)
         Me.uddBA.Name = "uddBA"
         Me.uddBA.Size = New System.Drawing.Size(200, 100)
-        Me.uddBA.TabIndex = 14
+        Me.uddBA.TabIndex = 15
         Me.uddBA.Visible = False
         '
         'grpModellCopy
@@ -2521,6 +2526,8 @@ Partial Class formVork
         Me.ucbgut43.Name = "ucbgut43"
         Me.ucbgut43.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut43.TabIndex = 22
+        Me.ucbgut43.DisplayMember = "Guete"
+        Me.ucbgut43.ValueMember = "IDGuete"
         '
         'ucbgut33
         '
@@ -2528,6 +2535,8 @@ Partial Class formVork
         Me.ucbgut33.Name = "ucbgut33"
         Me.ucbgut33.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut33.TabIndex = 23
+        Me.ucbgut33.DisplayMember = "Guete"
+        Me.ucbgut33.ValueMember = "IDGuete"
         '
         'ucbgut21
         '
@@ -2535,6 +2544,8 @@ Partial Class formVork
         Me.ucbgut21.Name = "ucbgut21"
         Me.ucbgut21.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut21.TabIndex = 24
+        Me.ucbgut21.DisplayMember = "Guete"
+        Me.ucbgut21.ValueMember = "IDGuete"
         '
         'ucbgut23
         '
@@ -2542,6 +2553,8 @@ Partial Class formVork
         Me.ucbgut23.Name = "ucbgut23"
         Me.ucbgut23.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut23.TabIndex = 25
+        Me.ucbgut23.DisplayMember = "Guete"
+        Me.ucbgut23.ValueMember = "IDGuete"
         '
         'ucbgut42
         '
@@ -2549,6 +2562,8 @@ Partial Class formVork
         Me.ucbgut42.Name = "ucbgut42"
         Me.ucbgut42.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut42.TabIndex = 26
+        Me.ucbgut42.DisplayMember = "Guete"
+        Me.ucbgut42.ValueMember = "IDGuete"
         '
         'ucbgut31
         '
@@ -2556,6 +2571,8 @@ Partial Class formVork
         Me.ucbgut31.Name = "ucbgut31"
         Me.ucbgut31.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut31.TabIndex = 27
+        Me.ucbgut31.DisplayMember = "Guete"
+        Me.ucbgut31.ValueMember = "IDGuete"
         '
         'ucbgut41
         '
@@ -2563,6 +2580,8 @@ Partial Class formVork
         Me.ucbgut41.Name = "ucbgut41"
         Me.ucbgut41.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut41.TabIndex = 28
+        Me.ucbgut41.DisplayMember = "Guete"
+        Me.ucbgut41.ValueMember = "IDGuete"
         '
         'ucbgut32
         '
@@ -2570,6 +2589,8 @@ Partial Class formVork
         Me.ucbgut32.Name = "ucbgut32"
         Me.ucbgut32.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut32.TabIndex = 29
+        Me.ucbgut32.DisplayMember = "Guete"
+        Me.ucbgut32.ValueMember = "IDGuete"
         '
         'ucbgut22
         '
@@ -2577,6 +2598,8 @@ Partial Class formVork
         Me.ucbgut22.Name = "ucbgut22"
         Me.ucbgut22.Size = New System.Drawing.Size(80, 22)
         Me.ucbgut22.TabIndex = 30
+        Me.ucbgut22.DisplayMember = "Guete"
+        Me.ucbgut22.ValueMember = "IDGuete"
         '
         'ucbePr4
         '
@@ -2633,9 +2656,9 @@ Partial Class formVork
         '
         'ugrGutIL
         '
-        Me.ugrGutIL.Location = New System.Drawing.Point(576, 218)
+        Me.ugrGutIL.Location = New System.Drawing.Point(576, 378)
         Me.ugrGutIL.Name = "ugrGutIL"
-        Me.ugrGutIL.Size = New System.Drawing.Size(408, 330)
+        Me.ugrGutIL.Size = New System.Drawing.Size(408, 170)
         Me.ugrGutIL.TabIndex = 13
         Me.ugrGutIL.Text = "IL-Anteile (%)"
         '
@@ -2659,14 +2682,14 @@ Partial Class formVork
         Me.uddGutIL.Location = New System.Drawing.Point(0, 0)
         Me.uddGutIL.Name = "uddGutIL"
         Me.uddGutIL.Size = New System.Drawing.Size(200, 100)
-        Me.uddGutIL.TabIndex = 15
+        Me.uddGutIL.TabIndex = 16
         Me.uddGutIL.Visible = False
         '
         'ugrGute
         '
         Me.ugrGute.Location = New System.Drawing.Point(8, 8)
         Me.ugrGute.Name = "ugrGute"
-        Me.ugrGute.Size = New System.Drawing.Size(560, 200)
+        Me.ugrGute.Size = New System.Drawing.Size(560, 310)
         Me.ugrGute.TabIndex = 16
         Me.ugrGute.Text = "Güte-Ansprache"
         '
@@ -2675,7 +2698,7 @@ Partial Class formVork
         Me.uddGutGuete.Location = New System.Drawing.Point(0, 0)
         Me.uddGutGuete.Name = "uddGutGuete"
         Me.uddGutGuete.Size = New System.Drawing.Size(200, 100)
-        Me.uddGutGuete.TabIndex = 16
+        Me.uddGutGuete.TabIndex = 17
         Me.uddGutGuete.Visible = False
         '
         'lblBag
@@ -2688,9 +2711,9 @@ Partial Class formVork
         '
         'grpAushaltung
         '
-        Me.grpAushaltung.Location = New System.Drawing.Point(8, 400)
+        Me.grpAushaltung.Location = New System.Drawing.Point(576, 218)
         Me.grpAushaltung.Name = "grpAushaltung"
-        Me.grpAushaltung.Size = New System.Drawing.Size(560, 150)
+        Me.grpAushaltung.Size = New System.Drawing.Size(408, 154)
         Me.grpAushaltung.TabIndex = 18
         Me.grpAushaltung.Text = "Aushaltung"
         Me.grpAushaltung.Controls.Add(Me.lblStamm)
@@ -2721,64 +2744,64 @@ Partial Class formVork
         '
         'lblAufarbz
         '
-        Me.lblAufarbz.Location = New System.Drawing.Point(120, 19)
+        Me.lblAufarbz.Location = New System.Drawing.Point(112, 19)
         Me.lblAufarbz.Name = "lblAufarbz"
-        Me.lblAufarbz.Size = New System.Drawing.Size(150, 17)
+        Me.lblAufarbz.Size = New System.Drawing.Size(90, 17)
         Me.lblAufarbz.TabIndex = 0
-        Me.lblAufarbz.Text = "Aufarbeitungszopf (cm)"
+        Me.lblAufarbz.Text = "Zopf (cm)"
         '
         'lblbBHD1
         '
         Me.lblbBHD1.Location = New System.Drawing.Point(8, 43)
         Me.lblbBHD1.Name = "lblbBHD1"
-        Me.lblbBHD1.Size = New System.Drawing.Size(110, 17)
+        Me.lblbBHD1.Size = New System.Drawing.Size(72, 17)
         Me.lblbBHD1.TabIndex = 1
-        Me.lblbBHD1.Text = "bei BHD von :"
+        Me.lblbBHD1.Text = "bei BHD von"
         '
         'lblbBHD2
         '
         Me.lblbBHD2.Location = New System.Drawing.Point(8, 71)
         Me.lblbBHD2.Name = "lblbBHD2"
-        Me.lblbBHD2.Size = New System.Drawing.Size(110, 17)
+        Me.lblbBHD2.Size = New System.Drawing.Size(72, 17)
         Me.lblbBHD2.TabIndex = 2
-        Me.lblbBHD2.Text = "bei BHD bis :"
+        Me.lblbBHD2.Text = "bei BHD bis"
         '
         'lblKroneNz
         '
         Me.lblKroneNz.Location = New System.Drawing.Point(8, 127)
         Me.lblKroneNz.Name = "lblKroneNz"
-        Me.lblKroneNz.Size = New System.Drawing.Size(150, 17)
+        Me.lblKroneNz.Size = New System.Drawing.Size(102, 17)
         Me.lblKroneNz.TabIndex = 3
-        Me.lblKroneNz.Text = "Kronen-Nutzung (%) :"
+        Me.lblKroneNz.Text = "Kronennutz. (%)"
         '
         'lblStPr
         '
-        Me.lblStPr.Location = New System.Drawing.Point(280, 71)
+        Me.lblStPr.Location = New System.Drawing.Point(206, 71)
         Me.lblStPr.Name = "lblStPr"
-        Me.lblStPr.Size = New System.Drawing.Size(140, 17)
+        Me.lblStPr.Size = New System.Drawing.Size(102, 17)
         Me.lblStPr.TabIndex = 4
-        Me.lblStPr.Text = "Anteil :"
+        Me.lblStPr.Text = "Anteil"
         '
         'ucbeTransl
         '
-        Me.ucbeTransl.Location = New System.Drawing.Point(170, 96)
+        Me.ucbeTransl.Location = New System.Drawing.Point(112, 96)
         Me.ucbeTransl.Name = "ucbeTransl"
         Me.ucbeTransl.Size = New System.Drawing.Size(60, 22)
         Me.ucbeTransl.TabIndex = 5
         '
         'lblxLangbis
         '
-        Me.lblxLangbis.Location = New System.Drawing.Point(280, 43)
+        Me.lblxLangbis.Location = New System.Drawing.Point(206, 43)
         Me.lblxLangbis.Name = "lblxLangbis"
-        Me.lblxLangbis.Size = New System.Drawing.Size(140, 17)
+        Me.lblxLangbis.Size = New System.Drawing.Size(102, 17)
         Me.lblxLangbis.TabIndex = 6
-        Me.lblxLangbis.Text = "lang bis BHD :"
+        Me.lblxLangbis.Text = "lang bis BHD"
         '
         'lblXHolz
         '
-        Me.lblXHolz.Location = New System.Drawing.Point(280, 19)
+        Me.lblXHolz.Location = New System.Drawing.Point(206, 19)
         Me.lblXHolz.Name = "lblXHolz"
-        Me.lblXHolz.Size = New System.Drawing.Size(150, 17)
+        Me.lblXHolz.Size = New System.Drawing.Size(100, 17)
         Me.lblXHolz.TabIndex = 7
         Me.lblXHolz.Text = "X-Holz"
         '
@@ -2786,44 +2809,44 @@ Partial Class formVork
         '
         Me.lblTransp.Location = New System.Drawing.Point(8, 99)
         Me.lblTransp.Name = "lblTransp"
-        Me.lblTransp.Size = New System.Drawing.Size(150, 17)
+        Me.lblTransp.Size = New System.Drawing.Size(102, 17)
         Me.lblTransp.TabIndex = 8
-        Me.lblTransp.Text = "Transportlänge (m) :"
+        Me.lblTransp.Text = "Transportl. (m)"
         '
         'ucbeKroneNz
         '
-        Me.ucbeKroneNz.Location = New System.Drawing.Point(170, 124)
+        Me.ucbeKroneNz.Location = New System.Drawing.Point(112, 124)
         Me.ucbeKroneNz.Name = "ucbeKroneNz"
         Me.ucbeKroneNz.Size = New System.Drawing.Size(60, 22)
         Me.ucbeKroneNz.TabIndex = 9
         '
         'ucbeBHDb
         '
-        Me.ucbeBHDb.Location = New System.Drawing.Point(170, 68)
+        Me.ucbeBHDb.Location = New System.Drawing.Point(112, 68)
         Me.ucbeBHDb.Name = "ucbeBHDb"
         Me.ucbeBHDb.Size = New System.Drawing.Size(60, 22)
         Me.ucbeBHDb.TabIndex = 10
         '
         'ucbeBHDv
         '
-        Me.ucbeBHDv.Location = New System.Drawing.Point(170, 40)
+        Me.ucbeBHDv.Location = New System.Drawing.Point(112, 40)
         Me.ucbeBHDv.Name = "ucbeBHDv"
         Me.ucbeBHDv.Size = New System.Drawing.Size(60, 22)
         Me.ucbeBHDv.TabIndex = 11
         '
         'lblBHDbG
         '
-        Me.lblBHDbG.Location = New System.Drawing.Point(120, 71)
+        Me.lblBHDbG.Location = New System.Drawing.Point(80, 71)
         Me.lblBHDbG.Name = "lblBHDbG"
-        Me.lblBHDbG.Size = New System.Drawing.Size(44, 17)
+        Me.lblBHDbG.Size = New System.Drawing.Size(30, 17)
         Me.lblBHDbG.TabIndex = 12
         Me.lblBHDbG.Text = "0"
         '
         'lblBHDvG
         '
-        Me.lblBHDvG.Location = New System.Drawing.Point(120, 43)
+        Me.lblBHDvG.Location = New System.Drawing.Point(80, 43)
         Me.lblBHDvG.Name = "lblBHDvG"
-        Me.lblBHDvG.Size = New System.Drawing.Size(44, 17)
+        Me.lblBHDvG.Size = New System.Drawing.Size(30, 17)
         Me.lblBHDvG.TabIndex = 13
         Me.lblBHDvG.Text = "0"
         '
@@ -2831,13 +2854,13 @@ Partial Class formVork
         '
         Me.lblStamm.Location = New System.Drawing.Point(8, 19)
         Me.lblStamm.Name = "lblStamm"
-        Me.lblStamm.Size = New System.Drawing.Size(110, 17)
+        Me.lblStamm.Size = New System.Drawing.Size(100, 17)
         Me.lblStamm.TabIndex = 14
         Me.lblStamm.Text = "Stammholz"
         '
         'lblkrpr
         '
-        Me.lblkrpr.Location = New System.Drawing.Point(484, 127)
+        Me.lblkrpr.Location = New System.Drawing.Point(372, 127)
         Me.lblkrpr.Name = "lblkrpr"
         Me.lblkrpr.Size = New System.Drawing.Size(30, 17)
         Me.lblkrpr.TabIndex = 15
@@ -2845,44 +2868,44 @@ Partial Class formVork
         '
         'lblKronbr
         '
-        Me.lblKronbr.Location = New System.Drawing.Point(280, 127)
+        Me.lblKronbr.Location = New System.Drawing.Point(206, 127)
         Me.lblKronbr.Name = "lblKronbr"
-        Me.lblKronbr.Size = New System.Drawing.Size(140, 17)
+        Me.lblKronbr.Size = New System.Drawing.Size(102, 17)
         Me.lblKronbr.TabIndex = 16
-        Me.lblKronbr.Text = "Kronenbruch :"
+        Me.lblKronbr.Text = "Kronenbruch"
         '
         'ucbeStpr
         '
-        Me.ucbeStpr.Location = New System.Drawing.Point(420, 68)
+        Me.ucbeStpr.Location = New System.Drawing.Point(310, 68)
         Me.ucbeStpr.Name = "ucbeStpr"
         Me.ucbeStpr.Size = New System.Drawing.Size(60, 22)
         Me.ucbeStpr.TabIndex = 17
         '
         'ucbeStLang
         '
-        Me.ucbeStLang.Location = New System.Drawing.Point(420, 96)
+        Me.ucbeStLang.Location = New System.Drawing.Point(310, 96)
         Me.ucbeStLang.Name = "ucbeStLang"
         Me.ucbeStLang.Size = New System.Drawing.Size(60, 22)
         Me.ucbeStLang.TabIndex = 18
         '
         'lblStLang
         '
-        Me.lblStLang.Location = New System.Drawing.Point(280, 99)
+        Me.lblStLang.Location = New System.Drawing.Point(206, 99)
         Me.lblStLang.Name = "lblStLang"
-        Me.lblStLang.Size = New System.Drawing.Size(140, 17)
+        Me.lblStLang.Size = New System.Drawing.Size(102, 17)
         Me.lblStLang.TabIndex = 19
-        Me.lblStLang.Text = "Länge :"
+        Me.lblStLang.Text = "Länge"
         '
         'ucbexlang
         '
-        Me.ucbexlang.Location = New System.Drawing.Point(420, 40)
+        Me.ucbexlang.Location = New System.Drawing.Point(310, 40)
         Me.ucbexlang.Name = "ucbexlang"
         Me.ucbexlang.Size = New System.Drawing.Size(60, 22)
         Me.ucbexlang.TabIndex = 20
         '
         'Label1
         '
-        Me.Label1.Location = New System.Drawing.Point(484, 71)
+        Me.Label1.Location = New System.Drawing.Point(372, 71)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(30, 17)
         Me.Label1.TabIndex = 21
@@ -2890,7 +2913,7 @@ Partial Class formVork
         '
         'Label2
         '
-        Me.Label2.Location = New System.Drawing.Point(484, 99)
+        Me.Label2.Location = New System.Drawing.Point(372, 99)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(30, 17)
         Me.Label2.TabIndex = 22
@@ -2898,7 +2921,7 @@ Partial Class formVork
         '
         'Label3
         '
-        Me.Label3.Location = New System.Drawing.Point(484, 43)
+        Me.Label3.Location = New System.Drawing.Point(372, 43)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(30, 17)
         Me.Label3.TabIndex = 23
@@ -2906,7 +2929,7 @@ Partial Class formVork
         '
         'ucbeKrBr
         '
-        Me.ucbeKrBr.Location = New System.Drawing.Point(420, 124)
+        Me.ucbeKrBr.Location = New System.Drawing.Point(310, 124)
         Me.ucbeKrBr.Name = "ucbeKrBr"
         Me.ucbeKrBr.Size = New System.Drawing.Size(60, 22)
         Me.ucbeKrBr.TabIndex = 24
@@ -3000,17 +3023,17 @@ Partial Class formVork
         '
         'btnExceltbpgvorkBHD
         '
-        Me.btnExceltbpgvorkBHD.Location = New System.Drawing.Point(776, 68)
+        Me.btnExceltbpgvorkBHD.Location = New System.Drawing.Point(716, 68)
         Me.btnExceltbpgvorkBHD.Name = "btnExceltbpgvorkBHD"
-        Me.btnExceltbpgvorkBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnExceltbpgvorkBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnExceltbpgvorkBHD.TabIndex = 10
         Me.btnExceltbpgvorkBHD.Text = "&Excel"
         '
         'btnPrinttbpgvorkBHD
         '
-        Me.btnPrinttbpgvorkBHD.Location = New System.Drawing.Point(880, 68)
+        Me.btnPrinttbpgvorkBHD.Location = New System.Drawing.Point(852, 68)
         Me.btnPrinttbpgvorkBHD.Name = "btnPrinttbpgvorkBHD"
-        Me.btnPrinttbpgvorkBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnPrinttbpgvorkBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnPrinttbpgvorkBHD.TabIndex = 11
         Me.btnPrinttbpgvorkBHD.Text = "&Drucken"
         '
@@ -3323,7 +3346,7 @@ Partial Class formVork
         Me.uddHKSSorte.Location = New System.Drawing.Point(0, 0)
         Me.uddHKSSorte.Name = "uddHKSSorte"
         Me.uddHKSSorte.Size = New System.Drawing.Size(200, 100)
-        Me.uddHKSSorte.TabIndex = 17
+        Me.uddHKSSorte.TabIndex = 18
         Me.uddHKSSorte.Visible = False
         '
         'uddZugBezGr
@@ -3331,7 +3354,7 @@ Partial Class formVork
         Me.uddZugBezGr.Location = New System.Drawing.Point(0, 0)
         Me.uddZugBezGr.Name = "uddZugBezGr"
         Me.uddZugBezGr.Size = New System.Drawing.Size(200, 100)
-        Me.uddZugBezGr.TabIndex = 18
+        Me.uddZugBezGr.TabIndex = 19
         Me.uddZugBezGr.Visible = False
         '
         'lbllosNr
@@ -3387,7 +3410,7 @@ Partial Class formVork
         Me.uddBaGr.Location = New System.Drawing.Point(0, 0)
         Me.uddBaGr.Name = "uddBaGr"
         Me.uddBaGr.Size = New System.Drawing.Size(200, 100)
-        Me.uddBaGr.TabIndex = 19
+        Me.uddBaGr.TabIndex = 20
         Me.uddBaGr.Visible = False
         '
         'uddallguete
@@ -3395,7 +3418,7 @@ Partial Class formVork
         Me.uddallguete.Location = New System.Drawing.Point(0, 0)
         Me.uddallguete.Name = "uddallguete"
         Me.uddallguete.Size = New System.Drawing.Size(200, 100)
-        Me.uddallguete.TabIndex = 20
+        Me.uddallguete.TabIndex = 21
         Me.uddallguete.Visible = False
         '
         'uddDArt
@@ -3403,7 +3426,7 @@ Partial Class formVork
         Me.uddDArt.Location = New System.Drawing.Point(0, 0)
         Me.uddDArt.Name = "uddDArt"
         Me.uddDArt.Size = New System.Drawing.Size(200, 100)
-        Me.uddDArt.TabIndex = 21
+        Me.uddDArt.TabIndex = 22
         Me.uddDArt.Visible = False
         '
         'uddgutall
@@ -3411,7 +3434,7 @@ Partial Class formVork
         Me.uddgutall.Location = New System.Drawing.Point(0, 0)
         Me.uddgutall.Name = "uddgutall"
         Me.uddgutall.Size = New System.Drawing.Size(200, 100)
-        Me.uddgutall.TabIndex = 22
+        Me.uddgutall.TabIndex = 23
         Me.uddgutall.Visible = False
         '
         'uddKaeufer
@@ -3419,7 +3442,7 @@ Partial Class formVork
         Me.uddKaeufer.Location = New System.Drawing.Point(0, 0)
         Me.uddKaeufer.Name = "uddKaeufer"
         Me.uddKaeufer.Size = New System.Drawing.Size(200, 100)
-        Me.uddKaeufer.TabIndex = 23
+        Me.uddKaeufer.TabIndex = 24
         Me.uddKaeufer.Visible = False
         '
         'uddWerteinheit
@@ -3427,7 +3450,7 @@ Partial Class formVork
         Me.uddWerteinheit.Location = New System.Drawing.Point(0, 0)
         Me.uddWerteinheit.Name = "uddWerteinheit"
         Me.uddWerteinheit.Size = New System.Drawing.Size(200, 100)
-        Me.uddWerteinheit.TabIndex = 24
+        Me.uddWerteinheit.TabIndex = 25
         Me.uddWerteinheit.Visible = False
         '
         'uddHKSKlasse
@@ -3435,7 +3458,7 @@ Partial Class formVork
         Me.uddHKSKlasse.Location = New System.Drawing.Point(0, 0)
         Me.uddHKSKlasse.Name = "uddHKSKlasse"
         Me.uddHKSKlasse.Size = New System.Drawing.Size(200, 100)
-        Me.uddHKSKlasse.TabIndex = 25
+        Me.uddHKSKlasse.TabIndex = 26
         Me.uddHKSKlasse.Visible = False
         '
         'btnExceltbpgvorPreis
@@ -3502,7 +3525,7 @@ Partial Class formVork
         Me.uddZuAbschlag.Location = New System.Drawing.Point(0, 0)
         Me.uddZuAbschlag.Name = "uddZuAbschlag"
         Me.uddZuAbschlag.Size = New System.Drawing.Size(200, 100)
-        Me.uddZuAbschlag.TabIndex = 26
+        Me.uddZuAbschlag.TabIndex = 27
         Me.uddZuAbschlag.Visible = False
         '
         'btnbertbpgvorPreis
@@ -3638,9 +3661,9 @@ Partial Class formVork
         '
         'btnDelBaKolltbpgBHD
         '
-        Me.btnDelBaKolltbpgBHD.Location = New System.Drawing.Point(880, 38)
+        Me.btnDelBaKolltbpgBHD.Location = New System.Drawing.Point(852, 38)
         Me.btnDelBaKolltbpgBHD.Name = "btnDelBaKolltbpgBHD"
-        Me.btnDelBaKolltbpgBHD.Size = New System.Drawing.Size(100, 26)
+        Me.btnDelBaKolltbpgBHD.Size = New System.Drawing.Size(130, 26)
         Me.btnDelBaKolltbpgBHD.TabIndex = 12
         Me.btnDelBaKolltbpgBHD.Text = "Kollektiv löschen"
         '
@@ -3665,7 +3688,7 @@ Partial Class formVork
         Me.uddGuetelang.Location = New System.Drawing.Point(0, 0)
         Me.uddGuetelang.Name = "uddGuetelang"
         Me.uddGuetelang.Size = New System.Drawing.Size(200, 100)
-        Me.uddGuetelang.TabIndex = 27
+        Me.uddGuetelang.TabIndex = 28
         Me.uddGuetelang.Visible = False
         '
         'uneKollG
@@ -3692,10 +3715,10 @@ Partial Class formVork
         '
         'ProgressBar1
         '
-        Me.ProgressBar1.Location = New System.Drawing.Point(132, 666)
+        Me.ProgressBar1.Location = New System.Drawing.Point(256, 666)
         Me.ProgressBar1.Name = "ProgressBar1"
         Me.ProgressBar1.Size = New System.Drawing.Size(400, 18)
-        Me.ProgressBar1.TabIndex = 28
+        Me.ProgressBar1.TabIndex = 29
         Me.ProgressBar1.Maximum = 100
         Me.ProgressBar1.Visible = False
         '
@@ -3866,6 +3889,7 @@ Partial Class formVork
         Me.Controls.Add(Me.pnlAdr)
         Me.Controls.Add(Me.tbctrlVork)
         Me.Controls.Add(Me.btntoggleVork)
+        Me.Controls.Add(Me.btnSelVorK)
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.btnZurVork)
         Me.Controls.Add(Me.uddEHSchaft)
