@@ -34,6 +34,8 @@ Module modStart
         dtakt = Now
         strDate = dtakt.ToString("yyyy-MM-dd")
         Lib_BELDETEC.readini()
+        ' the office the program is set up for (IniM1Forstamt): formstamm keeps it from being deleted
+        Lib_BELDETEC.readForstamt()
     End Sub
 
     ''' <summary>

@@ -90,25 +90,64 @@ Namespace Infragistics.Win.UltraWinGrid
             MyBase.OnCellFormatting(e)
         End Sub
 
-        Protected Overrides Sub OnCellParsing(ByVal e As DataGridViewCellParsingEventArgs)
-            Dim s As UltraGridColumn = Spalte(e.ColumnIndex)
-            Dim dd As UltraDropDown = If(s Is Nothing, Nothing, TryCast(s.ValueList, UltraDropDown))
-            If dd IsNot Nothing Then
-                e.Value = dd.WertVon(CStr(e.Value))
-                e.ParsingApplied = True
-            End If
-            MyBase.OnCellParsing(e)
+        ''' <summary>The drop-down whose values a column shows (Nothing for a plain column).</summary>
+        Friend Function Werteliste(ByVal index As Integer) As UltraDropDown
+            Dim s As UltraGridColumn = Spalte(index)
+            Return If(s Is Nothing, Nothing, TryCast(s.ValueList, UltraDropDown))
+        End Function
+
+        ''' <summary>Text columns get cells that read typed text through the column's drop-down.</summary>
+        Protected Overrides Sub OnColumnAdded(ByVal e As DataGridViewColumnEventArgs)
+            If e.Column.CellTemplate IsNot Nothing AndAlso e.Column.CellTemplate.GetType() Is GetType(DataGridViewTextBoxCell) Then e.Column.CellTemplate = New WertZelle
+            MyBase.OnColumnAdded(e)
         End Sub
+
+        ''' <summary>A text cell whose column shows a drop-down's values: the typed display text is
+        ''' stored as the value of the row that shows it, in the column's type. (Mono's grid parses
+        ''' an edit without raising CellParsing.)</summary>
+        Friend Class WertZelle
+            Inherits DataGridViewTextBoxCell
+
+            Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle,
+                                                          ByVal formattedValueTypeConverter As TypeConverter, ByVal valueTypeConverter As TypeConverter) As Object
+                Dim a As BandAnsicht = TryCast(DataGridView, BandAnsicht)
+                Dim dd As UltraDropDown = If(a Is Nothing, Nothing, a.Werteliste(ColumnIndex))
+                Dim wert As Object = If(dd Is Nothing, Nothing, dd.WertVon(CStr(If(formattedValue, ""))))
+                ' text no row shows is parsed as the column parses it (and refused where it does not fit)
+                If wert Is Nothing Then Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
+                Dim typ As Type = If(Nullable.GetUnderlyingType(ValueType), ValueType)
+                If typ IsNot Nothing AndAlso typ IsNot GetType(Object) AndAlso TypeOf wert Is IConvertible Then wert = Convert.ChangeType(wert, typ)
+                Return wert
+            End Function
+        End Class
 
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
             ' a value the column cannot take stays in the cell until it is corrected
             e.Cancel = True
         End Sub
 
-        ''' <summary>Columns the binding makes anew (also when the list is reset) take the band's settings.</summary>
+        Private m_liste As CurrencyManager
+
+        ''' <summary>Columns the binding makes anew (also when the list is reset) take the band's
+        ''' settings; the view watches its list from then on.</summary>
         Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
             MyBase.OnDataBindingComplete(e)
+            If m_liste IsNot Nothing Then RemoveHandler m_liste.ListChanged, AddressOf ListeGeaendert
+            m_liste = TryCast(BindingContext(DataSource, DataMember), CurrencyManager)
+            If m_liste IsNot Nothing Then AddHandler m_liste.ListChanged, AddressOf ListeGeaendert
             m_grid.LayoutGeaendert()
+        End Sub
+
+        ''' <summary>Mono's grid adds a row for each row its list reports added, and a new row is
+        ''' reported again when it is written: the view is then filled anew from its list.</summary>
+        Private Sub ListeGeaendert(ByVal sender As Object, ByVal e As ListChangedEventArgs)
+            If e.ListChangedType = ListChangedType.ItemAdded AndAlso Rows.Count > m_liste.Count AndAlso IsHandleCreated Then
+                BeginInvoke(New MethodInvoker(AddressOf Abgleichen))
+            End If
+        End Sub
+
+        Private Sub Abgleichen()
+            If m_liste IsNot Nothing AndAlso Rows.Count <> m_liste.Count Then m_liste.Refresh()
         End Sub
 
         Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
@@ -145,6 +184,13 @@ Namespace Infragistics.Win.UltraWinGrid
         Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)
             MyBase.OnKeyUp(e)
             m_grid.AnsichtTaste(0, e)
+        End Sub
+
+        ''' <summary>A click takes the focus also after the edit box that had it is gone (Mono
+        ''' leaves the view's container believing the view still holds it).</summary>
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            If Not ContainsFocus Then Focus()
+            MyBase.OnMouseDown(e)
         End Sub
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)

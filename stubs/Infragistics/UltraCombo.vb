@@ -164,10 +164,10 @@ Namespace Infragistics.Win.UltraWinGrid
             Return m_liste.AnzeigeVon(wert)
         End Function
 
-        ''' <summary>The value for a display text (the text itself when no row shows it).</summary>
+        ''' <summary>The value for a display text (Nothing when no row shows it).</summary>
         Friend Function WertVon(ByVal text As String) As Object
             Dim z As UltraGridRow = m_liste.ZeileMitText(text)
-            Return If(z Is Nothing, CObj(text), m_liste.Wert(z))
+            Return If(z Is Nothing, Nothing, m_liste.Wert(z))
         End Function
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit

@@ -85,6 +85,8 @@ Public Class FormStammTests
             Tabelle(frm, "Def1Forstamt").Rows.Add(dr)
             Rufe(frm, "ugrForst_AfterRowUpdate", frm.ugrForst, Nothing)
             Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Def1Forstamt WHERE IDHerkunft = 2 AND ForstamtName = 'Forstamt 2'"))
+            ' the start knows the default office, which the grid keeps from being deleted
+            Assert.Equal(1, Lib_BELDETEC.intpbIDFHerkunft)
             dr.Delete()
             Rufe(frm, "ugrForst_AfterRowsDeleted")
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Def1Forstamt WHERE IDHerkunft = 2"))
