@@ -139,15 +139,15 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         ''' <summary>Mono's grid adds a row for each row its list reports added, and a new row is
-        ''' reported again when it is written: the view is then filled anew from its list.</summary>
+        ''' reported again when it is written: the view then binds its list anew (its list and the
+        ''' lists below it stay as they are).</summary>
         Private Sub ListeGeaendert(ByVal sender As Object, ByVal e As ListChangedEventArgs)
-            If e.ListChangedType = ListChangedType.ItemAdded AndAlso Rows.Count > m_liste.Count AndAlso IsHandleCreated Then
-                BeginInvoke(New MethodInvoker(AddressOf Abgleichen))
-            End If
-        End Sub
-
-        Private Sub Abgleichen()
-            If m_liste IsNot Nothing AndAlso Rows.Count <> m_liste.Count Then m_liste.Refresh()
+            If e.ListChangedType <> ListChangedType.ItemAdded OrElse Rows.Count <= m_liste.Count Then Return
+            Dim quelle As Object = DataSource
+            Dim member As String = DataMember
+            DataSource = Nothing
+            DataSource = quelle
+            DataMember = member
         End Sub
 
         Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
@@ -203,8 +203,8 @@ Namespace Infragistics.Win.UltraWinGrid
             m_grid.AnsichtTaste(2, e)
         End Sub
 
-        ''' <summary>The grid's key action mappings first; Down on the last row goes to a new row (where the
-        ''' band allows new rows), Delete deletes the selected rows (where the band allows deleting).</summary>
+        ''' <summary>The grid's key action mappings first; Down on the last row (or in an empty band) goes
+        ''' to a new row (where the band allows new rows), Delete deletes the selected rows (where the band allows deleting).</summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
             For Each m As GridKeyActionMapping In m_grid.KeyActionMappings.Liste
                 If m.Taste = keyData Then
@@ -212,6 +212,8 @@ Namespace Infragistics.Win.UltraWinGrid
                     Return True
                 End If
             Next
+            ' an empty band gets its first row the same way
+            If keyData = Keys.Down AndAlso Rows.Count = 0 AndAlso m_grid.DisplayLayout.NeuErlaubt(Band) Then Return m_grid.ZeileAnhaengen(Band)
             If keyData = Keys.Down AndAlso CurrentRow IsNot Nothing AndAlso CurrentRow.Index = Rows.Count - 1 Then
                 m_grid.AnsichtZeileGewechselt(Me, True)
                 Return m_grid.PerformAction(UltraGridAction.BelowCell) OrElse MyBase.ProcessCmdKey(msg, keyData)

@@ -317,9 +317,10 @@ Namespace Infragistics.Win.UltraWinGrid
             Return ZeilePruefen(zeile) AndAlso ZeileSchreiben(zeile, benutzer)
         End Function
 
-        ''' <summary>Adds a row to the active row's band (band 0 without one) and makes it active.</summary>
-        Private Function ZeileAnhaengen() As Boolean
-            Dim band As UltraGridBand = If(m_aktiv Is Nothing, m_layout.BandListe()(0), m_aktiv.BandIntern)
+        ''' <summary>Adds a row to the given band, else to the active row's band (band 0 without one),
+        ''' and makes it active.</summary>
+        Friend Function ZeileAnhaengen(Optional ByVal band As UltraGridBand = Nothing) As Boolean
+            If band Is Nothing Then band = If(m_aktiv Is Nothing, m_layout.BandListe()(0), m_aktiv.BandIntern)
             If m_aktiv IsNot Nothing AndAlso Not ZeileAbschliessen(m_aktiv) Then Return False
             Dim cm As CurrencyManager = m_layout.Manager(band)
             If cm Is Nothing Then Return False
