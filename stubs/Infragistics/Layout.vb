@@ -139,12 +139,13 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         Friend Shared Function Tabelle(ByVal quelle As Object, ByVal member As String) As DataTable
-            If TypeOf quelle Is DataTable Then Return quelle
-            If TypeOf quelle Is DataView Then Return DirectCast(quelle, DataView).Table
+            ' a table or view as source: its bands' paths are ".Relation.Relation" below it
+            Dim t As DataTable = TryCast(quelle, DataTable)
+            If TypeOf quelle Is DataView Then t = DirectCast(quelle, DataView).Table
             Dim ds As DataSet = TryCast(quelle, DataSet)
-            If ds Is Nothing OrElse member = "" Then Return Nothing
+            If t Is Nothing AndAlso (ds Is Nothing OrElse member = "") Then Return Nothing
             Dim teile() As String = member.Split("."c)
-            Dim t As DataTable = ds.Tables(teile(0))
+            If t Is Nothing Then t = ds.Tables(teile(0))
             For i As Integer = 1 To teile.Length - 1
                 If t IsNot Nothing Then t = t.ChildRelations(teile(i)).ChildTable
             Next

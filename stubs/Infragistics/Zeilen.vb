@@ -130,6 +130,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Friend Function Wert(ByVal key As String) As Object
             Dim drv As DataRowView = TryCast(Objekt, DataRowView)
+            If drv IsNot Nothing AndAlso drv.Row.RowState = DataRowState.Detached AndAlso Not drv.IsNew Then Return Nothing
             If drv IsNot Nothing Then Return drv(key)
             Return TypeDescriptor.GetProperties(Objekt)(key).GetValue(Objekt)
         End Function
