@@ -1,0 +1,369 @@
+Imports System.Linq
+Imports System.Reflection
+
+''' <summary>
+''' formVork's jobs on a fresh database, driven through the form's own buttons, combos, grids and
+''' handlers as a user would, in the Vorkalkulation mode unless a test names the other one.
+''' </summary>
+Public Class FormVorkTests
+
+    Private Shared Function Oeffnen(Optional ByVal strModus As String = "Vorkalkulation") As formVork
+        TestDb.Frisch()
+        Dim frmVork As New formVork
+        frmVork.Text = strModus
+        frmVork.Show()
+        Return frmVork
+    End Function
+
+    ''' <summary>Runs one of the form's private handlers or methods.</summary>
+    Private Shared Function Rufe(ByVal frmVork As formVork, ByVal strName As String, ByVal ParamArray args() As Object) As Object
+        Return GetType(formVork).GetMethod(strName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frmVork, args)
+    End Function
+
+    ''' <summary>The Excel file a grid was exported to, below the export folder (with or without MONO_IOMAP).</summary>
+    Private Shared Function Exportiert(ByVal strDatei As String) As Boolean
+        Return IO.Directory.GetFiles(IO.Path.GetDirectoryName(clsDbEPA.strEXCELExportPath), "*" & strDatei, IO.SearchOption.AllDirectories).Length > 0
+    End Function
+
+    ''' <summary>A click into a row of a grid: its first visible cell becomes the current one.</summary>
+    Private Shared Sub Klicken(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer)
+        Dim dgv As Windows.Forms.DataGridView = ugr.Controls.OfType(Of Windows.Forms.DataGridView)().First(Function(c) c.Dock = Windows.Forms.DockStyle.Fill)
+        dgv.Focus()
+        dgv.CurrentCell = dgv.Rows(intZeile).Cells.Cast(Of Windows.Forms.DataGridViewCell)().First(Function(c) c.Visible)
+    End Sub
+
+    ''' <summary>A new harvest as the user makes it: office and estate, Neu, a name, anlegen.</summary>
+    Private Shared Function NeuerHieb(ByVal frmVork As formVork, ByVal strHieb As String) As Integer
+        frmVork.ucbAdr.Value = 1
+        frmVork.ucbFB.Value = 1
+        frmVork.btnNewVork.PerformClick()
+        frmVork.uceHieb.Value = strHieb
+        frmVork.btnworkVork.PerformClick()
+        Return CInt(frmVork.ucbHiebID.Value)
+    End Function
+
+    <Fact>
+    Public Sub NeuerHieb_AnlegenUndHiebsinfoSpeichern()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen()
+                Dim intHieb As Integer = NeuerHieb(frmVork, "Testhieb")
+                Assert.Equal("Testhieb", ChainHieb.Wert("SELECT Hieb FROM M1HiebID WHERE IDHieb = " & intHieb))
+                Assert.True(frmVork.tbctrlVork.Enabled)
+                Assert.False(frmVork.pnlAdr.Enabled)
+
+                ' a sample survey shows its form, count and the size the form asks for
+                frmVork.ucbErh.Value = 2
+                Assert.True(frmVork.ucbForm.Visible)
+                frmVork.ucbForm.Value = 2
+                Assert.True(frmVork.ucbFlaeche.Visible)
+                Assert.False(frmVork.ucbRadius.Visible)
+                frmVork.ucbForm.Value = 1
+                Assert.True(frmVork.ucbRadius.Visible)
+                Assert.False(frmVork.ucbFlaeche.Visible)
+                frmVork.uceAnzahl.Value = 5
+                frmVork.ucbRadius.Value = 5.64
+                frmVork.nudHbsfl.Value = 2.5D
+                frmVork.txtRevier.Text = "Revier 7"
+                ' energy wood: the grid shows with the flag, and a row typed in is stored at once
+                frmVork.cbEnergie.CheckState = Windows.Forms.CheckState.Checked
+                Assert.True(frmVork.ugrEnergie.Visible)
+                frmVork.ugrEnergie.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AppendRow)
+                frmVork.ugrEnergie.ActiveRow.Cells("IDBaGr").Value = 1
+                frmVork.ugrEnergie.ActiveRow.Cells("DerbholzNutz_pz").Value = 40
+                frmVork.ugrEnergie.ActiveRow = Nothing
+                Assert.Equal(40, CInt(ChainHieb.Wert("SELECT DerbholzNutz_pz FROM M4EnergieholzNutzung WHERE IDHieb = " & intHieb & " AND IDBaGr = 1")))
+                frmVork.btnSavetbpgVorkInfo.PerformClick()
+                Assert.Equal("Revier 7", ChainHieb.Wert("SELECT Revier FROM M1HiebID WHERE IDHieb = " & intHieb))
+                Assert.Equal(5, CInt(ChainHieb.Wert("SELECT M2_AnzProbe FROM M1HiebID WHERE IDHieb = " & intHieb)))
+                Assert.Equal(5.64, CDbl(ChainHieb.Wert("SELECT M2_Groesse FROM M1HiebID WHERE IDHieb = " & intHieb)), 2)
+                Assert.Equal(2.5, CDbl(ChainHieb.Wert("SELECT Hiebsflaeche_ha FROM M1HiebID WHERE IDHieb = " & intHieb)))
+                Assert.True(CBool(ChainHieb.Wert("SELECT M4_EnergieHolzFlag FROM M1HiebID WHERE IDHieb = " & intHieb)))
+
+                ' any other survey hides the sample fields and clears them
+                frmVork.ucbErh.Value = 1
+                Assert.False(frmVork.ucbForm.Visible)
+                Assert.False(frmVork.uceAnzahl.Visible)
+                Assert.Equal(0, CInt(frmVork.uceAnzahl.Value))
+                frmVork.btnSavetbpgVorkInfo.PerformClick()
+                Assert.Equal(1, CInt(ChainHieb.Wert("SELECT M2_ErhebungsArtID FROM M1HiebID WHERE IDHieb = " & intHieb)))
+                Assert.Equal(0, CInt(ChainHieb.Wert("SELECT M2_AnzProbe FROM M1HiebID WHERE IDHieb = " & intHieb)))
+            End Using
+        End Sub)
+    End Sub
+
+    ''' <summary>A harvest surveyed in full (Vollerhebung), saved, on the BHD tab.</summary>
+    Private Shared Function HiebAufBHD(ByVal frmVork As formVork) As Integer
+        Dim intHieb As Integer = NeuerHieb(frmVork, "Testhieb")
+        frmVork.ucbErh.Value = 1
+        frmVork.btnSavetbpgVorkInfo.PerformClick()
+        frmVork.tbctrlVork.SelectedIndex = 1
+        Return intHieb
+    End Function
+
+    ''' <summary>A new species-collective as the user enters it on the BHD tab, saved.</summary>
+    Private Shared Sub NeuesKollektiv(ByVal frmVork As formVork, ByVal intBa As Integer, ByVal intKoll As Integer, ByVal intHoeheart As Integer)
+        frmVork.btnNewtbpgBHD.PerformClick()
+        frmVork.ucbBA.Value = intBa
+        Rufe(frmVork, "ucbBA_AfterCloseUp", frmVork.ucbBA, EventArgs.Empty)
+        frmVork.ucbKoll.Value = intKoll
+        Rufe(frmVork, "ucbkoll_Leave", frmVork.ucbKoll, EventArgs.Empty)
+        frmVork.ucbHoeheart.Value = intHoeheart
+        frmVork.nudMHoehe.Value = 20
+        frmVork.btnSavetbpgBHD.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub BHD_KollektiveAnlegenStufenHoehenUndAuswahl()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen()
+                Dim intHieb As Integer = HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 1, 1, 1)
+                Assert.Equal(1, CInt(ChainHieb.Wert("SELECT HoehenArtID FROM M2BaKollInfo WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDKollektiv = 1")))
+                Assert.Equal("Fichte", frmVork.lblBaumart.Text)
+                Assert.Equal("Höhen :", frmVork.ugrHoehe.Text)
+
+                ' BHD steps 10 to 20 by 5 for the collective shown
+                frmVork.ucbeBHDvon.Value = 10
+                frmVork.ucbeBHDbis.Value = 20
+                frmVork.ucbeStufenbr.Value = 5
+                frmVork.btnAnlegen.PerformClick()
+                Assert.Equal(3, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2BHD WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDKollektiv = 1")))
+                frmVork.btnExceltbpgvorkBHD.PerformClick()
+                Assert.True(Exportiert("BHDVerteilung.xls"))
+
+                ' a height typed into the height grid is numbered and stored at once
+                frmVork.ugrHoehe.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AppendRow)
+                frmVork.ugrHoehe.ActiveRow.Cells("BHD_cmmR").Value = 15
+                frmVork.ugrHoehe.ActiveRow.Cells("Hoehe_m").Value = 17.5
+                frmVork.ugrHoehe.ActiveRow = Nothing
+                Assert.Equal(17.5, CDbl(ChainHieb.Wert("SELECT Hoehe_m FROM M2Hoehe WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDKollektiv = 1 AND IDBHD = 1")))
+
+                ' a second collective with mean height only: the height grid hides, the grids show its rows alone
+                NeuesKollektiv(frmVork, 6, 1, 3)
+                Assert.False(frmVork.ugrHoehe.Visible)
+                Assert.Equal(0, frmVork.ugrBHDVert.Rows.Count)
+
+                ' choosing the first row again fills the fields from it
+                Klicken(frmVork.ugrBHDuH, 0)
+                Assert.Equal(1, CInt(frmVork.ucbBA.Value))
+                Assert.Equal(1, CInt(frmVork.ucbHoeheart.Value))
+                Assert.Equal(3, frmVork.ugrBHDVert.Rows.Count)
+                Assert.True(frmVork.ugrHoehe.Visible)
+
+                ' deleting its only collective deletes the species of the harvest too; the next one is shown
+                frmVork.btnDelBaKolltbpgBHD.PerformClick()
+                Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2BaKollInfo WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
+                Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2BaInfo WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
+                Assert.Equal(6, CInt(frmVork.ucbBA.Value))
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Guete_AusVorgabenBearbeitenUndSpeichern()
+        ChainHieb.OhneMsgBox(Sub()
+            ' a model harvest: the tab change checks the entries and runs no calculation
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 1, 1, 3)
+
+                frmVork.tbctrlVork.SelectedIndex = 2
+                Assert.Equal(1, frmVork.ugrGute.Rows.Count)
+                frmVork.ugrGute.ActiveRow = frmVork.ugrGute.Rows(0)
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                ' the species' default grades: one diameter class 999, stem shares 70 and 30
+                Assert.Equal(999, CInt(frmVork.uneBHD.Value))
+                Assert.Equal(70, CInt(frmVork.ucbePr1.Value))
+                Assert.Equal(30, CInt(frmVork.ucbePr2.Value))
+                frmVork.btnSavetbpgvorkgut.PerformClick()
+                Assert.Equal(3, CInt(ChainHieb.Wert("SELECT IDGQual FROM M3GueteBHD WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDBHD = 999")))
+                Assert.Equal(100, CInt(ChainHieb.Wert("SELECT SUM(StammAnt_pz) FROM M3GueteStamm WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDBHD = 999")))
+                frmVork.btnExceltbpgvorkgut.PerformClick()
+                Assert.True(Exportiert("Güteansprache.xls"))
+                Assert.Equal(100, CInt(ChainHieb.Wert("SELECT SUM(StammAnt_pz) FROM M3GueteIL WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
+
+                ' an IL share changed in the grid is stored at once; the grid lets shares below 100 % pass
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                frmVork.ugrGutIL.ActiveRow = frmVork.ugrGutIL.Rows(0)
+                frmVork.ugrGutIL.ActiveRow.Cells("StammAnt_pz").Value = 60
+                frmVork.ugrGutIL.ActiveRow = Nothing
+                Assert.Equal(80, CInt(ChainHieb.Wert("SELECT SUM(StammAnt_pz) FROM M3GueteIL WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
+                Rufe(frmVork, "proofIL")
+                Assert.Null(GetType(formVork).GetField("cbadcell", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frmVork))
+
+                ' a second diameter class: saved only once the IL shares make 100 %, and deleted again
+                frmVork.btnnewBHD.PerformClick()
+                frmVork.uneBHD.Value = 30
+                Rufe(frmVork, "uneBHD_Leave", frmVork.uneBHD, EventArgs.Empty)
+                frmVork.ucbePr1.Value = 100
+                frmVork.btnSavetbpgvorkgut.PerformClick()
+                Assert.Contains("Industrieholz-Anteile ergeben nicht 100 %", frmVork.rtbError.Text)
+                Assert.Equal(1, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M3GueteBHD WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
+                frmVork.ugrGutIL.ActiveRow = frmVork.ugrGutIL.Rows(1)
+                frmVork.ugrGutIL.ActiveRow.Cells("StammAnt_pz").Value = 40
+                frmVork.ugrGutIL.ActiveRow = Nothing
+                frmVork.btnSavetbpgvorkgut.PerformClick()
+                Assert.Equal(100, CInt(ChainHieb.Wert("SELECT SUM(StammAnt_pz) FROM M3GueteStamm WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDBHD = 30")))
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                Dim intKlasse As Integer = CInt(frmVork.lblGBHDshow.Text)
+                frmVork.btndelBHD.PerformClick()
+                Assert.Equal(1, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M3GueteBHD WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
+                Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M3GueteStamm WHERE IDHieb = " & intHieb & " AND IDBHD = " & intKlasse)))
+            End Using
+        End Sub)
+    End Sub
+
+    ''' <summary>A model harvest with one species-collective whose default grades are saved, and its lot 1 (logs).</summary>
+    Private Shared Function HiebMitLos(ByVal frmVork As formVork) As Integer
+        Dim intHieb As Integer = HiebAufBHD(frmVork)
+        NeuesKollektiv(frmVork, 1, 1, 3)
+        frmVork.tbctrlVork.SelectedIndex = 2
+        frmVork.ugrGute.ActiveRow = frmVork.ugrGute.Rows(0)
+        frmVork.btnworktbpgVorkGut.PerformClick()
+        frmVork.btnSavetbpgvorkgut.PerformClick()
+        frmVork.tbctrlVork.SelectedIndex = 3
+        NeuesLos(frmVork, 1, "Stammholz lang", 1, 4)
+        Return intHieb
+    End Function
+
+    ''' <summary>A lot as the user enters it: species, number, name, HKS sort (which presets the rest) and upper grade.</summary>
+    Private Shared Sub NeuesLos(ByVal frmVork As formVork, ByVal intLos As Integer, ByVal strSorti As String, ByVal intHKS As Integer, ByVal intGuetebis As Integer)
+        frmVork.ucbBaLos.Value = 1
+        frmVork.ucbeLos.Value = intLos
+        Rufe(frmVork, "ucbeLos_AfterExitEditMode", frmVork.ucbeLos, EventArgs.Empty)
+        frmVork.txtSorti.Text = strSorti
+        frmVork.ucbHKSSort.Value = intHKS
+        Rufe(frmVork, "ucbHKSSort_AfterCloseUp", frmVork.ucbHKSSort, EventArgs.Empty)
+        If intHKS = 1 Then
+            frmVork.ucbgutbSTH.Value = intGuetebis
+        Else
+            ' industrial wood is made from the tree's end
+            frmVork.ucbgutbIL.Value = intGuetebis
+            frmVork.cbB.Checked = True
+        End If
+        frmVork.btnSavetbpgvorLos.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub Lose_AnlegenNeuUndLoeschen()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebMitLos(frmVork)
+                Assert.Equal("Stammholz lang", ChainHieb.Wert("SELECT Sortiment FROM M4Los WHERE IDHieb = " & intHieb & " AND IDLosNr = 1"))
+                Assert.Equal(1, frmVork.ugrLose.Rows.Count)
+
+                frmVork.btnNewtbpgvorLos.PerformClick()
+                NeuesLos(frmVork, 2, "Industrieholz", 2, 6)
+                Assert.Equal(2, CInt(ChainHieb.Wert("SELECT HKSSorteID FROM M4Los WHERE IDHieb = " & intHieb & " AND IDLosNr = 2")))
+                Assert.Equal(2, frmVork.ugrLose.Rows.Count)
+                frmVork.btnExceltbpgvorLos.PerformClick()
+                Assert.True(Exportiert("HiebsLose.xls"))
+
+                ' the priority list of the species' lots shows over the lot grid, and hides again
+                frmVork.btnLosPrio.PerformClick()
+                Assert.True(frmVork.UgrPrio.Visible)
+                Dim lstLose As New List(Of Integer)
+                For Each rowPrio As Infragistics.Win.UltraWinGrid.UltraGridRow In frmVork.UgrPrio.Rows
+                    lstLose.Add(CInt(rowPrio.Cells("IDLosNr").Value))
+                Next
+                Assert.Contains(1, lstLose)
+                Assert.Contains(2, lstLose)
+                frmVork.btnLosPrio.PerformClick()
+                Assert.False(frmVork.UgrPrio.Visible)
+
+                ' the lot chosen in the grid fills the fields, and is the one deleted
+                Klicken(frmVork.ugrLose, 0)
+                Assert.Equal("1", frmVork.lbllosNr.Text)
+                frmVork.btnDeltbpgvorLos.PerformClick()
+                Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M4Los WHERE IDHieb = " & intHieb & " AND IDLosNr = 1")))
+                Assert.Equal(1, frmVork.ugrLose.Rows.Count)
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Preise_VorgabePruefenUndAlsVorgabeAblegen()
+        ChainHieb.OhneMsgBox(Sub()
+            ' the model harvest's lot gets its price rows on the price tab (no calculation)
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebMitLos(frmVork)
+                frmVork.tbctrlVork.SelectedIndex = 4
+                Assert.True(frmVork.ugrPreise.Rows.Count > 0)
+                Assert.Equal(frmVork.ugrPreise.Rows.Count, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M5Holzpreise WHERE IDHieb = " & intHieb)))
+
+                ' default price series 1 (spruce logs) into the first price row
+                frmVork.ugrPreise.ActiveRow = frmVork.ugrPreise.Rows(0)
+                frmVork.ucbVorPreis.Value = 1
+                Rufe(frmVork, "ucbVorPreis_KeyPress", frmVork.ucbVorPreis, New Windows.Forms.KeyPressEventArgs(ChrW(13)))
+                Rufe(frmVork, "ucbVorPreis_AfterCloseUp", frmVork.ucbVorPreis, EventArgs.Empty)
+                Assert.Equal(60, CInt(ChainHieb.Wert("SELECT Preis FROM M5KLPreise WHERE IDHieb = " & intHieb & " AND HKSKlID = 2 AND IDGuete = " & frmVork.ugrPreise.Rows(0).Cells("IDGuete").Value)))
+
+                frmVork.btnExceltbpgvorPreis.PerformClick()
+                Assert.True(Exportiert("PreisjeHieb.xls"))
+
+                frmVork.btnbertbpgvorPreis.PerformClick()
+                Assert.Equal(5, CInt(ChainHieb.Wert("SELECT EinKZ FROM M1HiebID WHERE IDHieb = " & intHieb)))
+
+                Dim intVorgaben As Integer = CInt(ChainHieb.Wert("SELECT COUNT(*) FROM Vor5Holzpreise"))
+                frmVork.ugrPreise.ActiveRow = frmVork.ugrPreise.Rows(0)
+                frmVork.btnVorgtbpgvorPreis.PerformClick()
+                Assert.Equal(intVorgaben + 1, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM Vor5Holzpreise")))
+                Assert.Equal("Preise gespeichert !", frmVork.btnVorgtbpgvorPreis.Text)
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Hieb_FilternWaehlenKopierenLoeschenOeffnen()
+        ChainHieb.OhneMsgBox(Sub()
+            Dim intHieb As Integer
+            Using frmVork As formVork = Oeffnen()
+                intHieb = HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 1, 1, 3)
+                frmVork.btnZurVork.PerformClick()
+            End Using
+            Using frmVork As New formVork
+                frmVork.Text = "Vorkalkulation"
+                frmVork.Show()
+                ' the year filters the harvest lists
+                frmVork.txtJahr.Text = "1999"
+                Assert.Equal(0, frmVork.ucbHiebID.Rows.Count)
+                frmVork.txtJahr.Text = CStr(ChainHieb.Wert("SELECT Jahr FROM M1HiebID WHERE IDHieb = " & intHieb))
+                Assert.Equal(1, frmVork.ucbHiebID.Rows.Count)
+                ' picking the harvest fills the panel and the info tab
+                frmVork.ucbHiebID.Value = intHieb
+                Rufe(frmVork, "ucbHiebID_AfterCloseUp", frmVork.ucbHiebID, EventArgs.Empty)
+                Assert.Equal("Testhieb", CStr(frmVork.ucbHieb.Value))
+                Assert.Equal(1, CInt(frmVork.ucbErh.Value))
+
+                ' a copy under a new name takes the species-collectives along
+                frmVork.btncopyVork.PerformClick()
+                frmVork.ucbAdr.Value = 1
+                frmVork.ucbFB.Value = 1
+                frmVork.uceHieb.Value = "Kopie"
+                frmVork.btnworkVork.PerformClick()
+                Dim intKopie As Integer = CInt(frmVork.ucbHiebID.Value)
+                Assert.NotEqual(intHieb, intKopie)
+                Assert.Equal("Kopie", ChainHieb.Wert("SELECT Hieb FROM M1HiebID WHERE IDHieb = " & intKopie))
+                Assert.Equal(1, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2BaKollInfo WHERE IDHieb = " & intKopie)))
+
+                ' deleting it returns to the selection
+                frmVork.btnDeltbpgVorkInfo.PerformClick()
+                Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M1HiebID WHERE IDHieb = " & intKopie)))
+                Assert.True(frmVork.pnlAdr.Enabled)
+
+                ' the first harvest opened again shows its species-collective; an edit not saved
+                ' goes when the harvest is chosen again
+                frmVork.ucbHiebID.Value = intHieb
+                Rufe(frmVork, "ucbHiebID_AfterCloseUp", frmVork.ucbHiebID, EventArgs.Empty)
+                frmVork.btnworkVork.PerformClick()
+                Assert.True(frmVork.tbctrlVork.Enabled)
+                Assert.Equal(1, frmVork.ugrBHDuH.Rows.Count)
+                frmVork.txtRevier.Text = "nicht gespeichert"
+                frmVork.btnSelVorK.PerformClick()
+                Assert.Equal("", frmVork.txtRevier.Text)
+            End Using
+        End Sub)
+    End Sub
+
+End Class
