@@ -138,11 +138,26 @@ Namespace Infragistics.Win.UltraWinGrid
             m_grid.LayoutGeaendert()
         End Sub
 
+        Private m_neuBinden As Boolean
+
         ''' <summary>Mono's grid adds a row for each row its list reports added, and a new row is
         ''' reported again when it is written: the view then binds its list anew (its list and the
-        ''' lists below it stay as they are).</summary>
+        ''' lists below it stay as they are), after a cell still being edited is left.</summary>
         Private Sub ListeGeaendert(ByVal sender As Object, ByVal e As ListChangedEventArgs)
             If e.ListChangedType <> ListChangedType.ItemAdded OrElse Rows.Count <= m_liste.Count Then Return
+            m_neuBinden = True
+            If Not IsCurrentCellInEditMode Then NeuBinden()
+        End Sub
+
+        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellEndEdit(e)
+            If m_neuBinden AndAlso IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf NeuBinden))
+        End Sub
+
+        Private Sub NeuBinden()
+            If Not m_neuBinden OrElse IsCurrentCellInEditMode Then Return
+            m_neuBinden = False
+            If m_liste Is Nothing OrElse Rows.Count <= m_liste.Count Then Return
             Dim quelle As Object = DataSource
             Dim member As String = DataMember
             DataSource = Nothing
@@ -216,7 +231,8 @@ Namespace Infragistics.Win.UltraWinGrid
             If keyData = Keys.Down AndAlso Rows.Count = 0 AndAlso m_grid.DisplayLayout.NeuErlaubt(Band) Then Return m_grid.ZeileAnhaengen(Band)
             If keyData = Keys.Down AndAlso CurrentRow IsNot Nothing AndAlso CurrentRow.Index = Rows.Count - 1 Then
                 m_grid.AnsichtZeileGewechselt(Me, True)
-                Return m_grid.PerformAction(UltraGridAction.BelowCell) OrElse MyBase.ProcessCmdKey(msg, keyData)
+                ' a refused cell or row keeps the user where he is: the key is used up
+                Return m_grid.PerformAction(UltraGridAction.BelowCell) OrElse m_grid.DisplayLayout.NeuErlaubt(Band) OrElse MyBase.ProcessCmdKey(msg, keyData)
             End If
             If keyData = Keys.Delete AndAlso Not IsCurrentCellInEditMode AndAlso SelectedRows.Count > 0 AndAlso _
                m_grid.DisplayLayout.Wert(Band, Function(o) o.AllowDelete, DefaultableBoolean.True) <> DefaultableBoolean.False Then

@@ -309,11 +309,33 @@ Namespace Infragistics.Win.UltraWinGrid
                 Return False
             End Try
             zeile.Geaendert = False
+            zeile.Neu = False
             RaiseEvent AfterRowUpdate(Me, New RowEventArgs(zeile))
             Return True
         End Function
 
+        ''' <summary>Writes a row: a cell of it still being edited is taken first (BeforeCellUpdate may
+        ''' refuse it, and the row then stays as it is).</summary>
         Private Function ZeileAbschliessen(ByVal zeile As UltraGridRow, Optional ByVal benutzer As Boolean = False) As Boolean
+            Dim a As BandAnsicht = Ansicht(zeile.BandIntern)
+            If a IsNot Nothing AndAlso a.IsCurrentCellInEditMode AndAlso a.CurrentRow IsNot Nothing AndAlso a.CurrentRow Is a.ZeileVon(zeile) AndAlso Not a.EndEdit() Then Return False
+            If zeile.Neu AndAlso Not zeile.Geaendert Then
+                ' a new row nobody filled in is dropped, as the grid's add row is
+                zeile.Neu = False
+                Dim drv As DataRowView = TryCast(zeile.Objekt, DataRowView)
+                m_intern += 1
+                Try
+                    If drv IsNot Nothing AndAlso drv.IsNew Then
+                        drv.CancelEdit()
+                    ElseIf drv IsNot Nothing AndAlso drv.Row.RowState = DataRowState.Added Then
+                        drv.Row.Delete()
+                    End If
+                Finally
+                    m_intern -= 1
+                End Try
+                If zeile Is m_aktiv Then m_aktiv = Nothing
+                Return True
+            End If
             Return ZeilePruefen(zeile) AndAlso ZeileSchreiben(zeile, benutzer)
         End Function
 
@@ -337,6 +359,9 @@ Namespace Infragistics.Win.UltraWinGrid
             m_aktiv = neu
             RaiseEvent AfterRowInsert(Me, New RowEventArgs(neu))
             RaiseEvent BeforeRowActivate(Me, New RowEventArgs(neu))
+            ' the values the grid and its handlers gave the row are no change of the user's
+            neu.Neu = True
+            neu.Geaendert = False
             RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
             If m_aktiv Is neu Then PerformAction(UltraGridAction.ActivateCell)
             Return True

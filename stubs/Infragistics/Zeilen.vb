@@ -7,6 +7,8 @@ Namespace Infragistics.Win.UltraWinGrid
         Friend ReadOnly BandIntern As UltraGridBand
         Friend ReadOnly Eltern As UltraGridRow
         Friend Geaendert As Boolean
+        ' added by the grid and not yet written
+        Friend Neu As Boolean
         Private m_expanded As Boolean
         Private ReadOnly m_cells As CellsCollection
         Private ReadOnly m_kinder As ChildBandsCollection
