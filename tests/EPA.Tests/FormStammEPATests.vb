@@ -17,7 +17,7 @@ Public Class FormStammEPATests
             frm.optEHDefHiebskennung.Checked = True
             Dim colBHE As DataGridViewComboBoxColumn = CType(frm.dgvEHDef.Columns("colbxBHE"), DataGridViewComboBoxColumn)
             Assert.Equal("BHENamelang", colBHE.DisplayMember)
-            Assert.NotEmpty(frm.dgvEHDef.Rows(0).Cells("colbxBHE").FormattedValue.ToString())
+            Assert.Equal("Behandlungseinheit Fichte", frm.dgvEHDef.Rows(0).Cells("colbxBHE").FormattedValue.ToString())
         End Using
     End Sub
 
