@@ -192,8 +192,12 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
             MyBase.OnSelectionChanged(e)
-            ' only a selection the user makes (binding and code move the selection too)
-            If ContainsFocus Then m_grid.AnsichtAuswahl()
+            ' only a selection the user makes (binding and code move the selection too); the
+            ' row selected is the active one by then
+            If ContainsFocus Then
+                m_grid.AnsichtZeileGewechselt(Me, False)
+                m_grid.AnsichtAuswahl()
+            End If
         End Sub
 
         Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)

@@ -380,6 +380,9 @@ Namespace Infragistics.Win.UltraWinGrid
                     Dim drv As DataRowView = TryCast(z.Objekt, DataRowView)
                     If drv IsNot Nothing Then drv.Delete()
                 Next
+                ' the lists below follow the row now current (Mono's list does not tell them)
+                Dim cm As CurrencyManager = m_layout.Manager(zeilen(0).BandIntern)
+                If cm IsNot Nothing Then cm.Refresh()
             Finally
                 m_intern -= 1
             End Try

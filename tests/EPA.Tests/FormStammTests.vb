@@ -166,4 +166,13 @@ Public Class FormStammTests
     End Sub
 
 
+    <Fact>
+    Public Sub Zurueck_GibtMenuepunktFrei()
+        Dim frm As formstamm = Oeffnen(0)
+        EPA.My.MyProject.Forms.form1HE.StammdatenToolStripMenuItem.Enabled = False
+        Rufe(frm, "btnZurtbctrlStamm_Click")
+        Assert.True(EPA.My.MyProject.Forms.form1HE.StammdatenToolStripMenuItem.Enabled)
+        Assert.True(frm.IsDisposed)
+    End Sub
+
 End Class
