@@ -149,25 +149,31 @@ Public Class FormStammTests
     End Sub
 
     <Fact>
-    Public Sub Teilarbeiten_NewSaveDelete()
+    Public Sub Arbeitsverfahren_NewProcedure_TeilarbeitNewSaveDelete()
         Dim frm As formstamm = Oeffnen(4)
         Try
-            Const strTA As String = "SELECT COUNT(*) FROM Vor6Teilarbeit"
-            Dim intVorher As Integer = Anzahl(strTA)
-            Rufe(frm, "btnNewtbpgArbeit_Click")
+            ' a new procedure of the default office, written on leaving its row
+            frm.ugrVerf.PerformAction(UltraGridAction.AppendRow)
+            frm.ugrVerf.ActiveRow.Cells("Verfahrensname").Value = "Harvester"
+            frm.ugrVerf.ActiveRow = frm.ugrVerf.Rows(0)
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor6Verfahren WHERE IDHerkunft = 1 AND IDVerfahren = 2 AND Verfahrensname = 'Harvester'"))
+
+            ' chosen, it has no work steps yet: the first new one is number 1
+            frm.ugrVerf.ActiveRow = frm.ugrVerf.Rows(1)
+            Rufe(frm, "ugrVerf_AfterSelectChange", frm.ugrVerf, Nothing)
+            Assert.Equal("1", frm.lblArbID.Text)
             Rufe(frm, "btnSavetbpgArbeit_Click")
-            Assert.Equal(intVorher + 1, Anzahl(strTA))
-            frm.ugrTA.ActiveRow = frm.ugrTA.Rows(frm.ugrTA.Rows.Count - 1)
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor6Teilarbeit WHERE IDHerkunft = 1 AND IDVerfahren = 2 AND IDTeilarbeit = 1"))
+            frm.ugrTA.ActiveRow = frm.ugrTA.Rows(0)
             Rufe(frm, "btnDeltbpgArbeit_Click")
-            Assert.Equal(intVorher, Anzahl(strTA))
+            Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor6Teilarbeit WHERE IDVerfahren = 2"))
         Finally
             frm.Close()
         End Try
     End Sub
 
-
     <Fact>
-    Public Sub Zurueck_GibtMenuepunktFrei()
+    Public Sub Zurueck_ReenablesMenuItemAndCloses()
         Dim frm As formstamm = Oeffnen(0)
         EPA.My.MyProject.Forms.form1HE.StammdatenToolStripMenuItem.Enabled = False
         Rufe(frm, "btnZurtbctrlStamm_Click")
