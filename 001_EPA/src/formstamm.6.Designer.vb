@@ -3970,6 +3970,8 @@ Partial Class formstamm
         'formstamm
         '
         Me.ClientSize = New System.Drawing.Size(1008, 700)
+        ' closed through Zurück, which re-enables the Stammdaten menu item (as formSerien)
+        Me.ControlBox = False
         Me.Name = "formstamm"
         Me.Text = "Stammdaten"
         Me.ResumeLayout(False)
