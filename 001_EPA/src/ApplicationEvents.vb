@@ -10,6 +10,15 @@ Namespace My
             modStart.Starten(AppDomain.CurrentDomain.BaseDirectory)
         End Sub
 
+        ''' <summary>
+        ''' An error no handler caught is shown and the program goes on, as a Windows Forms program
+        ''' does without the application framework (under Mono the framework would end it).
+        ''' </summary>
+        Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
+            MsgBox(e.Exception.Message)
+            e.ExitApplication = False
+        End Sub
+
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = Global.EPA.form1HE
         End Sub
