@@ -18,7 +18,7 @@ Public Class FormSerienTests
         TestDb.Frisch()
         ' Two model harvest pairs for the BHD range 20 to 35 cm (variant 2); 9001 is the standard.
         For Each intHieb As Integer In {9001, 9002, 9003, 9004}
-            Sql("INSERT INTO M1HiebID (IDHieb, Hieb, Variante, Modell, ModellStandard, ModellPartner, ModellKennung, M2_ErhebungsArtID) VALUES (?, ?, 2, -1, ?, ?, ?, 3)",
+            ChainHieb.Sql("INSERT INTO M1HiebID (IDHieb, Hieb, Variante, Modell, ModellStandard, ModellPartner, ModellKennung, M2_ErhebungsArtID) VALUES (?, ?, 2, -1, ?, ?, ?, 3)",
                 intHieb, "Modell " & intHieb, If(intHieb = 9001, -1, 0), If(intHieb Mod 2 = 1, intHieb + 1, intHieb - 1), "M" & intHieb)
         Next
         Dim frm As New formSerien
@@ -26,19 +26,6 @@ Public Class FormSerienTests
         Application.DoEvents()
         Return frm
     End Function
-
-    Private Shared Sub Sql(ByVal strSQL As String, ByVal ParamArray objWerte() As Object)
-        If clsDbEPA.DBConnection1.State = ConnectionState.Closed Then clsDbEPA.DBConnection1.Open()
-        Using cmd As Common.DbCommand = clsDbEPA.DBConnection1.CreateCommand()
-            cmd.CommandText = strSQL
-            For Each objWert As Object In objWerte
-                Dim prm As Common.DbParameter = cmd.CreateParameter()
-                prm.Value = objWert
-                cmd.Parameters.Add(prm)
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
 
     Private Shared Function Zeilen(ByVal strSQL As String, ByVal intSerie As Integer) As DataTable
         Return clsDbEPA.GetSerieQuelltable(strSQL, intSerie)
