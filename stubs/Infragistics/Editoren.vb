@@ -35,7 +35,7 @@ Namespace Infragistics.Win.UltraWinEditors
         End Property
 
         Private Sub Setzen(ByVal wert As Object)
-            If Object.Equals(wert, m_wert) Then Return
+            If UltraWinGrid.UltraCombo.Gleich(m_wert, wert) Then Return
             m_wert = wert
             RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub

@@ -282,10 +282,15 @@ Namespace Infragistics.Win.UltraWinGrid
                 Dim i As Integer = m_sync.List.IndexOf(zeile.Objekt)
                 If i >= 0 AndAlso m_sync.Position <> i Then m_sync.Position = i
             End If
-            If Not Object.Equals(alt, wert) AndAlso Not (IsDBNull(alt) AndAlso wert Is Nothing) AndAlso Not (alt Is Nothing AndAlso IsDBNull(wert)) Then
-                OnValueChanged(EventArgs.Empty)
-            End If
+            If Not Gleich(alt, wert) Then OnValueChanged(EventArgs.Empty)
         End Sub
+
+        ''' <summary>No change: empty as Nothing or DBNull, or the same number as another type (a table's
+        ''' Short after the code's Integer).</summary>
+        Friend Shared Function Gleich(ByVal alt As Object, ByVal wert As Object) As Boolean
+            If Object.Equals(alt, wert) OrElse ((alt Is Nothing OrElse IsDBNull(alt)) AndAlso (wert Is Nothing OrElse IsDBNull(wert))) Then Return True
+            Return Not TypeOf alt Is String AndAlso Not TypeOf wert Is String AndAlso IsNumeric(alt) AndAlso IsNumeric(wert) AndAlso CDbl(alt) = CDbl(wert)
+        End Function
 
         Protected Overridable Sub OnValueChanged(ByVal e As EventArgs)
             RaiseEvent ValueChanged(Me, e)

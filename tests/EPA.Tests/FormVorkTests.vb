@@ -50,6 +50,9 @@ Public Class FormVorkTests
                 Assert.Equal("Testhieb", ChainHieb.Wert("SELECT Hieb FROM M1HiebID WHERE IDHieb = " & intHieb))
                 Assert.True(frmVork.tbctrlVork.Enabled)
                 Assert.False(frmVork.pnlAdr.Enabled)
+                ' an estimate (the default survey) has no sample fields
+                Assert.Equal(3, CInt(frmVork.ucbErh.Value))
+                Assert.False(frmVork.uceAnzahl.Visible)
 
                 ' a sample survey shows its form, count and the size the form asks for
                 frmVork.ucbErh.Value = 2
