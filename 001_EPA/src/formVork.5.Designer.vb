@@ -3590,6 +3590,7 @@ Partial Class formVork
         Me.ugrEnergie.Size = New System.Drawing.Size(300, 214)
         Me.ugrEnergie.TabIndex = 0
         Me.ugrEnergie.Text = "Energieholz-Nutzung"
+        Me.ugrEnergie.DisplayLayout.Override.AllowAddNew = Infragistics.Win.UltraWinGrid.AllowAddNew.TemplateOnBottom
         Me.ugrEnergie.Visible = False
         '
         'cbEnergie

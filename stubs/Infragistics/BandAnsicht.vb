@@ -225,14 +225,14 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>The grid's key action mappings first; Down on the last row (or in an empty band) goes
         ''' to a new row (where the band allows new rows), Delete deletes the selected rows (where the band allows deleting).</summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            ' an empty band gets its first row the same way (also where Down is mapped to the cell below)
+            If keyData = Keys.Down AndAlso Rows.Count = 0 AndAlso m_grid.DisplayLayout.NeuErlaubt(Band) Then Return m_grid.ZeileAnhaengen(Band)
             For Each m As GridKeyActionMapping In m_grid.KeyActionMappings.Liste
                 If m.Taste = keyData Then
                     m_grid.PerformAction(m.Aktion)
                     Return True
                 End If
             Next
-            ' an empty band gets its first row the same way
-            If keyData = Keys.Down AndAlso Rows.Count = 0 AndAlso m_grid.DisplayLayout.NeuErlaubt(Band) Then Return m_grid.ZeileAnhaengen(Band)
             If keyData = Keys.Down AndAlso CurrentRow IsNot Nothing AndAlso CurrentRow.Index = Rows.Count - 1 Then
                 m_grid.AnsichtZeileGewechselt(Me, True)
                 ' a refused cell or row keeps the user where he is: the key is used up

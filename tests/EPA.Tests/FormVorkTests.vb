@@ -25,11 +25,23 @@ Public Class FormVorkTests
         Return IO.Directory.GetFiles(IO.Path.GetDirectoryName(clsDbEPA.strEXCELExportPath), "*" & strDatei, IO.SearchOption.AllDirectories).Length > 0
     End Function
 
-    ''' <summary>A click into a row of a grid: its first visible cell becomes the current one.</summary>
-    Private Shared Sub Klicken(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer)
+    ''' <summary>The view of a grid's first band, focused as by a click into it.</summary>
+    Private Shared Function Ansicht(ByVal ugr As Windows.Forms.Control) As Windows.Forms.DataGridView
         Dim dgv As Windows.Forms.DataGridView = ugr.Controls.OfType(Of Windows.Forms.DataGridView)().First(Function(c) c.Dock = Windows.Forms.DockStyle.Fill)
         dgv.Focus()
+        Return dgv
+    End Function
+
+    ''' <summary>A click into a row of a grid: its first visible cell becomes the current one.</summary>
+    Private Shared Sub Klicken(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer)
+        Dim dgv As Windows.Forms.DataGridView = Ansicht(ugr)
         dgv.CurrentCell = dgv.Rows(intZeile).Cells.Cast(Of Windows.Forms.DataGridViewCell)().First(Function(c) c.Visible)
+    End Sub
+
+    ''' <summary>Down pressed in a grid that has no row yet: the grid's add row, where the grid allows one.</summary>
+    Private Shared Sub ErsteZeile(ByVal ugr As Windows.Forms.Control)
+        Dim dgv As Windows.Forms.DataGridView = Ansicht(ugr)
+        dgv.GetType().GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, New Object() {New Windows.Forms.Message, Windows.Forms.Keys.Down})
     End Sub
 
     ''' <summary>A new harvest as the user makes it: office and estate, Neu, a name, anlegen.</summary>
@@ -70,7 +82,7 @@ Public Class FormVorkTests
                 ' energy wood: the grid shows with the flag, and a row typed in is stored at once
                 frmVork.cbEnergie.CheckState = Windows.Forms.CheckState.Checked
                 Assert.True(frmVork.ugrEnergie.Visible)
-                frmVork.ugrEnergie.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AppendRow)
+                ErsteZeile(frmVork.ugrEnergie)
                 frmVork.ugrEnergie.ActiveRow.Cells("IDBaGr").Value = 1
                 frmVork.ugrEnergie.ActiveRow.Cells("DerbholzNutz_pz").Value = 40
                 frmVork.ugrEnergie.ActiveRow = Nothing
@@ -135,7 +147,7 @@ Public Class FormVorkTests
                 Assert.True(Exportiert("BHDVerteilung.xls"))
 
                 ' a height typed into the height grid is numbered and stored at once
-                frmVork.ugrHoehe.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.AppendRow)
+                ErsteZeile(frmVork.ugrHoehe)
                 frmVork.ugrHoehe.ActiveRow.Cells("BHD_cmmR").Value = 15
                 frmVork.ugrHoehe.ActiveRow.Cells("Hoehe_m").Value = 17.5
                 frmVork.ugrHoehe.ActiveRow = Nothing
