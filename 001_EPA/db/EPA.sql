@@ -4,6 +4,9 @@
 -- columns did: SMALLINT Int16 (Jet Integer), INT Int32 (Jet Long), REAL Single, TEXT String, DATETIME DateTime,
 -- BIT Boolean (Jet Yes/No: -1 yes, 0 no, never NULL, a NULL written becomes 0). Only INTEGER PRIMARY KEY
 -- AUTOINCREMENT (Jet AutoNumber) reads as Int64. Primary keys are set where the program updates or finds rows by key.
+-- Foreign keys with ON DELETE CASCADE stand for the Jet relationships the program leaves its deletes to: it deletes
+-- a harvest, a species, a species-collective, a diameter class of grades, a lot, a price, a work step or a default
+-- procedure and reads or writes anew as if the rows below were gone. Every insert writes the parent row first.
 
 -- ---------------------------------------------------------------------------------------------
 -- Series and external inventory (M0)
@@ -31,38 +34,51 @@ CREATE TABLE M1HiebID (IDHieb INT, Jahr SMALLINT, IDHerkunft SMALLINT, IDFBNumme
   StatusID SMALLINT, IDHiebsblock INT, EinKZ SMALLINT, changeable BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, BPKZ BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, VerfahrensName TEXT, Modell BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, ModellStandard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, ModellHiebID INT,
   ModellPartner INT, ModellKennung TEXT, ModellSortierung SMALLINT, SerieSortKZ INT, ExterneDateiKennungBestand SMALLINT, PRIMARY KEY (IDHieb));
 CREATE TABLE M2BaInfo (IDHieb INT, IDBa SMALLINT, Bemerkung TEXT, Datenstand DATETIME, fmSTH REAL, fmRest REAL, WZGes REAL, Gesamt_Stck INT, mBHDArith_cmmR REAL,
-  PRIMARY KEY (IDHieb, IDBa));
+  PRIMARY KEY (IDHieb, IDBa),
+  FOREIGN KEY (IDHieb) REFERENCES M1HiebID (IDHieb) ON DELETE CASCADE);
 CREATE TABLE M2BaKollInfo (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, EKluppe BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, SchaetzartID SMALLINT, VerteilungsbreiteID SMALLINT, KurvenNr SMALLINT, BHDVonBis TEXT,
   BHDvon SMALLINT, BHDbis SMALLINT, BHDAbrundenID SMALLINT, HoehenArtID SMALLINT, mBHD_cmmR SMALLINT, mHoehe_m REAL, HStufeID SMALLINT,
   FStufeID SMALLINT, SLaenge REAL, EinheitSLID SMALLINT, Aushieb REAL, EinheitAushiebID SMALLINT, MessHoehe_m REAL, M3_XholzBHD_cmmR SMALLINT,
   M3_XholzAnteil_pz SMALLINT, M3_XholzLaenge_m REAL, M3_KbruchAnt_pz SMALLINT, M3_BHDMin_cmmR SMALLINT, M3_BHDMax_cmmR SMALLINT,
   M3_AzopfMin_cmmR SMALLINT, M3_AzopfMax_cmmR SMALLINT, M3_TLaenge_m REAL, M3_KroneNutz_pz SMALLINT, M3_GueteLaengeID SMALLINT, BaumIDfremd SMALLINT,
-  PRIMARY KEY (IDHieb, IDBa, IDKollektiv));
-CREATE TABLE M2BHD (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, BHD_cmmR SMALLINT, Anzahl INT, AstfreieSL_m REAL, PRIMARY KEY (IDHieb, IDBa, IDKollektiv, BHD_cmmR));
-CREATE TABLE M2Hoehe (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDBHD SMALLINT, BHD_cmmR SMALLINT, Hoehe_m REAL, PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDBHD));
+  PRIMARY KEY (IDHieb, IDBa, IDKollektiv),
+  FOREIGN KEY (IDHieb, IDBa) REFERENCES M2BaInfo (IDHieb, IDBa) ON DELETE CASCADE);
+CREATE TABLE M2BHD (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, BHD_cmmR SMALLINT, Anzahl INT, AstfreieSL_m REAL, PRIMARY KEY (IDHieb, IDBa, IDKollektiv, BHD_cmmR),
+  FOREIGN KEY (IDHieb, IDBa, IDKollektiv) REFERENCES M2BaKollInfo (IDHieb, IDBa, IDKollektiv) ON DELETE CASCADE);
+CREATE TABLE M2Hoehe (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDBHD SMALLINT, BHD_cmmR SMALLINT, Hoehe_m REAL, PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDBHD),
+  FOREIGN KEY (IDHieb, IDBa, IDKollektiv) REFERENCES M2BaKollInfo (IDHieb, IDBa, IDKollektiv) ON DELETE CASCADE);
 CREATE TABLE M3GueteBHD (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDBHD SMALLINT, IDHerkunft SMALLINT, IDGQual SMALLINT,
-  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDBHD));
+  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDBHD),
+  FOREIGN KEY (IDHieb, IDBa, IDKollektiv) REFERENCES M2BaKollInfo (IDHieb, IDBa, IDKollektiv) ON DELETE CASCADE);
 CREATE TABLE M3GueteStamm (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDBHD SMALLINT, IDGueteKoll SMALLINT, StammAnt_pz REAL, GueteID1 SMALLINT, Laenge1_m REAL,
   GueteID2 SMALLINT, Laenge2_m REAL, GueteID3 SMALLINT, IDGuete SMALLINT, IDHerkunft SMALLINT, IDGQual SMALLINT,
-  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDBHD, IDGueteKoll));
+  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDBHD, IDGueteKoll),
+  FOREIGN KEY (IDHieb, IDBa, IDKollektiv, IDBHD) REFERENCES M3GueteBHD (IDHieb, IDBa, IDKollektiv, IDBHD) ON DELETE CASCADE);
 CREATE TABLE M3GueteIL (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDGuete SMALLINT, StammAnt_pz REAL, IDHerkunft SMALLINT, IDGQual SMALLINT,
-  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDGuete));
-CREATE TABLE M4EnergieHolzNutzung (IDHieb INT, IDBaGr SMALLINT, DerbholzNutz_pz SMALLINT, ReisigNutz_pz SMALLINT, Dmax_cmmR SMALLINT, PRIMARY KEY (IDHieb, IDBaGr));
+  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDGuete),
+  FOREIGN KEY (IDHieb, IDBa, IDKollektiv) REFERENCES M2BaKollInfo (IDHieb, IDBa, IDKollektiv) ON DELETE CASCADE);
+CREATE TABLE M4EnergieHolzNutzung (IDHieb INT, IDBaGr SMALLINT, DerbholzNutz_pz SMALLINT, ReisigNutz_pz SMALLINT, Dmax_cmmR SMALLINT, PRIMARY KEY (IDHieb, IDBaGr),
+  FOREIGN KEY (IDHieb) REFERENCES M1HiebID (IDHieb) ON DELETE CASCADE);
 CREATE TABLE M4Los (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT, Sortiment TEXT, IDSortiment SMALLINT, HKSSorteID SMALLINT, Prioritaet SMALLINT,
   GuetevonID SMALLINT, GuetebisID SMALLINT, NaechstAbschnittGute SMALLINT, Klammerstamm BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Baumfallende BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, KranBaum BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, KranWipfel BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
   LaengeMin_m REAL, LaengeMax_m REAL, ZugBezGrID SMALLINT, ZugabeWert REAL, ZugabeEinheit TEXT, ZugabeMin_cm REAL, LaengeRund_m REAL, BHDMin_cm REAL,
   BHDMax_cm REAL, DmDzmRind BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, DfMin_cm REAL, DfMax_cm REAL, DmMin_cm REAL, DmMax_cm REAL, DzMin_cm REAL, DzMax_cm REAL, Entrindet BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
   Mittenring BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Vermessen BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Abgelaengt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Gesetzt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Abgelegt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, EinheitMengeID SMALLINT, MengeMin REAL, MengeMax REAL,
-  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr));
+  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr),
+  FOREIGN KEY (IDHieb, IDBa, IDKollektiv) REFERENCES M2BaKollInfo (IDHieb, IDBa, IDKollektiv) ON DELETE CASCADE);
 CREATE TABLE M5Holzpreise (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT, IDGuete SMALLINT, Sortiment TEXT, Kaeufer TEXT, EinheitMengeID SMALLINT,
   EinheitErloesID SMALLINT, FlagDPreis BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Dpreis REAL, Skonto_pz REAL, MwSt_pz REAL, Vol_EfmoR REAL, Vol_EfmmR REAL, IDPreis SMALLINT,
-  OptiDuArtID SMALLINT, LaengeRund_m REAL, PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete));
+  OptiDuArtID SMALLINT, LaengeRund_m REAL, PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete),
+  FOREIGN KEY (IDHieb, IDBa, IDKollektiv, IDLosNr) REFERENCES M4Los (IDHieb, IDBa, IDKollektiv, IDLosNr) ON DELETE CASCADE);
 CREATE TABLE M5KLPreise (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT, IDGuete SMALLINT, HKSKlID SMALLINT, Vol_EfmoR REAL, Vol_EfmmR REAL, Preis REAL,
-  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete, HKSKlID));
+  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete, HKSKlID),
+  FOREIGN KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete) REFERENCES M5Holzpreise (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete) ON DELETE CASCADE);
 CREATE TABLE M5ZuAbschlag (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT, IDGuete SMALLINT, IDZuAb SMALLINT, Abschlag REAL,
-  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete, IDZuAb));
+  PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete, IDZuAb),
+  FOREIGN KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete) REFERENCES M5Holzpreise (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete) ON DELETE CASCADE);
 CREATE TABLE M5LosWert (IDHieb INT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT, IDGuete SMALLINT, Laenge_cm INT, Dmin_mm INT, Dmax_mm INT, WertOptimierung REAL,
-  Wert REAL, PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete, Laenge_cm, Dmin_mm));
+  Wert REAL, PRIMARY KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete, Laenge_cm, Dmin_mm),
+  FOREIGN KEY (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete) REFERENCES M5Holzpreise (IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete) ON DELETE CASCADE);
 CREATE TABLE M6Teilarbeit (IDHieb INT, IDTeilarbeit SMALLINT, TeilarbeitArtID SMALLINT, LohnformID SMALLINT, EinsatzID SMALLINT, Flaechenanteil_pz SMALLINT,
   BegrenzungsartID SMALLINT, Begrenzung SMALLINT, BaID SMALLINT, LNK_pz REAL, Rotte SMALLINT, UnternehmerZu_pz REAL, MwSt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, MwSt_pz REAL,
   ESTSeilZeitWerkzeug_EURh REAL, ESTSeilGarantieLohn_EURh REAL, ESTSeilVerdienstGrenze_EURh REAL, ESTSeilGfaktArbeiter_CtMin REAL,
@@ -72,14 +88,20 @@ CREATE TABLE M6Teilarbeit (IDHieb INT, IDTeilarbeit SMALLINT, TeilarbeitArtID SM
   ESTEntrindnachtraeglich_pz SMALLINT, ESTZuschlagSth_pz REAL, SeilTarifID SMALLINT, SeilRueckEntf SMALLINT, SeilKorrFakt REAL,
   SeilZuschlagAodArb REAL, SeilZuschlagBodMS REAL, StckTarifID SMALLINT, StckEinheitID SMALLINT, StckAnzahl REAL, StckLohnKosten REAL,
   StckSachkosten REAL, StckDauer_h REAL, ZeitFASproMAS REAL, ZeitTarifID SMALLINT, ZeitEinheitID SMALLINT, ZeitAnzahl REAL, ZeitLeistungMaschine REAL,
-  ZeitArbZeit REAL, ZeitMSZeit REAL, ZeitESTLohn_EURh REAL, ZeitESTMSSatz_EURh REAL, ZeitSonstKosten_EUR REAL, PRIMARY KEY (IDHieb, IDTeilarbeit));
+  ZeitArbZeit REAL, ZeitMSZeit REAL, ZeitESTLohn_EURh REAL, ZeitESTMSSatz_EURh REAL, ZeitSonstKosten_EUR REAL, PRIMARY KEY (IDHieb, IDTeilarbeit),
+  FOREIGN KEY (IDHieb) REFERENCES M1HiebID (IDHieb) ON DELETE CASCADE);
 CREATE TABLE M6TeilarbeitLos (IDHieb INT, IDTeilarbeit SMALLINT, IDBa SMALLINT, IDKollektiv SMALLINT, IDLosNr SMALLINT,
-  PRIMARY KEY (IDHieb, IDTeilarbeit, IDBa, IDKollektiv, IDLosNr));
+  PRIMARY KEY (IDHieb, IDTeilarbeit, IDBa, IDKollektiv, IDLosNr),
+  FOREIGN KEY (IDHieb, IDTeilarbeit) REFERENCES M6Teilarbeit (IDHieb, IDTeilarbeit) ON DELETE CASCADE);
 CREATE TABLE M6ESTStuecksaetze (IDHieb INT, IDTeilarbeit SMALLINT, KostenartID SMALLINT, EinheitID SMALLINT, AnzahlEinheit REAL, LohnKosten REAL, Sachkosten REAL, Zuschlag_pz REAL,
-  MwSt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, MwSt_pz REAL, Dauer_h REAL, Rotte SMALLINT, LNK_pz REAL);
-CREATE TABLE M6ZuschlagBaumESTuKSV (IDHieb INT, IDTeilarbeit SMALLINT, IDBa SMALLINT, Entrindet BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Hoehenstufe SMALLINT, SummeZuschlagB REAL);
-CREATE TABLE M6ZuschlagBaumWV (IDHieb INT, IDTeilarbeit SMALLINT, IDBa SMALLINT, Kurzholz BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Vermessen BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
-CREATE TABLE M6NkLohn (IDHieb INT, IDTeilarbeit SMALLINT, Zeit_h REAL, Lohn_EURph REAL);
+  MwSt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, MwSt_pz REAL, Dauer_h REAL, Rotte SMALLINT, LNK_pz REAL,
+  FOREIGN KEY (IDHieb, IDTeilarbeit) REFERENCES M6Teilarbeit (IDHieb, IDTeilarbeit) ON DELETE CASCADE);
+CREATE TABLE M6ZuschlagBaumESTuKSV (IDHieb INT, IDTeilarbeit SMALLINT, IDBa SMALLINT, Entrindet BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Hoehenstufe SMALLINT, SummeZuschlagB REAL,
+  FOREIGN KEY (IDHieb, IDTeilarbeit) REFERENCES M6Teilarbeit (IDHieb, IDTeilarbeit) ON DELETE CASCADE);
+CREATE TABLE M6ZuschlagBaumWV (IDHieb INT, IDTeilarbeit SMALLINT, IDBa SMALLINT, Kurzholz BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Vermessen BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
+  FOREIGN KEY (IDHieb, IDTeilarbeit) REFERENCES M6Teilarbeit (IDHieb, IDTeilarbeit) ON DELETE CASCADE);
+CREATE TABLE M6NkLohn (IDHieb INT, IDTeilarbeit SMALLINT, Zeit_h REAL, Lohn_EURph REAL,
+  FOREIGN KEY (IDHieb, IDTeilarbeit) REFERENCES M6Teilarbeit (IDHieb, IDTeilarbeit) ON DELETE CASCADE);
 CREATE TABLE Vor6Teilarbeit (IDHerkunft SMALLINT, IDVerfahren SMALLINT, IDTeilarbeit SMALLINT, TeilarbeitArtID SMALLINT, LohnformID SMALLINT, EinsatzID SMALLINT,
   Flaechenanteil_pz SMALLINT, BegrenzungsartID SMALLINT, Begrenzung SMALLINT, BaID SMALLINT, LNK_pz REAL, Rotte SMALLINT, UnternehmerZu_pz REAL,
   MwSt BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, MwSt_pz REAL, ESTSeilZeitWerkzeug_EURh REAL, ESTSeilGarantieLohn_EURh REAL, ESTSeilVerdienstGrenze_EURh REAL,
@@ -90,7 +112,8 @@ CREATE TABLE Vor6Teilarbeit (IDHerkunft SMALLINT, IDVerfahren SMALLINT, IDTeilar
   SeilKorrFakt REAL, SeilZuschlagAodArb REAL, SeilZuschlagBodMS REAL, StckTarifID SMALLINT, StckEinheitID SMALLINT, StckAnzahl REAL,
   StckLohnKosten REAL, StckSachkosten REAL, StckDauer_h REAL, ZeitFASproMAS REAL, ZeitTarifID SMALLINT, ZeitEinheitID SMALLINT, ZeitAnzahl REAL,
   ZeitLeistungMaschine REAL, ZeitArbZeit REAL, ZeitMSZeit REAL, ZeitESTLohn_EURh REAL, ZeitESTMSSatz_EURh REAL, ZeitSonstKosten_EUR REAL,
-  PRIMARY KEY (IDHerkunft, IDVerfahren, IDTeilarbeit));
+  PRIMARY KEY (IDHerkunft, IDVerfahren, IDTeilarbeit),
+  FOREIGN KEY (IDHerkunft, IDVerfahren) REFERENCES Vor6Verfahren (IDHerkunft, IDVerfahren) ON DELETE CASCADE);
 
 -- ---------------------------------------------------------------------------------------------
 -- Results (main database)

@@ -74,6 +74,11 @@ Namespace Global.System.Data.OleDb
             ' Jet's "Share Deny None" does.
             Dim cnn As New SqliteConnection("Data Source=" & DataSource & ";Journal Mode=WAL")
             cnn.Open()
+            ' Jet keeps the relationships of the database (deleting a harvest deletes its rows); SQLite keeps the
+            ' foreign keys of the scripts only on a connection that asks for it (Mono.Data.Sqlite has no such setting).
+            Using cmd As New SqliteCommand("PRAGMA foreign_keys = ON", cnn)
+                cmd.ExecuteNonQuery()
+            End Using
             Sqlite = cnn
         End Sub
 

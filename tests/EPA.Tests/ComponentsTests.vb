@@ -74,7 +74,11 @@ Public Class ComponentsTests
         Starten()
         Dim myHieb As New clsGlobal.stcHieb
         myHieb.HiebID = 1
-        ' HoehenArtID 1: the unit curve hung into the measured heights of the group
+        ' HoehenArtID 1: the unit curve hung into the measured heights of the group (below its harvest and species-collective)
+        For Each strSql As String In {"INSERT INTO M1HiebID (IDHieb) VALUES (1)", "INSERT INTO M2BaInfo (IDHieb, IDBa) VALUES (1, 1)",
+                                      "INSERT INTO M2BaKollInfo (IDHieb, IDBa, IDKollektiv) VALUES (1, 1, 1)"}
+            ChainHieb.Sql(strSql)
+        Next
         Dim cmdHoehe As DbCommand = clsGlobal.cnnDbHieb.CreateCommand()
         cmdHoehe.CommandText = "INSERT INTO M2Hoehe (IDHieb, IDBa, IDKollektiv, IDBHD, BHD_cmmR, Hoehe_m) VALUES (1, 1, 1, ?, ?, ?)"
         If clsGlobal.cnnDbHieb.State = ConnectionState.Closed Then clsGlobal.cnnDbHieb.Open()

@@ -164,6 +164,10 @@ Public Class FormSerienTests
             Assert.Equal(2, frm.ugrEHPoteniale.Rows.Count)
             ' the results beside the status log, not over it
             Assert.True(frm.grpBerEnde.Left + frm.ugrEHPoteniale.Left >= frm.grpStatus.Right)
+            ' calculated again: the harvests of the last run go, with their rows, before the stand gets the same ID anew
+            ChainHieb.OhneMsgBox(Sub() frm.pbtBerechnung.PerformClick())
+            Assert.Equal("", frm.tbFehlerListe.Text)
+            Assert.Contains("Bestand erhält neue HiebID=2", frm.tbHinweisListe.Text)
         End Using
         ' per new harvest (the stand and its partner) and parcel: the potential grows with the area without the
         ' protected part (2 and 4 ha); the high price alone covers the costs

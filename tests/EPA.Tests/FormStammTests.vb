@@ -167,6 +167,14 @@ Public Class FormStammTests
             frm.ugrTA.ActiveRow = frm.ugrTA.Rows(0)
             Rufe(frm, "btnDeltbpgArbeit_Click")
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor6Teilarbeit WHERE IDVerfahren = 2"))
+
+            ' the procedure deleted in the grid (which writes the procedure only) takes its work steps along
+            Rufe(frm, "btnSavetbpgArbeit_Click")
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor6Teilarbeit WHERE IDVerfahren = 2"))
+            Tabelle(frm, "Vor6Verfahren").Select("IDVerfahren = 2")(0).Delete()
+            Rufe(frm, "ugrVerf_AfterRowsDeleted")
+            Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor6Verfahren WHERE IDVerfahren = 2"))
+            Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor6Teilarbeit WHERE IDVerfahren = 2"))
         Finally
             frm.Close()
         End Try

@@ -150,10 +150,13 @@ Public Class FormVorkTests
                 Assert.Equal(3, frmVork.ugrBHDVert.Rows.Count)
                 Assert.True(frmVork.ugrHoehe.Visible)
 
-                ' deleting its only collective deletes the species of the harvest too; the next one is shown
+                ' deleting its only collective deletes the species of the harvest too, the database its steps
+                ' and heights; the next one is shown
                 frmVork.btnDelBaKolltbpgBHD.PerformClick()
                 Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2BaKollInfo WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
                 Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2BaInfo WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
+                Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2BHD WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
+                Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2Hoehe WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
                 Assert.Equal(6, CInt(frmVork.ucbBA.Value))
             End Using
         End Sub)

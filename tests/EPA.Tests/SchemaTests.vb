@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 ' Rules of the database scripts (001_EPA/db) that jobs rest on, checked through the data layer on fresh databases.
 Public Class SchemaTests
 
@@ -41,6 +43,30 @@ Public Class SchemaTests
                     Assert.Equal(shtVon & " - " & shtBis, strVonBis)
                 Next
             Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub HarvestDeletedInFormVork_ItsRowsGoAlong()
+        ChainHieb.Speichern()
+        ChainHieb.Sql("INSERT INTO M4EnergieHolzNutzung (IDHieb, IDBaGr, DerbholzNutz_pz) VALUES (1, 1, 50)")
+        ChainHieb.Sql("INSERT INTO M6ESTStuecksaetze (IDHieb, IDTeilarbeit, KostenartID) VALUES (1, 1, 1)")
+        Using frm As New formVork
+            frm.Text = "Vorkalkulation"
+            ChainHieb.OhneMsgBox(Sub()
+                                     frm.Show()
+                                     frm.ucbHiebID.Value = ChainHieb.HiebID
+                                     GetType(formVork).GetMethod("ucbHiebID_AfterCloseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, New Object() {frm.ucbHiebID, EventArgs.Empty})
+                                     frm.btnworkVork.PerformClick()
+                                     frm.btnDeltbpgVorkInfo.PerformClick()
+                                 End Sub)
+        End Using
+        ' the form deletes the harvest row (and its model trees) only: the database takes the rest along,
+        ' so a new harvest that gets its ID starts empty
+        For Each strTabelle As String In {"M1HiebID", "M2BaInfo", "M2BaKollInfo", "M2BHD", "M2Hoehe", "M3GueteBHD", "M3GueteStamm", "M3GueteIL",
+                                          "M4EnergieHolzNutzung", "M4Los", "M5Holzpreise", "M5KLPreise", "M5ZuAbschlag", "M6Teilarbeit",
+                                          "M6TeilarbeitLos", "M6ESTStuecksaetze"}
+            Assert.True(CInt(ChainHieb.Wert("SELECT COUNT(*) FROM " & strTabelle & " WHERE IDHieb = 1")) = 0, strTabelle)
         Next
     End Sub
 

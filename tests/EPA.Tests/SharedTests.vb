@@ -47,7 +47,8 @@ Public Class SharedTests
     <Fact>
     Public Sub Teilarbeit_LotsReadAgain_StayOnceAndInOrder()
         TestDb.Frisch()
-        If clsGlobal.cnnDbHieb.State = ConnectionState.Closed Then clsGlobal.cnnDbHieb.Open()
+        ChainHieb.Sql("INSERT INTO M1HiebID (IDHieb) VALUES (7)")
+        ChainHieb.Sql("INSERT INTO M6Teilarbeit (IDHieb, IDTeilarbeit) VALUES (7, 2)")
         For Each shtLos As Short In New Short() {3, 1}
             Dim cmd As Common.DbCommand = clsGlobal.cnnDbHieb.CreateCommand()
             cmd.CommandText = "INSERT INTO M6TeilarbeitLos (IDHieb, IDTeilarbeit, IDBa, IDKollektiv, IDLosNr) VALUES (7, 2, 6, 1, ?)"
