@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Reflection
 
 ' Rules of the database scripts (001_EPA/db) that jobs rest on, checked through the data layer on fresh databases.
@@ -68,6 +69,23 @@ Public Class SchemaTests
                                           "M6TeilarbeitLos", "M6ESTStuecksaetze"}
             Assert.True(CInt(ChainHieb.Wert("SELECT COUNT(*) FROM " & strTabelle & " WHERE IDHieb = 1")) = 0, strTabelle)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub DefaultProcedure_StepsTimedAsTheirKindAndUnitAsk()
+        ChainHieb.Speichern()
+        ' the harvest's work steps are those of the default procedure, for all its lots
+        Dim strSpalten As String = String.Join(", ", ChainHieb.Zeilen("SELECT * FROM M6Teilarbeit")(0).Table.Columns.Cast(Of DataColumn)().Skip(1).Select(Function(c) c.ColumnName))
+        ChainHieb.Sql("DELETE FROM M6Teilarbeit")
+        ChainHieb.Sql("INSERT INTO M6Teilarbeit (IDHieb, " & strSpalten & ") SELECT 1, " & strSpalten & " FROM Vor6Teilarbeit WHERE IDHerkunft = 1 AND IDVerfahren = 1")
+        ChainHieb.Sql("INSERT INTO M6TeilarbeitLos SELECT 1, t.IDTeilarbeit, l.IDBa, l.IDKollektiv, l.IDLosNr FROM M6Teilarbeit t, M4Los l")
+        ChainHieb.RechnenMitPlausi()
+        ' felling by the worker minutes of time tariff 1 (24 per Efm above 0.7 Efm a tree), forwarding by the
+        ' machine output of time tariff 2 (12 Efm an hour above 0.5 Efm) at 100 EUR an hour
+        Dim dblVol As Double = CDbl(ChainHieb.Wert("SELECT SUM(Volumen_EfmoR) FROM M6ResKosten WHERE IDTeilarbeit = 1 AND KostenartID = 1", True))
+        Assert.Equal(dblVol * 24 / 60, CDbl(ChainHieb.Wert("SELECT SUM(KostenZeit_h) FROM M6ResKosten WHERE IDTeilarbeit = 1 AND KostenartID = 1", True)), 1)
+        Assert.Equal(dblVol / 12 * 100, CDbl(ChainHieb.Wert("SELECT SUM(Kosten_EUR) FROM M6ResKosten WHERE IDTeilarbeit = 2", True)), 0)
+        Assert.Equal(0, ChainHieb.Zeilen("SELECT * FROM M6ResKosten WHERE Kosten_EUR < 0 OR KostenZeit_h < 0", True).Count)
     End Sub
 
 End Class
