@@ -170,6 +170,13 @@ Namespace Infragistics.Win.UltraWinGrid
             m_grid.AnsichtZeileGewechselt(Me, False)
         End Sub
 
+        ''' <summary>A new row nobody filled in is dropped before the list moves to the row clicked (the
+        ''' list would write it first, and refuse it where a required value is missing).</summary>
+        Protected Overrides Sub OnRowLeave(ByVal e As DataGridViewCellEventArgs)
+            m_grid.AnsichtZeileVerlassen(Me, e.RowIndex)
+            MyBase.OnRowLeave(e)
+        End Sub
+
         Protected Overrides Sub OnEnter(ByVal e As EventArgs)
             MyBase.OnEnter(e)
             m_grid.AnsichtZeileGewechselt(Me, False)

@@ -517,6 +517,11 @@ Namespace Infragistics.Win.UltraWinGrid
             RaiseEvent AfterRowActivate(Me, EventArgs.Empty)
         End Sub
 
+        Friend Sub AnsichtZeileVerlassen(ByVal a As BandAnsicht, ByVal index As Integer)
+            If m_intern > 0 OrElse m_aktiv Is Nothing OrElse Not m_aktiv.Neu OrElse m_aktiv.Geaendert OrElse index < 0 OrElse index >= a.Rows.Count Then Return
+            If a.Rows(index).DataBoundItem Is m_aktiv.Objekt Then ZeileAbschliessen(m_aktiv)
+        End Sub
+
         Private m_vorher As String
 
         Friend Sub AnsichtEditBeginn(ByVal a As BandAnsicht)

@@ -38,10 +38,18 @@ Public Class FormVorkTests
         dgv.CurrentCell = dgv.Rows(intZeile).Cells.Cast(Of Windows.Forms.DataGridViewCell)().First(Function(c) c.Visible)
     End Sub
 
-    ''' <summary>Down pressed in a grid that has no row yet: the grid's add row, where the grid allows one.</summary>
-    Private Shared Sub ErsteZeile(ByVal ugr As Windows.Forms.Control)
+    ''' <summary>A key pressed in a grid (Down in a grid without rows gives its add row, where the grid allows one).</summary>
+    Private Shared Sub Taste(ByVal ugr As Windows.Forms.Control, ByVal taste As Windows.Forms.Keys)
         Dim dgv As Windows.Forms.DataGridView = Ansicht(ugr)
-        dgv.GetType().GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, New Object() {New Windows.Forms.Message, Windows.Forms.Keys.Down})
+        dgv.GetType().GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, New Object() {New Windows.Forms.Message, taste})
+    End Sub
+
+    ''' <summary>Text typed into a cell of a grid, still being edited.</summary>
+    Private Shared Sub Tippen(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer, ByVal strSpalte As String, ByVal strText As String)
+        Dim dgv As Windows.Forms.DataGridView = Ansicht(ugr)
+        dgv.CurrentCell = dgv.Rows(intZeile).Cells.Cast(Of Windows.Forms.DataGridViewCell)().First(Function(c) c.OwningColumn.DataPropertyName = strSpalte)
+        dgv.BeginEdit(True)
+        dgv.EditingControl.Text = strText
     End Sub
 
     ''' <summary>A new harvest as the user makes it: office and estate, Neu, a name, anlegen.</summary>
@@ -82,7 +90,7 @@ Public Class FormVorkTests
                 ' energy wood: the grid shows with the flag, and a row typed in is stored at once
                 frmVork.cbEnergie.CheckState = Windows.Forms.CheckState.Checked
                 Assert.True(frmVork.ugrEnergie.Visible)
-                ErsteZeile(frmVork.ugrEnergie)
+                Taste(frmVork.ugrEnergie, Windows.Forms.Keys.Down)
                 frmVork.ugrEnergie.ActiveRow.Cells("IDBaGr").Value = 1
                 frmVork.ugrEnergie.ActiveRow.Cells("DerbholzNutz_pz").Value = 40
                 frmVork.ugrEnergie.ActiveRow = Nothing
@@ -143,11 +151,18 @@ Public Class FormVorkTests
                 frmVork.ucbeStufenbr.Value = 5
                 frmVork.btnAnlegen.PerformClick()
                 Assert.Equal(3, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2BHD WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDKollektiv = 1")))
+                ' a count typed into the last step, Enter: the add row below it, which a click on the first
+                ' step leaves unsaved
+                Tippen(frmVork.ugrBHDVert, 2, "Anzahl", "7")
+                Taste(frmVork.ugrBHDVert, Windows.Forms.Keys.Enter)
+                Klicken(frmVork.ugrBHDVert, 0)
+                Assert.Equal(3, frmVork.ugrBHDVert.Rows.Count)
+                Assert.Equal(7, CInt(ChainHieb.Wert("SELECT Anzahl FROM M2BHD WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND BHD_cmmR = 20")))
                 frmVork.btnExceltbpgvorkBHD.PerformClick()
                 Assert.True(Exportiert("BHDVerteilung.xls"))
 
                 ' a height typed into the height grid is numbered and stored at once
-                ErsteZeile(frmVork.ugrHoehe)
+                Taste(frmVork.ugrHoehe, Windows.Forms.Keys.Down)
                 frmVork.ugrHoehe.ActiveRow.Cells("BHD_cmmR").Value = 15
                 frmVork.ugrHoehe.ActiveRow.Cells("Hoehe_m").Value = 17.5
                 frmVork.ugrHoehe.ActiveRow = Nothing
