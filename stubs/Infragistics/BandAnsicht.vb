@@ -172,10 +172,11 @@ Namespace Infragistics.Win.UltraWinGrid
 
         ''' <summary>A new row nobody filled in is dropped before the list moves to the row clicked (the
         ''' list would write it first, and refuse it where a required value is missing).</summary>
-        Protected Overrides Sub OnRowLeave(ByVal e As DataGridViewCellEventArgs)
-            m_grid.AnsichtZeileVerlassen(Me, e.RowIndex)
-            MyBase.OnRowLeave(e)
-        End Sub
+        Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean,
+                                                               ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            If rowIndex >= 0 AndAlso rowIndex <> CurrentCellAddress.Y Then m_grid.AnsichtZeileVerlassen(Me, CurrentCellAddress.Y)
+            Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+        End Function
 
         Protected Overrides Sub OnEnter(ByVal e As EventArgs)
             MyBase.OnEnter(e)

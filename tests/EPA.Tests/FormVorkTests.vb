@@ -163,8 +163,8 @@ Public Class FormVorkTests
 
                 ' a height typed into the height grid is numbered and stored at once
                 Taste(frmVork.ugrHoehe, Windows.Forms.Keys.Down)
-                frmVork.ugrHoehe.ActiveRow.Cells("BHD_cmmR").Value = 15
-                frmVork.ugrHoehe.ActiveRow.Cells("Hoehe_m").Value = 17.5
+                Tippen(frmVork.ugrHoehe, 0, "BHD_cmmR", "15")
+                Tippen(frmVork.ugrHoehe, 0, "Hoehe_m", "17.5")
                 frmVork.ugrHoehe.ActiveRow = Nothing
                 Assert.Equal(17.5, CDbl(ChainHieb.Wert("SELECT Hoehe_m FROM M2Hoehe WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDKollektiv = 1 AND IDBHD = 1")))
 
