@@ -45,10 +45,13 @@ Namespace Infragistics.Win.UltraWinEditors
             If SelectedIndex >= 0 Then Setzen(SelectedItem)
         End Sub
 
+        ''' <summary>Typed text is the value, a number typed a number (the code adds these values up:
+        ''' shares typed as "60" and "40" made "6040").</summary>
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
             If SelectedIndex >= 0 AndAlso Object.Equals(SelectedItem.ToString(), Text) Then Return
-            Setzen(If(Text = "", Nothing, CObj(Text)))
+            Dim d As Double
+            If Double.TryParse(Text, Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, d) Then Setzen(d) Else Setzen(If(Text = "", Nothing, CObj(Text)))
         End Sub
 
         Protected Overrides Sub OnDropDownClosed(ByVal e As EventArgs)

@@ -208,8 +208,12 @@ Public Class FormVorkTests
                 Assert.Equal(999, CInt(frmVork.uneBHD.Value))
                 Assert.Equal(70, CInt(frmVork.ucbePr1.Value))
                 Assert.Equal(30, CInt(frmVork.ucbePr2.Value))
+                ' shares typed in instead
+                frmVork.ucbePr1.Text = "60"
+                frmVork.ucbePr2.Text = "40"
                 frmVork.btnSavetbpgvorkgut.PerformClick()
                 Assert.Equal(3, CInt(ChainHieb.Wert("SELECT IDGQual FROM M3GueteBHD WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDBHD = 999")))
+                Assert.Equal(60, CInt(ChainHieb.Wert("SELECT StammAnt_pz FROM M3GueteStamm WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDBHD = 999 AND IDGueteKoll = 1")))
                 Assert.Equal(100, CInt(ChainHieb.Wert("SELECT SUM(StammAnt_pz) FROM M3GueteStamm WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDBHD = 999")))
                 frmVork.btnExceltbpgvorkgut.PerformClick()
                 Assert.True(Exportiert("Güteansprache.xls"))
