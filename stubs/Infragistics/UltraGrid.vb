@@ -416,7 +416,8 @@ Namespace Infragistics.Win.UltraWinGrid
                     Next
                     Return False
                 Case UltraGridAction.AppendRow
-                    Return ZeileAnhaengen()
+                    ' only where the band allows new rows (formVork appends to ugrGute and ugrLose, which allow none)
+                    Return m_layout.NeuErlaubt(If(m_aktiv Is Nothing, m_layout.BandListe()(0), m_aktiv.BandIntern)) AndAlso ZeileAnhaengen()
                 Case UltraGridAction.LastRowInGrid, UltraGridAction.LastRowInBand
                     Dim zeilen As RowsCollection = If(action = UltraGridAction.LastRowInBand AndAlso m_aktiv IsNot Nothing, m_aktiv.Geschwister(), Rows)
                     If zeilen.Count = 0 Then Return False

@@ -250,6 +250,22 @@ Public Class FormVorkTests
         End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Guete_EditierenAbbrechenBeimTabwechsel()
+        Using frmVork As formVork = Oeffnen("Modelldefinition")
+            ChainHieb.OhneMsgBox(Sub()
+                HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 1, 1, 3)
+                frmVork.tbctrlVork.SelectedIndex = 2
+                Rufe(frmVork, "tbpgvorGut_Validated", frmVork.tbpgvorGut, EventArgs.Empty)
+                frmVork.btnworktbpgVorkGut.PerformClick()
+            End Sub)
+            ' leaving the tab while editing: Yes to 'cancel editing' loads the grades anew
+            ChainHieb.OhneMsgBox(Sub() frmVork.tbctrlVork.SelectedIndex = 3, "Editiervorgang abbrechen")
+            Assert.Equal(1, frmVork.ugrGute.Rows.Count)
+        End Using
+    End Sub
+
     ''' <summary>A model harvest with one species-collective whose default grades are saved, and its lot 1 (logs).</summary>
     Private Shared Function HiebMitLos(ByVal frmVork As formVork) As Integer
         Dim intHieb As Integer = HiebAufBHD(frmVork)
