@@ -90,6 +90,8 @@ Namespace Infragistics.Win.UltraWinGrid
                 RemoveHandler t.RowChanged, AddressOf PfadZeileNeu
             Next
             m_pfadTabellen.Clear()
+            If m_obenCm IsNot Nothing Then RemoveHandler m_obenCm.PositionChanged, AddressOf WartendeBinden
+            m_obenCm = Nothing
             ' unbound, the grid shows the columns the designer gave its first band
             Dim bands As List(Of UltraGridBand) = m_layout.BandListe()
             If m_quelle Is Nothing Then bands = bands.GetRange(0, 1)
@@ -108,6 +110,11 @@ Namespace Infragistics.Win.UltraWinGrid
                         a.Columns.Add(New DataGridViewTextBoxColumn With {.Name = s.Key, .DataPropertyName = s.Key})
                     Next
                     If m_quelle IsNot Nothing Then
+                        ' the top list has its first current row only after a table is filled
+                        If m_obenCm Is Nothing Then
+                            m_obenCm = m_layout.Manager(bands(0))
+                            If m_obenCm IsNot Nothing Then AddHandler m_obenCm.PositionChanged, AddressOf WartendeBinden
+                        End If
                         For Each t As DataTable In m_layout.PfadTabellen(b)
                             If Not m_pfadTabellen.Contains(t) Then
                                 m_pfadTabellen.Add(t)
@@ -132,7 +139,12 @@ Namespace Infragistics.Win.UltraWinGrid
 
         ''' <summary>A row in a table on a waiting view's path: the views that can be bound now are bound.</summary>
         Private Sub PfadZeileNeu(ByVal sender As Object, ByVal e As DataRowChangeEventArgs)
-            If e.Action <> DataRowAction.Add Then Return
+            If e.Action = DataRowAction.Add Then WartendeBinden(sender, e)
+        End Sub
+
+        Private m_obenCm As CurrencyManager
+
+        Private Sub WartendeBinden(ByVal sender As Object, ByVal e As EventArgs)
             Dim gebunden As Boolean = False
             For Each a As BandAnsicht In m_ansichten
                 If a.DataSource Is Nothing AndAlso AnsichtBinden(a) Then gebunden = True

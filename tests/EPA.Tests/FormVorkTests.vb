@@ -350,6 +350,9 @@ Public Class FormVorkTests
                 Rufe(frmVork, "ucbVorPreis_KeyPress", frmVork.ucbVorPreis, New Windows.Forms.KeyPressEventArgs(ChrW(13)))
                 Rufe(frmVork, "ucbVorPreis_AfterCloseUp", frmVork.ucbVorPreis, EventArgs.Empty)
                 Assert.Equal(60, CInt(ChainHieb.Wert("SELECT Preis FROM M5KLPreise WHERE IDHieb = " & intHieb & " AND HKSKlID = 2 AND IDGuete = " & frmVork.ugrPreise.Rows(0).Cells("IDGuete").Value)))
+                ' the class prices of the row show below it
+                Dim dgvKlassen As Windows.Forms.DataGridView = frmVork.ugrPreise.Controls.OfType(Of Windows.Forms.DataGridView)().First(Function(c) c.Dock = Windows.Forms.DockStyle.Bottom)
+                Assert.Equal(CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M5KLPreise WHERE IDHieb = " & intHieb & " AND IDLosNr = 1 AND IDGuete = " & frmVork.ugrPreise.Rows(0).Cells("IDGuete").Value)), dgvKlassen.Rows.Count)
 
                 frmVork.btnExceltbpgvorPreis.PerformClick()
                 Assert.True(Exportiert("PreisjeHieb.xls"))
