@@ -416,8 +416,8 @@ INSERT INTO DefM2Erhebungsart VALUES (3, 'Schätzung', 'Estimation', 'Estimate',
 
 -- Sample plot form: a non-zero ID means circular plots given by their radius.
 CREATE TABLE DefM2StichprobeForm (IDStichprobeForm SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
-INSERT INTO DefM2StichprobeForm VALUES (0, 'Probefläche', 'Placette', 'Plot area', 0);
 INSERT INTO DefM2StichprobeForm VALUES (1, 'Probekreis', 'Placette circulaire', 'Circular plot', -1);
+INSERT INTO DefM2StichprobeForm VALUES (2, 'Probefläche', 'Placette', 'Plot area', 0);
 
 CREATE TABLE DefM2RadiusFlae (Radius_m REAL PRIMARY KEY, Flaeche_m2 REAL);
 INSERT INTO DefM2RadiusFlae VALUES (5.64, 100);

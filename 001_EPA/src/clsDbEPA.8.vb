@@ -600,8 +600,8 @@ Partial Public Class clsDbEPA
 				Do While oDataReader.Read
 					If Not oDataReader.IsDBNull(0) Then Hieb.ErhebungsArtID = oDataReader.GetInt16(0)
 					If Not oDataReader.IsDBNull(1) Then Hieb.AnzProbe = oDataReader.GetInt16(1)
-					' Any nonzero form ID is stored as True and 0 as False.
-					If Not oDataReader.IsDBNull(2) Then Hieb.RadiusOrFlaeche = (oDataReader.GetInt16(2) <> 0)
+					' Form 1 (circular plot) is True, form 2 (plot area) False.
+					If Not oDataReader.IsDBNull(2) Then Hieb.RadiusOrFlaeche = (oDataReader.GetInt16(2) = 1)
 					If Not oDataReader.IsDBNull(3) Then Hieb.Groesse = oDataReader.GetFloat(3)
 					If Not oDataReader.IsDBNull(4) Then Hieb.HiebsFlaeeche = oDataReader.GetFloat(4)
 					If Not oDataReader.IsDBNull(5) Then Hieb.M4_OptimierungsartID = oDataReader.GetInt16(5)

@@ -77,14 +77,15 @@ Public Class FormVorkTests
                 ' a sample survey shows its form, count and the size the form asks for
                 frmVork.ucbErh.Value = 2
                 Assert.True(frmVork.ucbForm.Visible)
-                frmVork.ucbForm.Value = 2
+                frmVork.ucbForm.Text = "Probefläche"
                 Assert.True(frmVork.ucbFlaeche.Visible)
                 Assert.False(frmVork.ucbRadius.Visible)
-                frmVork.ucbForm.Value = 1
+                frmVork.ucbForm.Text = "Probekreis"
                 Assert.True(frmVork.ucbRadius.Visible)
                 Assert.False(frmVork.ucbFlaeche.Visible)
+                frmVork.ucbForm.Text = "Probefläche"
                 frmVork.uceAnzahl.Value = 5
-                frmVork.ucbRadius.Value = 5.64
+                frmVork.ucbFlaeche.Value = 200
                 frmVork.nudHbsfl.Value = 2.5D
                 frmVork.txtRevier.Text = "Revier 7"
                 ' energy wood: the grid shows with the flag, and a row typed in is stored at once
@@ -98,7 +99,11 @@ Public Class FormVorkTests
                 frmVork.btnSavetbpgVorkInfo.PerformClick()
                 Assert.Equal("Revier 7", ChainHieb.Wert("SELECT Revier FROM M1HiebID WHERE IDHieb = " & intHieb))
                 Assert.Equal(5, CInt(ChainHieb.Wert("SELECT M2_AnzProbe FROM M1HiebID WHERE IDHieb = " & intHieb)))
-                Assert.Equal(5.64, CDbl(ChainHieb.Wert("SELECT M2_Groesse FROM M1HiebID WHERE IDHieb = " & intHieb)), 2)
+                Assert.Equal(200, CDbl(ChainHieb.Wert("SELECT M2_Groesse FROM M1HiebID WHERE IDHieb = " & intHieb)))
+                ' the calculation takes the sample plots as areas
+                Dim hieb As New clsGlobal.stcHieb With {.HiebID = intHieb}
+                clsDbEPA.ReadM1HiebID(hieb)
+                Assert.False(hieb.RadiusOrFlaeche)
                 Assert.Equal(2.5, CDbl(ChainHieb.Wert("SELECT Hiebsflaeche_ha FROM M1HiebID WHERE IDHieb = " & intHieb)))
                 Assert.True(CBool(ChainHieb.Wert("SELECT M4_EnergieHolzFlag FROM M1HiebID WHERE IDHieb = " & intHieb)))
 
