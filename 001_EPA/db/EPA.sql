@@ -837,13 +837,13 @@ INSERT INTO Vor4Sortimente VALUES (1, 1, 'Fichte Stammholz lang', '2024-01-01', 
   0, 0, 0, 0, 0, 14, 0, 0, 0, -1, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
 INSERT INTO Vor4Sortimente VALUES (2, 1, 'Fichte Abschnitte 5 m', '2024-01-01', 1, 2, 4, 5, 0, 0, 0, 0, 5, 5, 1, 10, 'cm', 0, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 14, 0, 0, 0, -1, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
-INSERT INTO Vor4Sortimente VALUES (3, 1, 'Fichte Industrieholz lang', '2024-01-01', 2, 5, 6, 0, 0, 0, 0, 0, 3, 20, 1, 1, '%', 10, 0.1, 1, 0, 0,
+INSERT INTO Vor4Sortimente VALUES (3, 1, 'Fichte Industrieholz lang', '2024-01-01', 2, 5, 6, 0, 0, -1, 0, 0, 3, 20, 1, 1, '%', 10, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 7, 0, 0, 0, 0, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
 INSERT INTO Vor4Sortimente VALUES (4, 1, 'Fichte Industrieholz kurz 2 m', '2024-01-01', 3, 7, 7, 0, 0, 0, 0, 0, 2, 2, 1, 0, 'cm', 0, 0.1, 3, 0, 0,
   0, 0, 0, 0, 0, 7, 0, 0, 0, 0, -1, -1, 0, NULL, 1, 0, 0, 0, 0);
 INSERT INTO Vor4Sortimente VALUES (5, 6, 'Buche Stammholz', '2024-01-01', 1, 1, 4, 5, 0, 0, 0, 0, 4, 12, 1, 1, '%', 10, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 20, 0, 0, 0, -1, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
-INSERT INTO Vor4Sortimente VALUES (6, 6, 'Buche Industrieholz lang', '2024-01-01', 2, 5, 6, 0, 0, 0, 0, 0, 3, 12, 1, 1, '%', 10, 0.1, 1, 0, 0,
+INSERT INTO Vor4Sortimente VALUES (6, 6, 'Buche Industrieholz lang', '2024-01-01', 2, 5, 6, 0, 0, -1, 0, 0, 3, 12, 1, 1, '%', 10, 0.1, 1, 0, 0,
   0, 0, 0, 0, 0, 7, 0, 0, 0, 0, -1, 0, 0, NULL, 1, 0, 0, 0, 0);
 
 -- Addresses; IDAdrart 3 are the wood buyers formVork offers (M5Holzpreise.Kaeufer), sorted and shown by Sortierung.
