@@ -29,19 +29,8 @@ Public Class FormStammTests
         Return ds.Tables(strName)
     End Function
 
-    Private Shared Function Befehl(ByVal strSql As String, ByVal werte() As Object) As DbCommand
-        Dim cmd As DbCommand = clsDbEPA.DBConnection1.CreateCommand()
-        cmd.CommandText = strSql
-        For Each wert As Object In werte
-            Dim par As DbParameter = cmd.CreateParameter()
-            par.Value = wert
-            cmd.Parameters.Add(par)
-        Next
-        Return cmd
-    End Function
-
     Private Shared Function Anzahl(ByVal strSql As String, ParamArray werte() As Object) As Integer
-        Return CInt(Befehl(strSql, werte).ExecuteScalar())
+        Return CInt(TestDb.Befehl(clsDbEPA.DBConnection1, strSql, werte).ExecuteScalar())
     End Function
 
     <Fact>
@@ -66,9 +55,9 @@ Public Class FormStammTests
             Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor4Sortimente WHERE IDSortiment = ? AND Baumfallende <> 0", intID))
 
             ' a WZ price on the assortment blocks its deletion
-            Befehl("INSERT INTO Vor5Holzpreise (IDPreis, IDSortiment, INAKT, WZUsed, WZPreisKZ) VALUES (999, ?, 0, 0, -1)", {intID}).ExecuteNonQuery()
+            TestDb.Befehl(clsDbEPA.DBConnection1, "INSERT INTO Vor5Holzpreise (IDPreis, IDSortiment, INAKT, WZUsed, WZPreisKZ) VALUES (999, ?, 0, 0, -1)", intID).ExecuteNonQuery()
             Assert.True(Rufe(frm, "proofgutex", intID))
-            Befehl("DELETE FROM Vor5Holzpreise WHERE IDPreis = 999", {}).ExecuteNonQuery()
+            TestDb.Befehl(clsDbEPA.DBConnection1, "DELETE FROM Vor5Holzpreise WHERE IDPreis = 999").ExecuteNonQuery()
             Rufe(frm, "btndeltbpgbassort_Click")
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor4Sortimente WHERE IDSortiment = ?", intID))
         Finally

@@ -8,14 +8,7 @@ Public Class OleDbTests
 
     ' Runs strSql with the given values as its ? parameters and returns the first value read.
     Private Shared Function Sql(cnnDb As DbConnection, strSql As String, ParamArray werte() As Object) As Object
-        If cnnDb.State = ConnectionState.Closed Then cnnDb.Open()
-        Using cmd As DbCommand = cnnDb.CreateCommand()
-            cmd.CommandText = strSql
-            For Each wert As Object In werte
-                Dim prm As DbParameter = cmd.CreateParameter()
-                prm.Value = wert
-                cmd.Parameters.Add(prm)
-            Next
+        Using cmd As DbCommand = TestDb.Befehl(cnnDb, strSql, werte)
             Return cmd.ExecuteScalar()
         End Using
     End Function

@@ -9,6 +9,19 @@ Imports System.IO
 ''' </summary>
 Public Module TestDb
 
+    ''' <summary>A command on cnnDb (opened if closed) with the values as its ? parameters.</summary>
+    Public Function Befehl(ByVal cnnDb As Common.DbConnection, ByVal strSql As String, ByVal ParamArray werte() As Object) As Common.DbCommand
+        If cnnDb.State = ConnectionState.Closed Then cnnDb.Open()
+        Dim cmd As Common.DbCommand = cnnDb.CreateCommand()
+        cmd.CommandText = strSql
+        For Each wert As Object In werte
+            Dim prm As Common.DbParameter = cmd.CreateParameter()
+            prm.Value = wert
+            cmd.Parameters.Add(prm)
+        Next
+        Return cmd
+    End Function
+
     Public Function Frisch() As String
         For Each cnnDb In {clsDbEPA.DBConnection1, clsDbEPA.DBConnection2, clsDbEPA.DBConnection3, clsDbEPA.DBConnection4,
                            clsDbEPA.UserDBConnection1, clsDbEPA.UserDBConnection2, clsDbEPA.UserDBConnection3}
