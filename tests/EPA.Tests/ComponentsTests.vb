@@ -79,17 +79,9 @@ Public Class ComponentsTests
                                       "INSERT INTO M2BaKollInfo (IDHieb, IDBa, IDKollektiv) VALUES (1, 1, 1)"}
             ChainHieb.Sql(strSql)
         Next
-        Dim cmdHoehe As DbCommand = clsGlobal.cnnDbHieb.CreateCommand()
-        cmdHoehe.CommandText = "INSERT INTO M2Hoehe (IDHieb, IDBa, IDKollektiv, IDBHD, BHD_cmmR, Hoehe_m) VALUES (1, 1, 1, ?, ?, ?)"
-        If clsGlobal.cnnDbHieb.State = ConnectionState.Closed Then clsGlobal.cnnDbHieb.Open()
         For Each arrPaar As Single() In {New Single() {18, 21}, New Single() {26, 25}, New Single() {34, 28}}
-            cmdHoehe.Parameters.Clear()
-            For Each objWert As Object In {CShort(arrPaar(0)), CShort(arrPaar(0)), arrPaar(1)}
-                Dim prmWert As DbParameter = cmdHoehe.CreateParameter()
-                prmWert.Value = objWert
-                cmdHoehe.Parameters.Add(prmWert)
-            Next
-            cmdHoehe.ExecuteNonQuery()
+            ChainHieb.Sql("INSERT INTO M2Hoehe (IDHieb, IDBa, IDKollektiv, IDBHD, BHD_cmmR, Hoehe_m) VALUES (1, 1, 1, ?, ?, ?)",
+                          CShort(arrPaar(0)), CShort(arrPaar(0)), arrPaar(1))
         Next
         Dim myBaKoll As clsGlobal.stcBaKollektiv = Kollektiv(1)
         myBaKoll.HoehenArtID = 1

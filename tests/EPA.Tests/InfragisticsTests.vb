@@ -26,9 +26,8 @@ Public Class InfragisticsTests
             frm.ugrPreise.ActiveRow = frm.ugrPreise.Rows(0)
 
             Assert.Equal(intZeilen + 1, frm.ugrPreise.Rows.Count)
-            Dim cmd As Data.Common.DbCommand = clsDbEPA.DBConnection1.CreateCommand()
             ' its yes/no fields start as No (the grid's defaults)
-            cmd.CommandText = "SELECT Sortiment FROM Vor5Holzpreise WHERE IDPreis = 5 AND HerkunftID = 0 AND FlagDPreis = 0 AND INAKT = 0 AND WZUsed = 0"
+            Dim cmd As Data.Common.DbCommand = TestDb.Befehl(clsDbEPA.DBConnection1, "SELECT Sortiment FROM Vor5Holzpreise WHERE IDPreis = 5 AND HerkunftID = 0 AND FlagDPreis = 0 AND INAKT = 0 AND WZUsed = 0")
             Assert.Equal("Buche Brennholz", CStr(cmd.ExecuteScalar()))
 
             ' the saved row is taken up and changed again

@@ -50,11 +50,7 @@ Public Class SharedTests
         ChainHieb.Sql("INSERT INTO M1HiebID (IDHieb) VALUES (7)")
         ChainHieb.Sql("INSERT INTO M6Teilarbeit (IDHieb, IDTeilarbeit) VALUES (7, 2)")
         For Each shtLos As Short In New Short() {3, 1}
-            Dim cmd As Common.DbCommand = clsGlobal.cnnDbHieb.CreateCommand()
-            cmd.CommandText = "INSERT INTO M6TeilarbeitLos (IDHieb, IDTeilarbeit, IDBa, IDKollektiv, IDLosNr) VALUES (7, 2, 6, 1, ?)"
-            cmd.Parameters.Add(cmd.CreateParameter())
-            cmd.Parameters(0).Value = shtLos
-            cmd.ExecuteNonQuery()
+            ChainHieb.Sql("INSERT INTO M6TeilarbeitLos (IDHieb, IDTeilarbeit, IDBa, IDKollektiv, IDLosNr) VALUES (7, 2, 6, 1, ?)", shtLos)
         Next
         Dim oTeilarbeit As New clsTeilarbeit
         oTeilarbeit.ID = 2
