@@ -218,13 +218,13 @@ Partial Public Class formVork
                ugrBHDuH.ActiveRow = ugrBHDuH.Rows(0)
             End If
 
+            Me.grpvorb.Enabled = True
             'hier wird der Bestand gesucht
             FillBaKollInfo()
             ucbHoeheart_ValueChanged(ucbHoeheart, EventArgs.Empty)
 
             ' Leaves new mode, so the next save edits the row just written.
             blnnewBHD = False
-            Me.grpvorb.Enabled = True
             Me.btnNewtbpgBHD.Enabled = True
             Me.btnDeltbpgBHD.Enabled = True
             Me.btnDelBaKolltbpgBHD.Enabled = True
@@ -299,6 +299,7 @@ Partial Public Class formVork
             dsvork.Tables("M2Hoehe").DefaultView.RowFilter = dsvork.Tables("M2BHD").DefaultView.RowFilter
          End With
          showSchaft()
+         setSchaetzDisplay()
          ucbHoeheart_ValueChanged(ucbHoeheart, EventArgs.Empty)
       Catch ex As Exception
          MsgBox(ex.Message)

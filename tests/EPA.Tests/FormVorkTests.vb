@@ -149,6 +149,7 @@ Public Class FormVorkTests
                 Assert.Equal(1, CInt(ChainHieb.Wert("SELECT HoehenArtID FROM M2BaKollInfo WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDKollektiv = 1")))
                 Assert.Equal("Fichte", frmVork.lblBaumart.Text)
                 Assert.Equal("Höhen :", frmVork.ugrHoehe.Text)
+                Assert.True(frmVork.ugrBHDVert.Visible)
 
                 ' BHD steps 10 to 20 by 5 for the collective shown
                 frmVork.ucbeBHDvon.Value = 10
