@@ -225,8 +225,10 @@ Partial Public Class formVork
             ' a current row, so the bindings wait for the first load with a species-collective.
             If ugrGute.DataSource Is Nothing AndAlso dsvork.Tables("M2BaKoll").Rows.Count > 0 Then
                 ' The grid and the editors below all use dsvork with paths starting at M2BaKoll.
-                ' BindingContext compares data members without regard to case, so "M2BAKoll" and
-                ' "M2BaKoll" share one position and the editors follow the grid's current row.
+                ' .NET's BindingContext compares data members without regard to case, so "M2BAKoll"
+                ' and "M2BaKoll" share one position and the editors follow the grid's current row;
+                ' Mono's tells them apart, so the labels take the table's own spelling (the
+                ' editors' stand-ins turn their paths into it).
                 ugrGute.SetDataBinding(dsvork, "M2BAKoll")
                 ucbGutBA.DataBindings.Add("Value", ugrGute.DataSource, "M2BAKoll.IDBa")
                 uneKollG.DataBindings.Add("Value", ugrGute.DataSource, "M2BAKoll.IDKollektiv")
@@ -238,14 +240,17 @@ Partial Public Class formVork
                 ucbeStpr.DataBindings.Add("Value", ugrGute.DataSource, "M2BAKoll.M3_XholzAnteil_pz")
                 ucbeStLang.DataBindings.Add("Value", ugrGute.DataSource, "M2BAKoll.M3_XholzLaenge_m")
                 ucbeKrBr.DataBindings.Add("Value", ugrGute.DataSource, "M2BAKoll.M3_KbruchAnt_pz")
-                lblBHDvG.DataBindings.Add("Text", ugrGute.DataSource, "M2BAKoll.M3_BHDMin_cmmR")
+                lblBHDvG.DataBindings.Add("Text", ugrGute.DataSource, "M2BaKoll.M3_BHDMin_cmmR")
                 ucbeBHDv.DataBindings.Add("Value", ugrGute.DataSource, "M2BAKoll.M3_AZopfMin_cmmR")
-                lblBHDbG.DataBindings.Add("Text", ugrGute.DataSource, "M2BAKoll.M3_BHDMax_cmmR")
+                lblBHDbG.DataBindings.Add("Text", ugrGute.DataSource, "M2BaKoll.M3_BHDMax_cmmR")
                 ucbeBHDb.DataBindings.Add("Value", ugrGute.DataSource, "M2BAKoll.M3_AZopfMax_cmmR")
                 ucbeTransl.DataBindings.Add("Value", ugrGute.DataSource, "M2BAKoll.M3_TLaenge_m")
                 ucbeKroneNz.DataBindings.Add("Value", ugrGute.DataSource, "M2BAKoll.M3_KroneNutz_pz")
                 ucbGutLang.DataBindings.Add("Value", ugrGute.DataSource, "M2BAKoll.M3_GueteLaengeID")
                 lblGBHDshow.DataBindings.Add("Text", ugrGute.DataSource, "M2BaKoll.M2BaKollM3GueteBHD.IDBHD")
+                ' A species-collective without grades shows no class. Mono leaves a bound control as
+                ' it was when its list has no current row (.NET empties it).
+                AddHandler BindingContext(dsvork, "M2BaKoll.M2BaKollM3GueteBHD").PositionChanged, Sub(s, e) If CType(s, BindingManagerBase).Position < 0 Then lblGBHDshow.Text = ""
                 ugrGutIL.DataSource = dsvork.Tables("M3GueteIL")
                 ' The grid shows only the M3GueteIL rows of the current M2BaKoll row.
                 ugrGutIL.SetDataBinding(dsvork, "M2BaKoll.M2BaKollM3GueteIL")

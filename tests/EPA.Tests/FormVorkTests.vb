@@ -128,8 +128,9 @@ Public Class FormVorkTests
         Return intHieb
     End Function
 
-    ''' <summary>A new species-collective as the user enters it on the BHD tab, saved.</summary>
-    Private Shared Sub NeuesKollektiv(ByVal frmVork As formVork, ByVal intBa As Integer, ByVal intKoll As Integer, ByVal intHoeheart As Integer)
+    ''' <summary>A new species-collective as the user enters it on the BHD tab (with a mean BHD other
+    ''' than the preset one where given), saved.</summary>
+    Private Shared Sub NeuesKollektiv(ByVal frmVork As formVork, ByVal intBa As Integer, ByVal intKoll As Integer, ByVal intHoeheart As Integer, Optional ByVal intmBHD As Integer = 0)
         frmVork.btnNewtbpgBHD.PerformClick()
         frmVork.ucbBA.Value = intBa
         Rufe(frmVork, "ucbBA_AfterCloseUp", frmVork.ucbBA, EventArgs.Empty)
@@ -137,6 +138,10 @@ Public Class FormVorkTests
         Rufe(frmVork, "ucbkoll_Leave", frmVork.ucbKoll, EventArgs.Empty)
         frmVork.ucbHoeheart.Value = intHoeheart
         frmVork.nudMHoehe.Value = 20
+        If intmBHD > 0 Then
+            frmVork.nudmBHD.Value = intmBHD
+            Rufe(frmVork, "nudmBHD_Leave", frmVork.nudmBHD, EventArgs.Empty)
+        End If
         frmVork.btnSavetbpgBHD.PerformClick()
     End Sub
 
@@ -270,6 +275,33 @@ Public Class FormVorkTests
             ChainHieb.OhneMsgBox(Sub() frmVork.tbctrlVork.SelectedIndex = 3, "Editiervorgang abbrechen")
             Assert.Equal(1, frmVork.ugrGute.Rows.Count)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Guete_ZweitesKollektivMitEigenenAngaben()
+        ChainHieb.OhneMsgBox(Sub()
+            ' an estimate: each collective's BHD range comes from its mean BHD
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = NeuerHieb(frmVork, "Testhieb")
+                frmVork.btnSavetbpgVorkInfo.PerformClick()
+                frmVork.tbctrlVork.SelectedIndex = 1
+                NeuesKollektiv(frmVork, 1, 1, 3)
+                NeuesKollektiv(frmVork, 1, 2, 3, 30)
+                frmVork.tbctrlVork.SelectedIndex = 2
+                Klicken(frmVork.ugrGute, 0)
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                frmVork.btnSavetbpgvorkgut.PerformClick()
+
+                ' the second one shows its own BHD range and gets the species' default grades
+                Klicken(frmVork.ugrGute, 1)
+                Dim intVon As Integer = CInt(ChainHieb.Wert("SELECT BHDvon FROM M2BaKollInfo WHERE IDHieb = " & intHieb & " AND IDKollektiv = 2"))
+                Assert.Equal(CStr(intVon), frmVork.lblBHDvG.Text)
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                frmVork.btnSavetbpgvorkgut.PerformClick()
+                Assert.Equal(intVon, CInt(ChainHieb.Wert("SELECT M3_BHDMin_cmmR FROM M2BaKollInfo WHERE IDHieb = " & intHieb & " AND IDKollektiv = 2")))
+                Assert.Equal(1, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M3GueteBHD WHERE IDHieb = " & intHieb & " AND IDKollektiv = 2")))
+            End Using
+        End Sub)
     End Sub
 
     ''' <summary>A model harvest with one species-collective whose default grades are saved, and its lot 1 (logs).</summary>
