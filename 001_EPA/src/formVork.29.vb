@@ -42,10 +42,19 @@ Partial Public Class formVork
     End Sub
 
     ''' <summary>
-    ''' Selects the harvest chosen in ucbHiebID, as its close-up does.
+    ''' Back to choosing a harvest: the address panel usable and the tabs locked, as a harvest
+    ''' delete leaves the form. The harvest lists are read anew, so a harvest chosen again shows
+    ''' what was saved.
     ''' </summary>
     Private Sub btnSelVorK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelVorK.Click
-        Call Me.loadInfo(ucbHiebID)
+        dsvork.Tables("M1HiebSel").Clear()
+        daHieb.Fill(dsvork, "M1HiebSel")
+        dsvork.Tables("IDHiebSel").Clear()
+        daHiebID.Fill(dsvork, "IDHiebSel")
+        blnedit = False
+        tbctrlVork.Enabled = False
+        pnlAdr.Enabled = True
+        clearVork()
     End Sub
 
     Private Function copyMittBHD() As Boolean

@@ -446,16 +446,21 @@ Public Class FormVorkTests
                 Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M1HiebID WHERE IDHieb = " & intKopie)))
                 Assert.True(frmVork.pnlAdr.Enabled)
 
-                ' the first harvest opened again shows its species-collective; an edit not saved
-                ' goes when the harvest is chosen again
+                ' the first harvest opened again shows its species-collective; after a save
+                ' 'Hieb auswählen' leads back to the choice, where the harvest shows what was saved
                 frmVork.ucbHiebID.Value = intHieb
                 Rufe(frmVork, "ucbHiebID_AfterCloseUp", frmVork.ucbHiebID, EventArgs.Empty)
                 frmVork.btnworkVork.PerformClick()
                 Assert.True(frmVork.tbctrlVork.Enabled)
                 Assert.Equal(1, frmVork.ugrBHDuH.Rows.Count)
-                frmVork.txtRevier.Text = "nicht gespeichert"
+                frmVork.txtRevier.Text = "Revier 9"
+                frmVork.btnSavetbpgVorkInfo.PerformClick()
                 frmVork.btnSelVorK.PerformClick()
-                Assert.Equal("", frmVork.txtRevier.Text)
+                Assert.False(frmVork.tbctrlVork.Enabled)
+                Assert.True(frmVork.pnlAdr.Enabled)
+                frmVork.ucbHiebID.Value = intHieb
+                Rufe(frmVork, "ucbHiebID_AfterCloseUp", frmVork.ucbHiebID, EventArgs.Empty)
+                Assert.Equal("Revier 9", frmVork.txtRevier.Text)
             End Using
         End Sub)
     End Sub
