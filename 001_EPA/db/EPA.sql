@@ -5,8 +5,9 @@
 -- BIT Boolean (Jet Yes/No: -1 yes, 0 no, never NULL, a NULL written becomes 0). Only INTEGER PRIMARY KEY
 -- AUTOINCREMENT (Jet AutoNumber) reads as Int64. Primary keys are set where the program updates or finds rows by key.
 -- Foreign keys with ON DELETE CASCADE stand for the Jet relationships the program leaves its deletes to: it deletes
--- a harvest, a species, a species-collective, a diameter class of grades, a lot, a price, a work step or a default
--- procedure and reads or writes anew as if the rows below were gone. Every insert writes the parent row first.
+-- a harvest, a species, a species-collective, a diameter class of grades, a lot, a price, a work step, a default
+-- procedure, an office or a default price and reads or writes anew as if the rows below were gone. Every insert
+-- writes the parent row first.
 
 -- ---------------------------------------------------------------------------------------------
 -- Series and external inventory (M0)
@@ -216,7 +217,8 @@ INSERT INTO Def1Bundesland VALUES (9, 'Bayern', 'Bavière', 'Bavaria');
 CREATE TABLE Def1Forstamt (IDHerkunft SMALLINT PRIMARY KEY, IDStaat TEXT, IDBL SMALLINT, IDForstamt SMALLINT, ForstamtName TEXT);
 INSERT INTO Def1Forstamt VALUES (1, 'D', 8, 1, 'Forstamt 1');
 
-CREATE TABLE Def1ForstBetrieb (IDHerkunft SMALLINT, IDFBNummer SMALLINT, FB_Name TEXT, DT_Bezeichnung TEXT, BH_Name TEXT, PRIMARY KEY (IDHerkunft, IDFBNummer));
+CREATE TABLE Def1ForstBetrieb (IDHerkunft SMALLINT, IDFBNummer SMALLINT, FB_Name TEXT, DT_Bezeichnung TEXT, BH_Name TEXT, PRIMARY KEY (IDHerkunft, IDFBNummer),
+  FOREIGN KEY (IDHerkunft) REFERENCES Def1Forstamt (IDHerkunft) ON DELETE CASCADE);
 INSERT INTO Def1ForstBetrieb VALUES (1, 1, 'Forstbetrieb 1', 'Staatswald', 'Forstbetrieb 1');
 
 -- Names (and short names) of the forest-office levels; Lib_BELDETEC.readForstamt reads the first row.
@@ -861,12 +863,14 @@ INSERT INTO Vor5Holzpreise VALUES (1, 1, 1, 2, 'Fichte Stammholz lang', 1, 'Säg
 INSERT INTO Vor5Holzpreise VALUES (2, 1, 2, 5, 'Fichte Industrieholz lang', 3, 'Papierwerk', 1, 1, -1, 40, 2, 5.5, '2024-01-01', 2, NULL, 1, 0, 0, 0);
 INSERT INTO Vor5Holzpreise VALUES (3, 6, 1, 2, 'Buche Stammholz', 5, 'Sägewerk', 1, 1, 0, 0, 2, 5.5, '2024-01-01', 1, NULL, 1, 0, 0, 0);
 INSERT INTO Vor5Holzpreise VALUES (4, 6, 2, 5, 'Buche Industrieholz lang', 6, 'Papierwerk', 1, 1, -1, 50, 2, 5.5, '2024-01-01', 2, NULL, 1, 0, 0, 0);
-CREATE TABLE Vor5KLPreise (IDPreis SMALLINT, HKSKlID SMALLINT, Preis REAL, PRIMARY KEY (IDPreis, HKSKlID));
+CREATE TABLE Vor5KLPreise (IDPreis SMALLINT, HKSKlID SMALLINT, Preis REAL, PRIMARY KEY (IDPreis, HKSKlID),
+  FOREIGN KEY (IDPreis) REFERENCES Vor5Holzpreise (IDPreis) ON DELETE CASCADE);
 INSERT INTO Vor5KLPreise SELECT 1, IDHKSKl, CASE IDHKSKl WHEN 1 THEN 40 WHEN 2 THEN 60 WHEN 3 THEN 75 WHEN 4 THEN 88 WHEN 5 THEN 95 WHEN 6 THEN 98
   WHEN 7 THEN 98 WHEN 8 THEN 95 WHEN 9 THEN 90 ELSE 85 END FROM Def1KlasseHKS;
 INSERT INTO Vor5KLPreise SELECT 3, IDHKSKl, CASE IDHKSKl WHEN 1 THEN 45 WHEN 2 THEN 55 WHEN 3 THEN 60 WHEN 4 THEN 70 WHEN 5 THEN 80 WHEN 6 THEN 90
   WHEN 7 THEN 100 WHEN 8 THEN 110 WHEN 9 THEN 115 ELSE 110 END FROM Def1KlasseHKS;
-CREATE TABLE Vor5ZuAbschlag (IDPreis SMALLINT, IDZuAb SMALLINT, Abschlag REAL, PRIMARY KEY (IDPreis, IDZuAb));
+CREATE TABLE Vor5ZuAbschlag (IDPreis SMALLINT, IDZuAb SMALLINT, Abschlag REAL, PRIMARY KEY (IDPreis, IDZuAb),
+  FOREIGN KEY (IDPreis) REFERENCES Vor5Holzpreise (IDPreis) ON DELETE CASCADE);
 INSERT INTO Vor5ZuAbschlag VALUES (1, 3, -10);
 
 -- Work procedures and their steps (copied into M6Teilarbeit of a harvest).

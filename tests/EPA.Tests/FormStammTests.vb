@@ -74,11 +74,29 @@ Public Class FormStammTests
             Tabelle(frm, "Def1Forstamt").Rows.Add(dr)
             Rufe(frm, "ugrForst_AfterRowUpdate", frm.ugrForst, Nothing)
             Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Def1Forstamt WHERE IDHerkunft = 2 AND ForstamtName = 'Forstamt 2'"))
+            Tabelle(frm, "Def1Forstbetrieb").Rows.Add(2, 1, "Forstbetrieb 2")
+            Rufe(frm, "ugrForst_AfterRowUpdate", frm.ugrForst, Nothing)
             ' the start knows the default office, which the grid keeps from being deleted
             Assert.Equal(1, Lib_BELDETEC.intpbIDFHerkunft)
             dr.Delete()
             Rufe(frm, "ugrForst_AfterRowsDeleted")
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Def1Forstamt WHERE IDHerkunft = 2"))
+            ' its Forstbetriebe go along, so the next office 2 starts without them
+            Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Def1Forstbetrieb WHERE IDHerkunft = 2"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Holzpreise_DeletedPriceTakesItsClassPricesAndSurcharges()
+        Dim frm As formstamm = Oeffnen(3)
+        Try
+            Tabelle(frm, "Vor5Holzpreise").Select("IDPreis = 1")(0).Delete()
+            Rufe(frm, "ugrPreise_AfterRowsDeleted")
+            For Each strTabelle As String In {"Vor5Holzpreise", "Vor5KLPreise", "Vor5ZuAbschlag"}
+                Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM " & strTabelle & " WHERE IDPreis = 1"))
+            Next
         Finally
             frm.Close()
         End Try
