@@ -583,18 +583,20 @@ INSERT INTO Def1ZuAbschlagEH VALUES (4, 'Festpreis Güte D', 'prix fixe qualité
 -- Work-step kinds (M6Teilarbeit.TeilarbeitArtID): 1, 2, 5 EST steps (felling, skidding with a winch
 -- sledge, hand forwarding to the roadside), below 30 and 91-119 timed by worker and saw minutes,
 -- 30 cable crane, 30-90 machines by output per hour, 80 debarking, above 100 energy wood (clsM6, clsPlausiM6).
+-- Motormanuell as the time units and tariffs: -1 machine work by output per hour, 0 work by worker and saw minutes
+-- (formstamm offers a step the units and tariffs of its kind, and the machines only to machine work).
 CREATE TABLE Def1Teilarbeit (IDTA SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Motormanuell BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, FaellenAufarbeiten BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Ruecken BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0,
   Entrinden BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, EST BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, Energieholz BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, BELDETEC BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);
-INSERT INTO Def1Teilarbeit VALUES (1, 'Fällen und Aufarbeiten (EST)', 'Abattage et façonnage (EST)', 'Felling and processing (EST)', -1, -1, 0, 0, -1, 0, 0);
-INSERT INTO Def1Teilarbeit VALUES (2, 'Rücken mit Seilschlitten (EST)', 'Débardage au treuil (EST)', 'Skidding by winch (EST)', -1, 0, -1, 0, -1, 0, 0);
+INSERT INTO Def1Teilarbeit VALUES (1, 'Fällen und Aufarbeiten (EST)', 'Abattage et façonnage (EST)', 'Felling and processing (EST)', 0, -1, 0, 0, -1, 0, 0);
+INSERT INTO Def1Teilarbeit VALUES (2, 'Rücken mit Seilschlitten (EST)', 'Débardage au treuil (EST)', 'Skidding by winch (EST)', 0, 0, -1, 0, -1, 0, 0);
 INSERT INTO Def1Teilarbeit VALUES (5, 'Vorliefern von Hand (EST)', 'Débusquage manuel (EST)', 'Hand forwarding (EST)', 0, 0, -1, 0, -1, 0, 0);
-INSERT INTO Def1Teilarbeit VALUES (10, 'Fällen und Aufarbeiten motormanuell', 'Abattage motomanuel', 'Motor-manual felling', -1, -1, 0, 0, 0, 0, -1);
-INSERT INTO Def1Teilarbeit VALUES (30, 'Seilkran', 'Câble-grue', 'Cable crane', 0, 0, -1, 0, 0, 0, 0);
-INSERT INTO Def1Teilarbeit VALUES (40, 'Harvester', 'Abatteuse', 'Harvester', 0, -1, 0, 0, 0, 0, -1);
-INSERT INTO Def1Teilarbeit VALUES (50, 'Rücken mit Forwarder', 'Débardage porteur', 'Forwarding', 0, 0, -1, 0, 0, 0, -1);
-INSERT INTO Def1Teilarbeit VALUES (80, 'Entrinden', 'Écorçage', 'Debarking', -1, 0, 0, -1, 0, 0, 0);
-INSERT INTO Def1Teilarbeit VALUES (101, 'Energieholz aufarbeiten motormanuell', 'Bois énergie motomanuel', 'Energy wood, motor-manual', -1, -1, 0, 0, 0, -1, 0);
-INSERT INTO Def1Teilarbeit VALUES (120, 'Energieholz hacken', 'Déchiquetage', 'Chipping', 0, 0, 0, 0, 0, -1, 0);
+INSERT INTO Def1Teilarbeit VALUES (10, 'Fällen und Aufarbeiten motormanuell', 'Abattage motomanuel', 'Motor-manual felling', 0, -1, 0, 0, 0, 0, -1);
+INSERT INTO Def1Teilarbeit VALUES (30, 'Seilkran', 'Câble-grue', 'Cable crane', -1, 0, -1, 0, 0, 0, 0);
+INSERT INTO Def1Teilarbeit VALUES (40, 'Harvester', 'Abatteuse', 'Harvester', -1, -1, 0, 0, 0, 0, -1);
+INSERT INTO Def1Teilarbeit VALUES (50, 'Rücken mit Forwarder', 'Débardage porteur', 'Forwarding', -1, 0, -1, 0, 0, 0, -1);
+INSERT INTO Def1Teilarbeit VALUES (80, 'Entrinden', 'Écorçage', 'Debarking', 0, 0, 0, -1, 0, 0, 0);
+INSERT INTO Def1Teilarbeit VALUES (101, 'Energieholz aufarbeiten motormanuell', 'Bois énergie motomanuel', 'Energy wood, motor-manual', 0, -1, 0, 0, 0, -1, 0);
+INSERT INTO Def1Teilarbeit VALUES (120, 'Energieholz hacken', 'Déchiquetage', 'Chipping', -1, 0, 0, 0, 0, -1, 0);
 
 -- Wage forms: 1 time wage, 2 piece rate, 3 performance wage (EST or cable-crane tariff) (clsM6.StartM6).
 CREATE TABLE DefM6Lohnform (IDLohn SMALLINT PRIMARY KEY, Germ TEXT, Franz TEXT, Engl TEXT, Standard BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);

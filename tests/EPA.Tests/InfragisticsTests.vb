@@ -48,15 +48,19 @@ Public Class InfragisticsTests
     Public Sub Teilarbeit_BietetZeittarife_TarifFiltertArbeiterUndAnzahl()
         Dim frm As formstamm = FormStammTests.Oeffnen(4)
         Try
-            ' forwarding is not motor-manual work: only the tariff without motor-manual work
-            frm.ucbTA.Value = 50
+            ' felling is work by worker and saw minutes: only the tariff of that kind
+            frm.ucbTA.Value = 10
             Assert.Equal(1, frm.ucbLZ.Rows.Count)
             frm.ucbLZ.Value = "Fällen und Aufarbeiten motormanuell"
             Assert.Equal(5, frm.ucbArbeiter.Rows.Count)
             Assert.Equal(1, CInt(frm.ucbLEH.Value))
 
-            frm.ucbTA.Value = 10
+            ' forwarding is machine work: the machine tariff and the machine units
+            frm.ucbTA.Value = 50
             Assert.Equal(1, frm.ucbLZ.Rows.Count)
+            For Each zeile As UltraGridRow In frm.ucbLEH.Rows
+                Assert.Equal(-1, CInt(zeile.Cells("IDMotormanuell").Value))
+            Next
             frm.ucbLZ.Value = "Rücken mit Forwarder"
             Assert.Equal(3, frm.ucbArbeiter.Rows.Count)
             Assert.Equal(3, frm.ucbAnzahl.Rows.Count)
@@ -69,7 +73,7 @@ Public Class InfragisticsTests
             Assert.True(frm.ucbArbeiter.Visible)
             Assert.False(frm.ucbAnzahl.Visible)
 
-            frm.ucbTA.Value = 50
+            frm.ucbTA.Value = 10
             frm.ucbLZ.Value = "Fällen und Aufarbeiten motormanuell"
             Assert.Equal(5, frm.ucbAnzahl.Rows.Count)
             ' time unit 1 is a manual one: count input
