@@ -882,9 +882,8 @@ Partial Public Class formstamm
             daDef1TarifZeitAusw = New OleDbDataAdapter(Lib_global.strsql, clsDbEPA.DBConnection1)
             daDef1TarifZeitAusw.Fill(dsStamm, "Def1TarifZeitAusw")
             ucbLZ.DataSource = dsStamm.Tables("Def1TarifZeitAusw")
-            ' TarifName is the value, so two time tariffs with the same name are indistinguishable
-            ' here.
-            ucbLZ.ValueMember = "TarifName"
+            ' The tariff number is the value, as fillTA sets it and the save reads it (ZeitTarifID).
+            ucbLZ.ValueMember = "IDTarifNr"
             ucbLZ.DisplayMember = "TarifName"
 
             '************************************************************************************************'

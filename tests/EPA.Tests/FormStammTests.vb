@@ -9,8 +9,12 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class FormStammTests
 
-    Friend Shared Function Oeffnen(ByVal intTab As Integer) As formstamm
+    ''' <summary>formstamm on a fresh database (changed first by the statements given), at a tab.</summary>
+    Friend Shared Function Oeffnen(ByVal intTab As Integer, ByVal ParamArray strSqls() As String) As formstamm
         TestDb.Frisch()
+        For Each strSql As String In strSqls
+            TestDb.Befehl(clsDbEPA.DBConnection1, strSql).ExecuteNonQuery()
+        Next
         Dim frm As New formstamm
         frm.Show()
         frm.tbctrlstamm.SelectedIndex = intTab
@@ -182,6 +186,20 @@ Public Class FormStammTests
             Rufe(frm, "ugrVerf_AfterRowsDeleted")
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor6Verfahren WHERE IDVerfahren = 2"))
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor6Teilarbeit WHERE IDVerfahren = 2"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Arbeitsverfahren_StepSavedUnchangedKeepsItsTimeTariff()
+        Dim frm As formstamm = Oeffnen(4, "INSERT INTO Def1TarifZeit VALUES (3, '2024-01-01', 'Fällen Schwachholz', 0, 1, 1, NULL, 1)",
+                                       "UPDATE Vor6Teilarbeit SET ZeitTarifID = 3 WHERE IDTeilarbeit = 1")
+        Try
+            ' felling shows its own tariff, not the first one of its kind, and keeps it
+            Assert.Equal("Fällen Schwachholz", frm.ucbLZ.Text)
+            Rufe(frm, "btnSavetbpgArbeit_Click")
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor6Teilarbeit WHERE IDVerfahren = 1 AND IDTeilarbeit = 1 AND ZeitTarifID = 3"))
         Finally
             frm.Close()
         End Try

@@ -51,7 +51,7 @@ Public Class InfragisticsTests
             ' felling is work by worker and saw minutes: only the tariff of that kind
             frm.ucbTA.Value = 10
             Assert.Equal(1, frm.ucbLZ.Rows.Count)
-            frm.ucbLZ.Value = "Fällen und Aufarbeiten motormanuell"
+            frm.ucbLZ.Value = 1
             Assert.Equal(5, frm.ucbArbeiter.Rows.Count)
             Assert.Equal(1, CInt(frm.ucbLEH.Value))
 
@@ -61,7 +61,7 @@ Public Class InfragisticsTests
             For Each zeile As UltraGridRow In frm.ucbLEH.Rows
                 Assert.Equal(-1, CInt(zeile.Cells("IDMotormanuell").Value))
             Next
-            frm.ucbLZ.Value = "Rücken mit Forwarder"
+            frm.ucbLZ.Value = 2
             Assert.Equal(3, frm.ucbArbeiter.Rows.Count)
             Assert.Equal(3, frm.ucbAnzahl.Rows.Count)
             For Each zeile As UltraGridRow In frm.ucbAnzahl.Rows
@@ -74,7 +74,7 @@ Public Class InfragisticsTests
             Assert.False(frm.ucbAnzahl.Visible)
 
             frm.ucbTA.Value = 10
-            frm.ucbLZ.Value = "Fällen und Aufarbeiten motormanuell"
+            frm.ucbLZ.Value = 1
             Assert.Equal(5, frm.ucbAnzahl.Rows.Count)
             ' time unit 1 is a manual one: count input
             Assert.Equal(1, CInt(frm.ucbLEH.Value))
