@@ -102,7 +102,7 @@ Partial Public Class formstamm
                     RowTA("ZeitESTLohn_EURh") = CType(ucbLohnEST.Text, Single)
                     RowTA("LNK_pz") = nudESTLNKPZ.Value
                 Else
-                    RowTA("ZeitESTLohn_EURh") = CType(ucbLohn.Value, Single)
+                    RowTA("ZeitESTLohn_EURh") = CType(ucbLohn.Text, Single)
                     RowTA("LNK_pz") = nudLNKPZ.Value
                 End If
                 RowTA("ESTSeilGarantieLohn_EURh") = uneGarantieLohn.Value

@@ -206,6 +206,20 @@ Public Class FormStammTests
     End Sub
 
     <Fact>
+    Public Sub Arbeitsverfahren_HourlyWagePickedIsStoredAsTheWage()
+        Dim frm As formstamm = Oeffnen(4)
+        Try
+            frm.ucbLohn.ActiveRow = frm.ucbLohn.Rows(1)
+            Rufe(frm, "btnSavetbpgArbeit_Click")
+            Assert.Equal(19.5F, CSng(TestDb.Befehl(clsDbEPA.DBConnection1, "SELECT ZeitESTLohn_EURh FROM Vor6Teilarbeit WHERE IDVerfahren = 1 AND IDTeilarbeit = 1").ExecuteScalar()))
+            Rufe(frm, "fillTA")
+            Assert.Equal(19.5F, CSng(frm.ucbLohn.Text))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Zurueck_ReenablesMenuItemAndCloses()
         Dim frm As formstamm = Oeffnen(0)
         EPA.My.MyProject.Forms.form1HE.StammdatenToolStripMenuItem.Enabled = False
