@@ -358,13 +358,15 @@ Partial Public Class formstamm
                 showsorti(CInt(ucbHKSSort.Value))
                 showlaeng(CInt(ucbHKSSort.ActiveRow.Cells("ZugBezGrID").Value)) 'Laengen u. laeZ nur beim 1. Aufruf referesh... passt dann
                 lblZugabe.Text = ucbHKSSort.ActiveRow.Cells("ZugabeBez").Text       'bezeichnunggH
+                ' An empty upper or next grade is loaded as Nothing, as the checks and the save take
+                ' an empty combo.
                 If ucbHKSSort.Value = 1 Then
                     ucbgutvSTH.Value = RowSorti.Item("GueteVonID")
-                    ucbgutbSTH.Value = RowSorti.Item("GueteBisID")
-                    ucbgutnSTH.Value = RowSorti.Item("NaechstAbschnittGute")
+                    ucbgutbSTH.Value = IIf(IsDBNull(RowSorti.Item("GueteBisID")), Nothing, RowSorti.Item("GueteBisID"))
+                    ucbgutnSTH.Value = IIf(IsDBNull(RowSorti.Item("NaechstAbschnittGute")), Nothing, RowSorti.Item("NaechstAbschnittGute"))
                 Else
                     ucbgutvIL.Value = RowSorti.Item("GueteVonID")
-                    ucbgutbIL.Value = RowSorti.Item("GueteBisID")
+                    ucbgutbIL.Value = IIf(IsDBNull(RowSorti.Item("GueteBisID")), Nothing, RowSorti.Item("GueteBisID"))
                 End If
                 ' Each assignment raises the CheckStateChanged handlers. This means the
                 ' Baumfallende/KranBaum exclusion and the diameter-group toggle also run while

@@ -107,6 +107,20 @@ Public Class FormStammTests
     End Sub
 
     <Fact>
+    Public Sub Sortimente_LotWithoutNextGradeChangedAndSaved()
+        Dim frm As formstamm = Oeffnen(2, "UPDATE Vor4Sortimente SET NaechstAbschnittGute = NULL WHERE IDSortiment = 1")
+        Try
+            frm.ucbSorti.Value = 1
+            Rufe(frm, "ucbSorti_AfterCloseUp")
+            frm.ucbeLMax.Value = 18
+            ChainHieb.OhneMsgBox(Sub() Rufe(frm, "btnsavetbpgbassort_Click"))
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor4Sortimente WHERE IDSortiment = 1 AND LaengeMax_m = 18 AND NaechstAbschnittGute IS NULL"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Gueten_BrowseNewGradeWithILAndCollectives_EditAndDelete()
         Dim frm As formstamm = Oeffnen(1)
         Try
