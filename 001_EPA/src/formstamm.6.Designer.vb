@@ -2179,7 +2179,7 @@ Partial Class formstamm
         ucolPreise0MwStpz.Header.Caption = "MwSt %"
         ucolPreise0EinheitErloesID.ValueList = Me.uddM5EHErl
         ucolPreise0EinheitErloesID.Header.Caption = "Einheit Erlös"
-        ucolPreise0IDSortiment.Hidden = True
+        ucolPreise0IDSortiment.Header.Caption = "Sortiment-ID"
         ucolPreise0ADRID.Hidden = True
         ucolPreise0WZUsed.Hidden = True
         ucolPreise0WZUsed.DefaultCellValue = False

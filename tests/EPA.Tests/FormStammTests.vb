@@ -107,6 +107,21 @@ Public Class FormStammTests
     End Sub
 
     <Fact>
+    Public Sub Holzpreise_NewPriceSavedWithTheSortimentEntered()
+        Dim frm As formstamm = Oeffnen(3)
+        Try
+            frm.ugrPreise.PerformAction(UltraGridAction.AppendRow)
+            frm.ugrPreise.ActiveRow.Cells("Sortiment").Value = "Buche Stammholz"
+            ' the ID of the Sortiment (as the Sortimente tab shows it) typed into its column
+            FormVorkTests.Tippen(frm.ugrPreise, frm.ugrPreise.Rows.Count - 1, "IDSortiment", "5")
+            frm.ugrPreise.ActiveRow = frm.ugrPreise.Rows(0)
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor5Holzpreise WHERE IDPreis = 5 AND IDSortiment = 5"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Sortimente_LotWithoutNextGradeChangedAndSaved()
         Dim frm As formstamm = Oeffnen(2, "UPDATE Vor4Sortimente SET NaechstAbschnittGute = NULL WHERE IDSortiment = 1")
         Try

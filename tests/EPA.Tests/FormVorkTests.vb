@@ -26,7 +26,7 @@ Public Class FormVorkTests
     End Function
 
     ''' <summary>The view of a grid's first band, focused as by a click into it.</summary>
-    Private Shared Function Ansicht(ByVal ugr As Windows.Forms.Control) As Windows.Forms.DataGridView
+    Friend Shared Function Ansicht(ByVal ugr As Windows.Forms.Control) As Windows.Forms.DataGridView
         Dim dgv As Windows.Forms.DataGridView = ugr.Controls.OfType(Of Windows.Forms.DataGridView)().First(Function(c) c.Dock = Windows.Forms.DockStyle.Fill)
         dgv.Focus()
         Return dgv
@@ -45,7 +45,7 @@ Public Class FormVorkTests
     End Sub
 
     ''' <summary>Text typed into a cell of a grid, still being edited.</summary>
-    Private Shared Sub Tippen(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer, ByVal strSpalte As String, ByVal strText As String)
+    Friend Shared Sub Tippen(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer, ByVal strSpalte As String, ByVal strText As String)
         Dim dgv As Windows.Forms.DataGridView = Ansicht(ugr)
         dgv.CurrentCell = dgv.Rows(intZeile).Cells.Cast(Of Windows.Forms.DataGridViewCell)().First(Function(c) c.OwningColumn.DataPropertyName = strSpalte)
         dgv.BeginEdit(True)
