@@ -9,8 +9,12 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class FormStammTests
 
-    Friend Shared Function Oeffnen(ByVal intTab As Integer) As formstamm
+    ''' <summary>formstamm on a fresh database (changed first by the statements given), at a tab.</summary>
+    Friend Shared Function Oeffnen(ByVal intTab As Integer, ByVal ParamArray strSqls() As String) As formstamm
         TestDb.Frisch()
+        For Each strSql As String In strSqls
+            TestDb.Befehl(clsDbEPA.DBConnection1, strSql).ExecuteNonQuery()
+        Next
         Dim frm As New formstamm
         frm.Show()
         frm.tbctrlstamm.SelectedIndex = intTab
@@ -74,11 +78,58 @@ Public Class FormStammTests
             Tabelle(frm, "Def1Forstamt").Rows.Add(dr)
             Rufe(frm, "ugrForst_AfterRowUpdate", frm.ugrForst, Nothing)
             Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Def1Forstamt WHERE IDHerkunft = 2 AND ForstamtName = 'Forstamt 2'"))
+            Tabelle(frm, "Def1Forstbetrieb").Rows.Add(2, 1, "Forstbetrieb 2")
+            Rufe(frm, "ugrForst_AfterRowUpdate", frm.ugrForst, Nothing)
             ' the start knows the default office, which the grid keeps from being deleted
             Assert.Equal(1, Lib_BELDETEC.intpbIDFHerkunft)
             dr.Delete()
             Rufe(frm, "ugrForst_AfterRowsDeleted")
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Def1Forstamt WHERE IDHerkunft = 2"))
+            ' its Forstbetriebe go along, so the next office 2 starts without them
+            Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Def1Forstbetrieb WHERE IDHerkunft = 2"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Holzpreise_DeletedPriceTakesItsClassPricesAndSurcharges()
+        Dim frm As formstamm = Oeffnen(3)
+        Try
+            Tabelle(frm, "Vor5Holzpreise").Select("IDPreis = 1")(0).Delete()
+            Rufe(frm, "ugrPreise_AfterRowsDeleted")
+            For Each strTabelle As String In {"Vor5Holzpreise", "Vor5KLPreise", "Vor5ZuAbschlag"}
+                Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM " & strTabelle & " WHERE IDPreis = 1"))
+            Next
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Holzpreise_NewPriceSavedWithTheSortimentEntered()
+        Dim frm As formstamm = Oeffnen(3)
+        Try
+            frm.ugrPreise.PerformAction(UltraGridAction.AppendRow)
+            frm.ugrPreise.ActiveRow.Cells("Sortiment").Value = "Buche Stammholz"
+            ' the ID of the Sortiment (as the Sortimente tab shows it) typed into its column
+            FormVorkTests.Tippen(frm.ugrPreise, frm.ugrPreise.Rows.Count - 1, "IDSortiment", "5")
+            frm.ugrPreise.ActiveRow = frm.ugrPreise.Rows(0)
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor5Holzpreise WHERE IDPreis = 5 AND IDSortiment = 5"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Sortimente_LotWithoutNextGradeChangedAndSaved()
+        Dim frm As formstamm = Oeffnen(2, "UPDATE Vor4Sortimente SET NaechstAbschnittGute = NULL WHERE IDSortiment = 1")
+        Try
+            frm.ucbSorti.Value = 1
+            Rufe(frm, "ucbSorti_AfterCloseUp")
+            frm.ucbeLMax.Value = 18
+            ChainHieb.OhneMsgBox(Sub() Rufe(frm, "btnsavetbpgbassort_Click"))
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor4Sortimente WHERE IDSortiment = 1 AND LaengeMax_m = 18 AND NaechstAbschnittGute IS NULL"))
         Finally
             frm.Close()
         End Try
@@ -164,6 +215,34 @@ Public Class FormStammTests
             Rufe(frm, "ugrVerf_AfterRowsDeleted")
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor6Verfahren WHERE IDVerfahren = 2"))
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor6Teilarbeit WHERE IDVerfahren = 2"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Arbeitsverfahren_StepSavedUnchangedKeepsItsTimeTariff()
+        Dim frm As formstamm = Oeffnen(4, "INSERT INTO Def1TarifZeit VALUES (3, '2024-01-01', 'Fällen Schwachholz', 0, 1, 1, NULL, 1)",
+                                       "UPDATE Vor6Teilarbeit SET ZeitTarifID = 3 WHERE IDTeilarbeit = 1")
+        Try
+            ' felling shows its own tariff, not the first one of its kind, and keeps it
+            Assert.Equal("Fällen Schwachholz", frm.ucbLZ.Text)
+            Rufe(frm, "btnSavetbpgArbeit_Click")
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor6Teilarbeit WHERE IDVerfahren = 1 AND IDTeilarbeit = 1 AND ZeitTarifID = 3"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Arbeitsverfahren_HourlyWagePickedIsStoredAsTheWage()
+        Dim frm As formstamm = Oeffnen(4)
+        Try
+            frm.ucbLohn.ActiveRow = frm.ucbLohn.Rows(1)
+            Rufe(frm, "btnSavetbpgArbeit_Click")
+            Assert.Equal(19.5F, CSng(TestDb.Befehl(clsDbEPA.DBConnection1, "SELECT ZeitESTLohn_EURh FROM Vor6Teilarbeit WHERE IDVerfahren = 1 AND IDTeilarbeit = 1").ExecuteScalar()))
+            Rufe(frm, "fillTA")
+            Assert.Equal(19.5F, CSng(frm.ucbLohn.Text))
         Finally
             frm.Close()
         End Try

@@ -48,16 +48,20 @@ Public Class InfragisticsTests
     Public Sub Teilarbeit_BietetZeittarife_TarifFiltertArbeiterUndAnzahl()
         Dim frm As formstamm = FormStammTests.Oeffnen(4)
         Try
-            ' forwarding is not motor-manual work: only the tariff without motor-manual work
-            frm.ucbTA.Value = 50
+            ' felling is work by worker and saw minutes: only the tariff of that kind
+            frm.ucbTA.Value = 10
             Assert.Equal(1, frm.ucbLZ.Rows.Count)
-            frm.ucbLZ.Value = "Fällen und Aufarbeiten motormanuell"
+            frm.ucbLZ.Value = 1
             Assert.Equal(5, frm.ucbArbeiter.Rows.Count)
             Assert.Equal(1, CInt(frm.ucbLEH.Value))
 
-            frm.ucbTA.Value = 10
+            ' forwarding is machine work: the machine tariff and the machine units
+            frm.ucbTA.Value = 50
             Assert.Equal(1, frm.ucbLZ.Rows.Count)
-            frm.ucbLZ.Value = "Rücken mit Forwarder"
+            For Each zeile As UltraGridRow In frm.ucbLEH.Rows
+                Assert.Equal(-1, CInt(zeile.Cells("IDMotormanuell").Value))
+            Next
+            frm.ucbLZ.Value = 2
             Assert.Equal(3, frm.ucbArbeiter.Rows.Count)
             Assert.Equal(3, frm.ucbAnzahl.Rows.Count)
             For Each zeile As UltraGridRow In frm.ucbAnzahl.Rows
@@ -69,8 +73,8 @@ Public Class InfragisticsTests
             Assert.True(frm.ucbArbeiter.Visible)
             Assert.False(frm.ucbAnzahl.Visible)
 
-            frm.ucbTA.Value = 50
-            frm.ucbLZ.Value = "Fällen und Aufarbeiten motormanuell"
+            frm.ucbTA.Value = 10
+            frm.ucbLZ.Value = 1
             Assert.Equal(5, frm.ucbAnzahl.Rows.Count)
             ' time unit 1 is a manual one: count input
             Assert.Equal(1, CInt(frm.ucbLEH.Value))
