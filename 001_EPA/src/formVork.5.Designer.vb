@@ -1257,6 +1257,7 @@ Partial Class formVork
         Me.ucbKoll.Location = New System.Drawing.Point(128, 48)
         Me.ucbKoll.Name = "ucbKoll"
         Me.ucbKoll.Size = New System.Drawing.Size(50, 22)
+        Me.ucbKoll.SyncWithCurrencyManager = True
         Me.ucbKoll.TabIndex = 22
         Me.ucbKoll.Visible = False
         '

@@ -68,8 +68,8 @@ Partial Public Class formstamm
             dcbBA = New OleDbCommandBuilder(dauddBA)
             dauddBA.Fill(dsStamm, "DefBaZu")
             ' The five controls share one DataTable. The three ucb combos with
-            ' SyncWithCurrencyManager follow the same CurrencyManager, so a selection in one of
-            ' them moves the others too.
+            ' SyncWithCurrencyManager set its CurrencyManager's position to the row they take; a
+            ' position moved by another control leaves them as they are.
             uddBa.DataSource = dsStamm.Tables("DefBaZu")
             uddBa.ValueMember = "IDBa"
             uddBa.DisplayMember = "Baumart"
@@ -177,8 +177,7 @@ Partial Public Class formstamm
 
             'Zwei Customcolumns "Guete1" & "Guete2" (Baumstamm) 
             daGutQual.Fill(dsStamm, "DefM3GueteQual2")
-            ' ucbgutQualn is bound to the same table as ucbGutQual, not to DefM3GueteQual2, so the
-            ' two combos share one position.
+            ' ucbgutQualn is bound to the same table as ucbGutQual, not to DefM3GueteQual2.
             ucbgutQualn.DataSource = dsStamm.Tables("DefM3GueteQual")
             ucbgutQualn.SyncWithCurrencyManager = True   'Auf true setzen, damit CurrencyManager steht
             ucbgutQualn.ValueMember = "IDGQual"

@@ -334,14 +334,10 @@ Namespace Infragistics.Win.UltraWinGrid
                 Eintraege(m_liste.Zeilen())
                 Dim cm As CurrencyManager = If(SyncWithCurrencyManager, m_liste.Layout.Manager(m_liste.Layout.BandListe()(0)), Nothing)
                 If cm IsNot m_sync Then
-                    If m_sync IsNot Nothing Then
-                        RemoveHandler m_sync.PositionChanged, AddressOf SyncPosition
-                        RemoveHandler m_sync.CurrentChanged, AddressOf SyncPosition
-                    End If
+                    If m_sync IsNot Nothing Then RemoveHandler m_sync.ItemChanged, AddressOf SyncPosition
                     m_sync = cm
                     If m_sync IsNot Nothing Then
-                        AddHandler m_sync.PositionChanged, AddressOf SyncPosition
-                        AddHandler m_sync.CurrentChanged, AddressOf SyncPosition
+                        AddHandler m_sync.ItemChanged, AddressOf SyncPosition
                         neu = True
                     End If
                 End If
@@ -353,8 +349,10 @@ Namespace Infragistics.Win.UltraWinGrid
             If neu Then SyncPosition(m_sync, EventArgs.Empty)
         End Sub
 
-        ''' <summary>With SyncWithCurrencyManager the combo follows the current row of the list it is
-        ''' bound to (also when the list is filled anew); an empty list leaves it without a value.</summary>
+        ''' <summary>With SyncWithCurrencyManager the combo takes the current row of the list it is
+        ''' bound to when it is joined to it and when the list changes (filled anew, the rows of another
+        ''' parent); an empty list leaves it without a value. A position another control moves leaves
+        ''' it alone (formstamm's entry combos for a new grade share their lists with the grid's).</summary>
         Private Sub SyncPosition(ByVal sender As Object, ByVal e As EventArgs)
             If m_intern > 0 Then Return
             If m_sync.Position < 0 OrElse m_sync.Position >= m_sync.Count Then

@@ -29,6 +29,14 @@ Public Class FormStammTests
         Return ds.Tables(strName)
     End Function
 
+    ''' <summary>Neu on the grades tab, species and quality chosen in the entry combos.</summary>
+    Private Shared Sub NeueGuete(ByVal frm As formstamm, ByVal intBA As Integer, ByVal intQual As Integer)
+        Rufe(frm, "btnNewtbpgbasgut_Click")
+        frm.ucbgutban.Value = intBA
+        frm.ucbgutQualn.Value = intQual
+        Rufe(frm, "ucbgutQualn_AfterCloseUp")
+    End Sub
+
     Private Shared Function Anzahl(ByVal strSql As String, ParamArray werte() As Object) As Integer
         Return CInt(TestDb.Befehl(clsDbEPA.DBConnection1, strSql, werte).ExecuteScalar())
     End Function
@@ -132,6 +140,25 @@ Public Class FormStammTests
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor3GueteQualBA WHERE IDHerkunft = 0 AND IDBa = 1 AND IDGQual = 1"))
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Vor3GueteIL WHERE IDBa = 1 AND IDGQual = 1"))
             Assert.Equal(0, Anzahl(strStamm))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Gueten_NewGradeRefused_RetryKeepsSpeciesAndQuality()
+        Dim frm As formstamm = Oeffnen(1)
+        Try
+            ' Tanne/schlecht, collective 2 without its first grade: refused, while the grid shows Fichte/normal
+            NeueGuete(frm, 2, 4)
+            frm.ucbePr2.Value = 30
+            ChainHieb.OhneMsgBox(Sub() Rufe(frm, "btnIL_Click"), "Bitte geben Sie eine Güteklasse ein")
+            Assert.Equal(2, CInt(frm.ucbgutban.Value))
+            Assert.Equal(4, CInt(frm.ucbgutQualn.Value))
+            frm.ucbgut21.Value = 3
+            Rufe(frm, "btnIL_Click")
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor3GueteStamm WHERE IDBa = 2 AND IDGQual = 4 AND IDBHD = 999 AND IDGueteKoll = 2 AND GueteID1 = 3"))
+            Assert.Equal(2, Anzahl("SELECT COUNT(*) FROM Vor3GueteStamm WHERE IDBa = 1 AND IDGQual = 3 AND IDBHD = 999"))
         Finally
             frm.Close()
         End Try

@@ -198,6 +198,17 @@ Public Class FormVorkTests
     End Sub
 
     <Fact>
+    Public Sub BHD_KollektivZeigtSeinenNamen()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen()
+                HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 1, 2, 3)
+                Assert.Equal("Z-Bäume", frmVork.lblKolltext.Text)
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Guete_AusVorgabenBearbeitenUndSpeichern()
         ChainHieb.OhneMsgBox(Sub()
             ' a model harvest: the tab change checks the entries and runs no calculation
