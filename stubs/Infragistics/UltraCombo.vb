@@ -387,9 +387,20 @@ Namespace Infragistics.Win.UltraWinGrid
             WertSetzen(m_liste.Wert(z), z, False)
         End Sub
 
-        ''' <summary>Typed text picks the row that shows it; other text becomes the value.</summary>
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
+            TextUebernehmen()
+        End Sub
+
+        ''' <summary>Mono raises no TextChanged for a letter typed where the text becomes that of the row
+        ''' the box showed last (an emptied box keeps it inside); TextUpdate comes with every letter.</summary>
+        Protected Overrides Sub OnTextUpdate(ByVal e As EventArgs)
+            MyBase.OnTextUpdate(e)
+            TextUebernehmen()
+        End Sub
+
+        ''' <summary>Typed text picks the row that shows it; other text becomes the value.</summary>
+        Private Sub TextUebernehmen()
             If m_intern > 0 OrElse (m_liste.Aktiv IsNot Nothing AndAlso m_liste.Anzeige(m_liste.Aktiv) = Text) Then Return
             Dim z As UltraGridRow = m_liste.ZeileMitText(Text)
             If z IsNot Nothing Then

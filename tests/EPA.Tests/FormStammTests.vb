@@ -29,6 +29,13 @@ Public Class FormStammTests
         Return ds.Tables(strName)
     End Function
 
+    ''' <summary>Text typed into a control letter by letter, as the keyboard sends it (WM_CHAR).</summary>
+    Private Shared Sub Tippen(ByVal ctl As Control, ByVal strText As String)
+        For Each c As Char In strText
+            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {Message.Create(ctl.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+        Next
+    End Sub
+
     ''' <summary>Neu on the grades tab, species and quality chosen in the entry combos.</summary>
     Private Shared Sub NeueGuete(ByVal frm As formstamm, ByVal intBA As Integer, ByVal intQual As Integer)
         Rufe(frm, "btnNewtbpgbasgut_Click")
@@ -159,6 +166,21 @@ Public Class FormStammTests
             Rufe(frm, "btnIL_Click")
             Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor3GueteStamm WHERE IDBa = 2 AND IDGQual = 4 AND IDBHD = 999 AND IDGueteKoll = 2 AND GueteID1 = 3"))
             Assert.Equal(2, Anzahl("SELECT COUNT(*) FROM Vor3GueteStamm WHERE IDBa = 1 AND IDGQual = 3 AND IDBHD = 999"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Gueten_GradeTypedIntoNewGrade_Saved()
+        Dim frm As formstamm = Oeffnen(1)
+        Try
+            ' Güte 2 of collective 1 showed C (Fichte/normal); the new grade empties it, C typed in again is stored
+            NeueGuete(frm, 2, 4)
+            frm.ucbePr1.Value = 100
+            Tippen(frm.ucbgut12, "C")
+            Rufe(frm, "btnIL_Click")
+            Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor3GueteStamm WHERE IDBa = 2 AND IDGQual = 4 AND IDGueteKoll = 1 AND GueteID2 = 3"))
         Finally
             frm.Close()
         End Try
