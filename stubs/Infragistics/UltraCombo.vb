@@ -1,7 +1,7 @@
 ' Stands in for Infragistics (namespace Infragistics.Win.UltraWinGrid): UltraCombo, a WinForms
 ' ComboBox over a bound list, and UltraDropDown, the list a grid column shows its values from.
-' Both show the DisplayMember and hold the ValueMember; the column filters of band 0 filter the
-' list.
+' Both show the DisplayMember (the combo's drop-down list the visible columns of band 0) and hold
+' the ValueMember; the column filters of band 0 filter the list.
 Namespace Infragistics.Win.UltraWinGrid
 
     ''' <summary>The bound list of a combo or drop-down: rows, values and display texts.</summary>
@@ -190,10 +190,13 @@ Namespace Infragistics.Win.UltraWinGrid
         Private m_zeilen As New List(Of UltraGridRow)
         Private m_intern As Integer
         Private m_sync As CurrencyManager
+        ' the band's visible columns the drop-down list shows, with the x where each begins
+        Private ReadOnly m_spalten As New List(Of KeyValuePair(Of String, Integer))
 
         Public Sub New()
             m_liste = New ListenModell(Me, AddressOf Fuellen)
             Bindung.Anpassen(Me)
+            DrawMode = DrawMode.OwnerDrawFixed
         End Sub
 
         Public ReadOnly Property DisplayLayout As UltraGridLayout
@@ -324,6 +327,43 @@ Namespace Infragistics.Win.UltraWinGrid
                 Items.Add(m_liste.Anzeige(z))
             Next
             EndUpdate()
+            ' the visible columns in their order (VisiblePosition, else the table's), each as wide as its texts
+            Dim band As UltraGridBand = m_liste.Layout.BandListe()(0)
+            Dim reihe As New List(Of KeyValuePair(Of Integer, UltraGridColumn))
+            For Each s As UltraGridColumn In band.Columns.Liste
+                If Not s.Hidden AndAlso band.Tabelle IsNot Nothing AndAlso band.Tabelle.Columns.Contains(s.Key) Then
+                    reihe.Add(New KeyValuePair(Of Integer, UltraGridColumn)(If(s.Header.VisiblePosition < 0, 1000, s.Header.VisiblePosition) * 1000 + reihe.Count, s))
+                End If
+            Next
+            reihe.Sort(Function(a, b) a.Key.CompareTo(b.Key))
+            m_spalten.Clear()
+            Dim x As Integer = 0
+            For Each k As KeyValuePair(Of Integer, UltraGridColumn) In reihe
+                m_spalten.Add(New KeyValuePair(Of String, Integer)(k.Value.Key, x))
+                Dim breite As Integer = 0
+                For Each z As UltraGridRow In m_zeilen
+                    breite = Math.Max(breite, TextRenderer.MeasureText(z.Cells(k.Value.Key).Text, Font).Width)
+                Next
+                x += breite + 6
+            Next
+            DropDownWidth = Math.Max(Width, x)
+        End Sub
+
+        ''' <summary>The drop-down list shows the visible columns of each row side by side, the edit
+        ''' portion the row's display text.</summary>
+        Protected Overrides Sub OnDrawItem(ByVal e As DrawItemEventArgs)
+            e.DrawBackground()
+            If e.Index >= 0 AndAlso e.Index < Items.Count Then
+                If (e.State And DrawItemState.ComboBoxEdit) <> 0 OrElse m_spalten.Count = 0 OrElse e.Index >= m_zeilen.Count Then
+                    TextRenderer.DrawText(e.Graphics, CStr(Items(e.Index)), e.Font, e.Bounds, e.ForeColor, TextFormatFlags.VerticalCenter)
+                Else
+                    For Each k As KeyValuePair(Of String, Integer) In m_spalten
+                        TextRenderer.DrawText(e.Graphics, m_zeilen(e.Index).Cells(k.Key).Text, e.Font, New Point(e.Bounds.X + k.Value, e.Bounds.Y), e.ForeColor)
+                    Next
+                End If
+            End If
+            e.DrawFocusRectangle()
+            MyBase.OnDrawItem(e)
         End Sub
 
         ''' <summary>Fills the list from the bound, filtered rows and finds the value's row in it again.</summary>
