@@ -554,8 +554,8 @@ Partial Public Class formstamm
             daZuAbschlag.Fill(dsStamm, "Vor5ZuAbschlag")
 
             ' Without constraints, KL prices and surcharges may reference IDPreis values that are
-            ' missing from Vor5Holzpreise. Removing a price row does not remove its child rows in
-            ' the dataset.
+            ' missing from Vor5Holzpreise. Removing a price row leaves its child rows in the dataset
+            ' until the delete is saved; they are then read anew from the database, which deleted them.
             myDataRelation = dsStamm.Relations.Add("PreisKL", _
                                                     dsStamm.Tables("Vor5Holzpreise").Columns("IDPreis"), _
                                                     dsStamm.Tables("Vor5KLPreise").Columns("IDPreis"), False)

@@ -320,6 +320,12 @@ Partial Public Class formstamm
             daKLpreis.Update(dsStamm, "Vor5KLPreise")
 
             daHolzpreis.Update(dsStamm, "Vor5Holzpreise")
+            ' The database deleted the price's class prices and surcharges with it; they are read
+            ' anew, so a new price with the same number does not show them.
+            dsStamm.Tables("Vor5KLPreise").Clear()
+            daKLpreis.Fill(dsStamm, "Vor5KLPreise")
+            dsStamm.Tables("Vor5ZuAbschlag").Clear()
+            daZuAbschlag.Fill(dsStamm, "Vor5ZuAbschlag")
         Catch ex As Exception
 
 

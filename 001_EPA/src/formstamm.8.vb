@@ -21,6 +21,10 @@ Partial Public Class formstamm
             ' business save succeeded, RejectChanges cannot undo those business rows. Only edits
             ' not yet written are rolled back.
             Me.daDef1Forstamt.Update(dsStamm, "Def1Forstamt")
+            ' The database deleted the office's businesses with it; they are read anew, so a new
+            ' office with the same number does not show them.
+            Me.dsStamm.Tables("Def1Forstbetrieb").Clear()
+            Me.daDef1Forstbetrieb.Fill(dsStamm, "Def1Forstbetrieb")
         Catch ex As Exception
             MsgBox(ex.Message)
             Me.dsStamm.Tables("Def1Forstbetrieb").RejectChanges()

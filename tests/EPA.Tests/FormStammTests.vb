@@ -87,6 +87,9 @@ Public Class FormStammTests
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Def1Forstamt WHERE IDHerkunft = 2"))
             ' its Forstbetriebe go along, so the next office 2 starts without them
             Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM Def1Forstbetrieb WHERE IDHerkunft = 2"))
+            frm.ugrForst.PerformAction(UltraGridAction.AppendRow)
+            Assert.Equal(2, CInt(frm.ugrForst.ActiveRow.Cells("IDHerkunft").Value))
+            Assert.Equal(0, frm.ugrForst.ActiveRow.ChildBands("ForstamtBetrieb").Rows.Count)
         Finally
             frm.Close()
         End Try
@@ -94,13 +97,19 @@ Public Class FormStammTests
 
     <Fact>
     Public Sub Holzpreise_DeletedPriceTakesItsClassPricesAndSurcharges()
-        Dim frm As formstamm = Oeffnen(3)
+        ' the last price gets a class price and a surcharge
+        Dim frm As formstamm = Oeffnen(3, "INSERT INTO Vor5KLPreise VALUES (4, 1, 50)", "INSERT INTO Vor5ZuAbschlag VALUES (4, 3, -5)")
         Try
-            Tabelle(frm, "Vor5Holzpreise").Select("IDPreis = 1")(0).Delete()
+            Tabelle(frm, "Vor5Holzpreise").Select("IDPreis = 4")(0).Delete()
             Rufe(frm, "ugrPreise_AfterRowsDeleted")
             For Each strTabelle As String In {"Vor5Holzpreise", "Vor5KLPreise", "Vor5ZuAbschlag"}
-                Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM " & strTabelle & " WHERE IDPreis = 1"))
+                Assert.Equal(0, Anzahl("SELECT COUNT(*) FROM " & strTabelle & " WHERE IDPreis = 4"))
             Next
+            ' the next new price takes number 4 again and shows none of them
+            frm.ugrPreise.PerformAction(UltraGridAction.AppendRow)
+            Assert.Equal(4, CInt(frm.ugrPreise.ActiveRow.Cells("IDPreis").Value))
+            Assert.Equal(0, frm.ugrPreise.ActiveRow.ChildBands("PreisKL").Rows.Count)
+            Assert.Equal(0, frm.ugrPreise.ActiveRow.ChildBands("PreisZuAb").Rows.Count)
         Finally
             frm.Close()
         End Try
