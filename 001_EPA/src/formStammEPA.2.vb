@@ -16,4 +16,43 @@ Partial Class formStammEPA
         Next
     End Sub
 
+
+    ''' <summary>
+    ''' Mono's lookup list opens on its first entry and, when the edit ends, parses the shown name
+    ''' as the key, which fails and kept the cell in edit mode. The list opens on the cell's entry,
+    ''' the entry picked writes its key to the row, and the edit ends when the list closes.
+    ''' </summary>
+    Private Sub dgvEHDef_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgvEHDef.EditingControlShowing
+        Dim cbxLookup As ComboBox = TryCast(e.Control, ComboBox)
+        If cbxLookup Is Nothing Then Exit Sub
+        If IsDBNull(dgvEHDef.CurrentCell.Value) Then cbxLookup.SelectedIndex = -1 Else cbxLookup.SelectedValue = dgvEHDef.CurrentCell.Value
+        AddHandler cbxLookup.SelectionChangeCommitted, AddressOf LookupGewaehlt
+        AddHandler cbxLookup.DropDownClosed, AddressOf LookupGeschlossen
+    End Sub
+
+    Private Sub LookupGewaehlt(ByVal sender As Object, ByVal e As EventArgs)
+        Dim cbxLookup As ComboBox = CType(sender, ComboBox)
+        If cbxLookup.SelectedValue IsNot Nothing Then dgvEHDef.CurrentCell.Value = cbxLookup.SelectedValue
+    End Sub
+
+    Private Sub LookupGeschlossen(ByVal sender As Object, ByVal e As EventArgs)
+        BeginInvoke(New MethodInvoker(AddressOf LookupEnde))
+    End Sub
+
+    Private Sub LookupEnde()
+        dgvEHDef.CancelEdit()
+        dgvEHDef.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' A lookup changed by keyboard alone (F2, arrow keys) fails the same parse when the cursor
+    ''' moves on: its entry is written here and the edit ends (the key or click that moved on is
+    ''' spent on it).
+    ''' </summary>
+    Private Sub dgvEHDef_DataErrorLookup(ByVal sender As Object, ByVal e As DataGridViewDataErrorEventArgs) Handles dgvEHDef.DataError
+        If (e.Context And DataGridViewDataErrorContexts.Commit) = 0 OrElse Not TypeOf dgvEHDef.EditingControl Is ComboBox Then Exit Sub
+        LookupGewaehlt(dgvEHDef.EditingControl, e)
+        LookupEnde()
+    End Sub
+
 End Class

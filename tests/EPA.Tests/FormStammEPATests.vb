@@ -1,7 +1,40 @@
+Imports System.Reflection
+
 Public Class FormStammEPATests
 
     Private Shared Function Tabelle(ByVal frm As formStammEPA) As DataTable
         Return CType(CType(frm.dgvEHDef.DataSource, BindingSource).DataSource, DataTable)
+    End Function
+
+    ''' <summary>A click into a cell (a row header for column -1), as a mouse button press reaches the grid.</summary>
+    Private Shared Sub Klicken(ByVal dgv As DataGridView, ByVal intZeile As Integer, ByVal intSpalte As Integer)
+        Dim rect As Drawing.Rectangle = If(intSpalte < 0, dgv.GetRowDisplayRectangle(intZeile, False), dgv.GetCellDisplayRectangle(intSpalte, intZeile, False))
+        Dim mea As New MouseEventArgs(MouseButtons.Left, 1, rect.X + 5, rect.Y + 5, 0)
+        GetType(Control).GetMethod("Select", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(Boolean), GetType(Boolean)}, Nothing).Invoke(dgv, {True, True})
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, {mea})
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, {mea})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Two clicks into a cell: the second edits it (and opens a lookup's list).</summary>
+    Private Shared Sub Bearbeiten(ByVal dgv As DataGridView, ByVal intZeile As Integer, ByVal intSpalte As Integer)
+        Klicken(dgv, intZeile, intSpalte)
+        Klicken(dgv, intZeile, intSpalte)
+    End Sub
+
+    ''' <summary>A key pressed: the grid gets it only while it (or its edit box) has the keyboard focus.</summary>
+    Private Shared Sub Taste(ByVal dgv As DataGridView, ByVal taste As Keys)
+        If dgv.ContainsFocus Then GetType(DataGridView).GetMethod("ProcessDataGridViewKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, {New KeyEventArgs(taste)})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The form on fresh databases, showing the table EHDefHiebskennung.</summary>
+    Private Shared Function Hiebskennungen() As formStammEPA
+        TestDb.Frisch()
+        Dim frm As New formStammEPA
+        frm.Show()
+        frm.optEHDefHiebskennung.Checked = True
+        Return frm
     End Function
 
     <Fact>
@@ -23,10 +56,7 @@ Public Class FormStammEPATests
 
     <Fact>
     Public Sub Save_WritesAddedChangedAndDeletedRows()
-        TestDb.Frisch()
-        Using frm As New formStammEPA
-            frm.Show()
-            frm.optEHDefHiebskennung.Checked = True
+        Using frm As formStammEPA = Hiebskennungen()
             Dim dt As DataTable = Tabelle(frm)
             Dim intAnzahl As Integer = dt.Rows.Count
             Dim rowNeu As DataRow = dt.NewRow()
@@ -44,6 +74,34 @@ Public Class FormStammEPATests
             Assert.Equal("815", dtDb.Rows.Find(objGeaendert)("Hiebskennung").ToString())
             Assert.Null(dtDb.Rows.Find(objGeloescht))
             Assert.Equal(intAnzahl, dtDb.Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Lookup_PickedFromTheListOrByKeys_IsSavedAndTheCursorMovesOn()
+        Using frm As formStammEPA = Hiebskennungen()
+            Dim dgv As DataGridView = frm.dgvEHDef
+            Dim intBHT As Integer = dgv.Columns("colbxBHT").Index
+            Bearbeiten(dgv, 10, intBHT)
+            Dim cbx As ComboBox = CType(dgv.EditingControl, ComboBox)
+            Assert.Equal(dgv.CurrentCell.Value, cbx.SelectedValue)
+            ' the list's entry Altdurchforstung picked, as its mouse click picks it
+            cbx.SelectedValue = 3S
+            GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(cbx, {EventArgs.Empty})
+            cbx.DroppedDown = False
+            Application.DoEvents()
+            Klicken(dgv, 2, 1)
+            Assert.Equal(2, dgv.CurrentCell.RowIndex)
+            ' by keyboard alone: F2, Down in the list, Tab (the first Tab ends the edit, the second moves on)
+            Klicken(dgv, 11, intBHT)
+            Taste(dgv, Keys.F2)
+            GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv.EditingControl, {New KeyEventArgs(Keys.Down)})
+            Taste(dgv, Keys.Tab)
+            Taste(dgv, Keys.Tab)
+            Assert.Equal(intBHT + 1, dgv.CurrentCell.ColumnIndex)
+            frm.btnSpeichern.PerformClick()
+            Assert.Equal(3S, clsDataEPA.GetDefHiebKennung().Rows.Find(31S)("BHTID"))
+            Assert.Equal(3S, clsDataEPA.GetDefHiebKennung().Rows.Find(32S)("BHTID"))
         End Using
     End Sub
 
