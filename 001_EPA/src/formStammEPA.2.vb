@@ -55,4 +55,12 @@ Partial Class formStammEPA
         LookupEnde()
     End Sub
 
+    ''' <summary>
+    ''' Mono's grid gives up the keyboard when it drops the edit box that held it (an edit left by
+    ''' Escape): Delete and the arrow keys went nowhere. A click into the grid takes it back.
+    ''' </summary>
+    Private Sub dgvEHDef_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles dgvEHDef.MouseDown
+        If Not dgvEHDef.ContainsFocus Then dgvEHDef.Focus()
+    End Sub
+
 End Class

@@ -106,6 +106,20 @@ Public Class FormStammEPATests
     End Sub
 
     <Fact>
+    Public Sub Delete_AfterAnEditLeftByEscape_RemovesTheRow()
+        Using frm As formStammEPA = Hiebskennungen()
+            Dim dgv As DataGridView = frm.dgvEHDef
+            Bearbeiten(dgv, 0, 1)
+            Taste(dgv, Keys.Escape)
+            Klicken(dgv, 2, 1)
+            Klicken(dgv, 2, -1)
+            Taste(dgv, Keys.Delete)
+            frm.btnSpeichern.PerformClick()
+            Assert.Null(clsDataEPA.GetDefHiebKennung().Rows.Find(13S))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Zurueck_WithoutEdits_ClosesAndEnablesTheMenu()
         TestDb.Frisch()
         Global.EPA.My.MyProject.Forms.form1HE.StammdatenToolStripMenuItem.Enabled = False
