@@ -63,4 +63,49 @@ Partial Class formStammEPA
         If Not dgvEHDef.ContainsFocus Then dgvEHDef.Focus()
     End Sub
 
+    ''' <summary>
+    ''' Mono's own add row goes wrong with a bound table: it commits an empty row at once and then
+    ''' loses cells (an error on the next click, Tab or table change). Entering the add row adds a row
+    ''' to the table here instead, with the next free key; the add row comes back once the cursor
+    ''' has left the new row, or another table is shown.
+    ''' </summary>
+    Private drvNeu As DataRowView
+
+    Private Sub dgvEHDef_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles dgvEHDef.DataBindingComplete
+        drvNeu = Nothing
+        dgvEHDef.AllowUserToAddRows = True
+        AddHandler CType(CType(dgvEHDef.DataSource, BindingSource).DataSource, DataTable).TableNewRow, AddressOf NeueZeile
+    End Sub
+
+    Private Sub NeueZeile(ByVal sender As Object, ByVal e As DataTableNewRowEventArgs)
+        Dim colKey As DataColumn = e.Row.Table.PrimaryKey(0)
+        Dim objMax As Object = e.Row.Table.Compute("MAX(" & colKey.ColumnName & ")", "")
+        e.Row(colKey) = If(IsDBNull(objMax), 0, CInt(objMax)) + 1
+    End Sub
+
+    Private Sub dgvEHDef_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvEHDef.CellEnter
+        Dim bsTabelle As BindingSource = CType(dgvEHDef.DataSource, BindingSource)
+        If e.RowIndex = dgvEHDef.NewRowIndex Then
+            dgvEHDef.AllowUserToAddRows = False
+            drvNeu = CType(bsTabelle.AddNew(), DataRowView)
+            bsTabelle.Position = bsTabelle.Count - 1
+        ElseIf drvNeu IsNot Nothing AndAlso e.RowIndex <> bsTabelle.IndexOf(drvNeu) Then
+            BeginInvoke(New MethodInvoker(AddressOf NeueZeileErlauben))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Mono's grid shows the written new row twice, so the rows are made anew from the table. A new
+    ''' row left with nothing but its key is dropped, as the add row drops it.
+    ''' </summary>
+    Private Sub NeueZeileErlauben()
+        If drvNeu Is Nothing Then Exit Sub
+        If drvNeu.Row.RowState = DataRowState.Added AndAlso Array.FindAll(drvNeu.Row.ItemArray, Function(o) Not IsDBNull(o)).Length = 1 Then drvNeu.Delete()
+        drvNeu = Nothing
+        Dim intSpalte As Integer = dgvEHDef.CurrentCell.ColumnIndex
+        dgvEHDef.AllowUserToAddRows = True
+        CType(dgvEHDef.DataSource, BindingSource).ResetBindings(False)
+        dgvEHDef.CurrentCell = dgvEHDef.CurrentRow.Cells(intSpalte)
+    End Sub
+
 End Class

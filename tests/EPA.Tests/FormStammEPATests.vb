@@ -120,6 +120,20 @@ Public Class FormStammEPATests
     End Sub
 
     <Fact>
+    Public Sub AddRow_TypedInto_IsSavedWithTheNextKey_AndTheAddRowComesBack()
+        Using frm As formStammEPA = Hiebskennungen()
+            Dim dgv As DataGridView = frm.dgvEHDef
+            Klicken(dgv, dgv.NewRowIndex, 0)
+            Bearbeiten(dgv, dgv.CurrentCell.RowIndex, 1)
+            dgv.EditingControl.Text = "4711"
+            Klicken(dgv, 2, 1)
+            frm.btnSpeichern.PerformClick()
+            Assert.Equal("4711", clsDataEPA.GetDefHiebKennung().Rows.Find(36S)("Hiebskennung").ToString())
+            Assert.Equal(Tabelle(frm).Rows.Count, dgv.NewRowIndex)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Zurueck_WithoutEdits_ClosesAndEnablesTheMenu()
         TestDb.Frisch()
         Global.EPA.My.MyProject.Forms.form1HE.StammdatenToolStripMenuItem.Enabled = False
