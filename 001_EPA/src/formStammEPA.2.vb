@@ -16,4 +16,96 @@ Partial Class formStammEPA
         Next
     End Sub
 
+
+    ''' <summary>
+    ''' Mono's lookup list opens on its first entry and, when the edit ends, parses the shown name
+    ''' as the key, which fails and kept the cell in edit mode. The list opens on the cell's entry,
+    ''' the entry picked writes its key to the row, and the edit ends when the list closes.
+    ''' </summary>
+    Private Sub dgvEHDef_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgvEHDef.EditingControlShowing
+        Dim cbxLookup As ComboBox = TryCast(e.Control, ComboBox)
+        If cbxLookup Is Nothing Then Exit Sub
+        If IsDBNull(dgvEHDef.CurrentCell.Value) Then cbxLookup.SelectedIndex = -1 Else cbxLookup.SelectedValue = dgvEHDef.CurrentCell.Value
+        AddHandler cbxLookup.SelectionChangeCommitted, AddressOf LookupGewaehlt
+        AddHandler cbxLookup.DropDownClosed, AddressOf LookupGeschlossen
+    End Sub
+
+    Private Sub LookupGewaehlt(ByVal sender As Object, ByVal e As EventArgs)
+        Dim cbxLookup As ComboBox = CType(sender, ComboBox)
+        If cbxLookup.SelectedValue IsNot Nothing Then dgvEHDef.CurrentCell.Value = cbxLookup.SelectedValue
+    End Sub
+
+    Private Sub LookupGeschlossen(ByVal sender As Object, ByVal e As EventArgs)
+        BeginInvoke(New MethodInvoker(AddressOf LookupEnde))
+    End Sub
+
+    Private Sub LookupEnde()
+        dgvEHDef.CancelEdit()
+        dgvEHDef.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' A lookup changed by keyboard alone (F2, arrow keys) fails the same parse when the cursor
+    ''' moves on: its entry is written here and the edit ends (the key or click that moved on is
+    ''' spent on it).
+    ''' </summary>
+    Private Sub dgvEHDef_DataErrorLookup(ByVal sender As Object, ByVal e As DataGridViewDataErrorEventArgs) Handles dgvEHDef.DataError
+        If (e.Context And DataGridViewDataErrorContexts.Commit) = 0 OrElse Not TypeOf dgvEHDef.EditingControl Is ComboBox Then Exit Sub
+        LookupGewaehlt(dgvEHDef.EditingControl, e)
+        LookupEnde()
+    End Sub
+
+    ''' <summary>
+    ''' Mono's grid gives up the keyboard when it drops the edit box that held it (an edit left by
+    ''' Escape): Delete and the arrow keys went nowhere. A click into the grid takes it back.
+    ''' </summary>
+    Private Sub dgvEHDef_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles dgvEHDef.MouseDown
+        If Not dgvEHDef.ContainsFocus Then dgvEHDef.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Mono's own add row goes wrong with a bound table: it commits an empty row at once and then
+    ''' loses cells (an error on the next click, Tab or table change). Entering the add row adds a row
+    ''' to the table here instead, with the next free key; the add row comes back once the cursor
+    ''' has left the new row, or another table is shown.
+    ''' </summary>
+    Private drvNeu As DataRowView
+
+    Private Sub dgvEHDef_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles dgvEHDef.DataBindingComplete
+        drvNeu = Nothing
+        dgvEHDef.AllowUserToAddRows = True
+        AddHandler CType(CType(dgvEHDef.DataSource, BindingSource).DataSource, DataTable).TableNewRow, AddressOf NeueZeile
+    End Sub
+
+    Private Sub NeueZeile(ByVal sender As Object, ByVal e As DataTableNewRowEventArgs)
+        Dim colKey As DataColumn = e.Row.Table.PrimaryKey(0)
+        Dim objMax As Object = e.Row.Table.Compute("MAX(" & colKey.ColumnName & ")", "")
+        e.Row(colKey) = If(IsDBNull(objMax), 0, CInt(objMax)) + 1
+    End Sub
+
+    Private Sub dgvEHDef_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvEHDef.CellEnter
+        Dim bsTabelle As BindingSource = CType(dgvEHDef.DataSource, BindingSource)
+        If e.RowIndex = dgvEHDef.NewRowIndex Then
+            dgvEHDef.AllowUserToAddRows = False
+            drvNeu = CType(bsTabelle.AddNew(), DataRowView)
+            bsTabelle.Position = bsTabelle.Count - 1
+        ElseIf drvNeu IsNot Nothing AndAlso e.RowIndex <> bsTabelle.IndexOf(drvNeu) Then
+            BeginInvoke(New MethodInvoker(AddressOf NeueZeileErlauben))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Mono's grid shows the written new row twice, so the rows are made anew from the table. A new
+    ''' row left with nothing but its key is dropped, as the add row drops it.
+    ''' </summary>
+    Private Sub NeueZeileErlauben()
+        If drvNeu Is Nothing Then Exit Sub
+        If drvNeu.Row.RowState = DataRowState.Added AndAlso Array.FindAll(drvNeu.Row.ItemArray, Function(o) Not IsDBNull(o)).Length = 1 Then drvNeu.Delete()
+        drvNeu = Nothing
+        Dim intSpalte As Integer = dgvEHDef.CurrentCell.ColumnIndex
+        dgvEHDef.AllowUserToAddRows = True
+        CType(dgvEHDef.DataSource, BindingSource).ResetBindings(False)
+        dgvEHDef.CurrentCell = dgvEHDef.CurrentRow.Cells(intSpalte)
+    End Sub
+
 End Class
