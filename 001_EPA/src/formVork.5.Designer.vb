@@ -2661,6 +2661,7 @@ Partial Class formVork
         Me.ugrGutIL.Size = New System.Drawing.Size(408, 170)
         Me.ugrGutIL.TabIndex = 13
         Me.ugrGutIL.Text = "IL-Anteile (%)"
+        Me.ugrGutIL.DisplayLayout.Override.AllowAddNew = Infragistics.Win.UltraWinGrid.AllowAddNew.TemplateOnBottom
         '
         'lblGutQual
         '

@@ -271,14 +271,40 @@ Public Class FormVorkTests
         End Using
     End Sub
 
-    ''' <summary>A model harvest with one species-collective whose default grades are saved, and its lot 1 (logs).</summary>
-    Private Shared Function HiebMitLos(ByVal frmVork As formVork) As Integer
+    ''' <summary>A model harvest with one species-collective (Fichte) whose default grades are saved, on the grades tab.</summary>
+    Private Shared Function HiebMitGuete(ByVal frmVork As formVork) As Integer
         Dim intHieb As Integer = HiebAufBHD(frmVork)
         NeuesKollektiv(frmVork, 1, 1, 3)
         frmVork.tbctrlVork.SelectedIndex = 2
         frmVork.ugrGute.ActiveRow = frmVork.ugrGute.Rows(0)
         frmVork.btnworktbpgVorkGut.PerformClick()
         frmVork.btnSavetbpgvorkgut.PerformClick()
+        Return intHieb
+    End Function
+
+    <Fact>
+    Public Sub Guete_ILZeileNeuMitPfeilNachUnten()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebMitGuete(frmVork)
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                ' IL K deleted, Down on IL N: a new row below, where IL K is entered again
+                frmVork.ugrGutIL.Rows(1).Selected = True
+                Taste(frmVork.ugrGutIL, Windows.Forms.Keys.Delete)
+                Klicken(frmVork.ugrGutIL, 0)
+                Taste(frmVork.ugrGutIL, Windows.Forms.Keys.Down)
+                Assert.Equal(2, frmVork.ugrGutIL.Rows.Count)
+                Tippen(frmVork.ugrGutIL, 1, "IDGuete", "IL K")
+                Tippen(frmVork.ugrGutIL, 1, "StammAnt_pz", "20")
+                frmVork.ugrGutIL.ActiveRow = Nothing
+                Assert.Equal(20, CInt(ChainHieb.Wert("SELECT StammAnt_pz FROM M3GueteIL WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDKollektiv = 1 AND IDGuete = 6")))
+            End Using
+        End Sub)
+    End Sub
+
+    ''' <summary>A model harvest with one species-collective whose default grades are saved, and its lot 1 (logs).</summary>
+    Private Shared Function HiebMitLos(ByVal frmVork As formVork) As Integer
+        Dim intHieb As Integer = HiebMitGuete(frmVork)
         frmVork.tbctrlVork.SelectedIndex = 3
         NeuesLos(frmVork, 1, "Stammholz lang", 1, 4)
         Return intHieb
