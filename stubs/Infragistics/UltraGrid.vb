@@ -411,7 +411,8 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim a As BandAnsicht = If(m_aktiv Is Nothing, Nothing, Ansicht(m_aktiv.BandIntern))
             Select Case action
                 Case UltraGridAction.ExitEditMode
-                    Return a IsNot Nothing AndAlso a.EndEdit()
+                    ' not while BeforeCellUpdate decides on the cell being left
+                    Return a IsNot Nothing AndAlso Not m_pruefen AndAlso a.EndEdit()
                 Case UltraGridAction.EnterEditMode
                     If a Is Nothing OrElse a.CurrentCell Is Nothing Then Return False
                     If Not a.Focused Then a.Focus()
@@ -536,18 +537,28 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         Private m_vorher As String
+        Private m_pruefen As Boolean
 
         Friend Sub AnsichtEditBeginn(ByVal a As BandAnsicht)
             AnsichtZeileGewechselt(a, True)
             m_vorher = CStr(If(a.CurrentCell.FormattedValue, ""))
         End Sub
 
-        ''' <summary>A cell whose text the user changed: BeforeCellUpdate may cancel (the user stays in the cell).</summary>
+        ''' <summary>A cell whose text the user changed: BeforeCellUpdate may cancel (the edit is
+        ''' cancelled, the cell keeps its value and the user stays on it).</summary>
         Friend Sub AnsichtZellePruefen(ByVal a As BandAnsicht, ByVal e As DataGridViewCellValidatingEventArgs)
-            If m_intern > 0 OrElse Not a.IsCurrentCellInEditMode OrElse CStr(If(e.FormattedValue, "")) = m_vorher Then Return
+            If m_intern > 0 OrElse m_pruefen OrElse Not a.IsCurrentCellInEditMode OrElse CStr(If(e.FormattedValue, "")) = m_vorher Then Return
             Dim b As New BeforeCellUpdateEventArgs
-            RaiseEvent BeforeCellUpdate(Me, b)
-            If b.Cancel Then e.Cancel = True
+            m_pruefen = True
+            Try
+                RaiseEvent BeforeCellUpdate(Me, b)
+            Finally
+                m_pruefen = False
+            End Try
+            If b.Cancel Then
+                e.Cancel = True
+                a.CancelEdit()
+            End If
         End Sub
 
         Friend Sub AnsichtZelleGeaendert(ByVal a As BandAnsicht, ByVal e As DataGridViewCellEventArgs)

@@ -283,6 +283,24 @@ Public Class FormVorkTests
     End Function
 
     <Fact>
+    Public Sub Guete_ILAnteilUeber100EinmalAbgelehnt()
+        Using frmVork As formVork = Oeffnen("Modelldefinition")
+            Dim intHieb As Integer
+            ChainHieb.OhneMsgBox(Sub()
+                intHieb = HiebMitGuete(frmVork)
+                frmVork.btnworktbpgVorkGut.PerformClick()
+            End Sub)
+            ' IL N 80 raised to 90 beside IL K 20, Enter: said once, and the share stays 80
+            Assert.Equal(1, ChainHieb.OhneMsgBox(Sub()
+                Tippen(frmVork.ugrGutIL, 0, "StammAnt_pz", "90")
+                Taste(frmVork.ugrGutIL, Windows.Forms.Keys.Enter)
+            End Sub, "IL-Prozente"))
+            Assert.Equal("80", frmVork.ugrGutIL.Rows(0).Cells("StammAnt_pz").Text)
+            Assert.Equal(80, CInt(ChainHieb.Wert("SELECT StammAnt_pz FROM M3GueteIL WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDGuete = 5")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Guete_ILZeileNeuMitPfeilNachUnten()
         ChainHieb.OhneMsgBox(Sub()
             Using frmVork As formVork = Oeffnen("Modelldefinition")
