@@ -98,8 +98,10 @@ Namespace Infragistics.Win.UltraWinGrid
             For Each b As UltraGridBand In bands
                 Dim a As New BandAnsicht(Me, b)
                 If b.Index > 0 Then
+                    ' a grid too small to give each child band 60 px shows band 0 alone, as its
+                    ' collapsed rows do
                     a.Dock = DockStyle.Bottom
-                    a.Height = Math.Max(60, Height \ (bands.Count + 1))
+                    a.Height = If(Height \ (bands.Count + 1) < 60, 0, Height \ (bands.Count + 1))
                 Else
                     a.Dock = DockStyle.Fill
                 End If

@@ -193,6 +193,8 @@ Public Class FormVorkTests
                 Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2BHD WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
                 Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2Hoehe WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
                 Assert.Equal(6, CInt(frmVork.ucbBA.Value))
+                ' loaded anew, the grid shows the species-collective above the bands below it
+                Assert.True(Ansicht(frmVork.ugrBHDuH).DisplayedRowCount(False) > 0)
             End Using
         End Sub)
     End Sub
