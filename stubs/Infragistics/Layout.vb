@@ -173,9 +173,11 @@ Namespace Infragistics.Win.UltraWinGrid
         End Function
 
         ''' <summary>The data source and member a band's list is bound through (no source while it
-        ''' cannot be made yet). A path one relation below the table is Mono's related list, which
-        ''' the form's own bindings share; a deeper one is a KindListe, as Mono's related list of a
-        ''' related list throws when its parent list becomes empty.</summary>
+        ''' cannot be made yet). A path one relation below a DataSet's table is Mono's related list,
+        ''' which the form's own bindings share; a deeper one, or one below a table bound itself, is a
+        ''' KindListe: Mono's related list throws when its parent list has no current row (a parent
+        ''' list emptied, a table cleared and filled anew), and the parent list's grid then misses
+        ''' the change.</summary>
         Friend Function Ziel(ByVal band As UltraGridBand) As KeyValuePair(Of Object, String)
             Return Ziel(Kontext(), Pfad(band))
         End Function
@@ -186,7 +188,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim oben As KeyValuePair(Of Object, String) = Ziel(bc, pfad.Substring(0, i))
             If oben.Key Is Nothing Then Return oben
             Dim eltern As CurrencyManager = TryCast(bc(oben.Key, oben.Value), CurrencyManager)
-            If pfad.IndexOf("."c) = i Then
+            If pfad.IndexOf("."c) = i AndAlso TypeOf Quelle Is DataSet Then
                 If Not bc.Contains(Quelle, pfad) AndAlso (eltern Is Nothing OrElse eltern.Position < 0) Then Return Nothing
                 Return New KeyValuePair(Of Object, String)(Quelle, pfad)
             End If

@@ -421,6 +421,22 @@ Public Class FormVorkTests
     End Sub
 
     <Fact>
+    Public Sub Preise_NachNeuemLosAlleZeilenSichtbar()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebMitLos(frmVork)
+                frmVork.tbctrlVork.SelectedIndex = 4
+                ' a second lot: its price row, filled into the price list anew, shows with the first
+                frmVork.tbctrlVork.SelectedIndex = 3
+                frmVork.btnNewtbpgvorLos.PerformClick()
+                NeuesLos(frmVork, 2, "Industrieholz", 2, 6)
+                frmVork.tbctrlVork.SelectedIndex = 4
+                Assert.Equal(CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M5Holzpreise WHERE IDHieb = " & intHieb)), Ansicht(frmVork.ugrPreise).Rows.Count)
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Hieb_FilternWaehlenKopierenLoeschenOeffnen()
         ChainHieb.OhneMsgBox(Sub()
             Dim intHieb As Integer
