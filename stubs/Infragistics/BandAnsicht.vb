@@ -158,11 +158,14 @@ Namespace Infragistics.Win.UltraWinGrid
             If Not m_neuBinden OrElse IsCurrentCellInEditMode Then Return
             m_neuBinden = False
             If m_liste Is Nothing OrElse Rows.Count <= m_liste.Count Then Return
+            ' the user's cell (where Tab has taken him by now) stays the current one
+            Dim zelle As Point = CurrentCellAddress
             Dim quelle As Object = DataSource
             Dim member As String = DataMember
             DataSource = Nothing
             DataSource = quelle
             DataMember = member
+            If zelle.Y >= 0 AndAlso zelle.Y < Rows.Count AndAlso zelle.X >= 0 AndAlso zelle.X < Columns.Count Then CurrentCell = Rows(zelle.Y).Cells(zelle.X)
         End Sub
 
         Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)

@@ -170,6 +170,26 @@ Public Class FormStammTests
     End Sub
 
     <Fact>
+    Public Sub Holzpreise_TabAfterRefusedPriceGoesOn()
+        Dim frm As formstamm = Oeffnen(3)
+        Try
+            ' a new price: text in Preis is held in the cell, corrected, Tab goes on to Skonto
+            FormVorkTests.Klicken(frm.ugrPreise, 3)
+            FormVorkTests.Taste(frm.ugrPreise, Keys.Down)
+            FormVorkTests.Tippen(frm.ugrPreise, 4, "Dpreis", "abc")
+            FormVorkTests.Taste(frm.ugrPreise, Keys.Tab)
+            Dim dgv As DataGridView = FormVorkTests.Ansicht(frm.ugrPreise)
+            Assert.Equal("abc", dgv.EditingControl.Text)
+            dgv.EditingControl.Text = "45"
+            FormVorkTests.Taste(frm.ugrPreise, Keys.Tab)
+            Application.DoEvents()
+            Assert.Equal("Skonto_pz", dgv.CurrentCell.OwningColumn.DataPropertyName)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Zurueck_ReenablesMenuItemAndCloses()
         Dim frm As formstamm = Oeffnen(0)
         EPA.My.MyProject.Forms.form1HE.StammdatenToolStripMenuItem.Enabled = False

@@ -26,26 +26,29 @@ Public Class FormVorkTests
     End Function
 
     ''' <summary>The view of a grid's first band, focused as by a click into it.</summary>
-    Private Shared Function Ansicht(ByVal ugr As Windows.Forms.Control) As Windows.Forms.DataGridView
+    Friend Shared Function Ansicht(ByVal ugr As Windows.Forms.Control) As Windows.Forms.DataGridView
         Dim dgv As Windows.Forms.DataGridView = ugr.Controls.OfType(Of Windows.Forms.DataGridView)().First(Function(c) c.Dock = Windows.Forms.DockStyle.Fill)
         dgv.Focus()
         Return dgv
     End Function
 
     ''' <summary>A click into a row of a grid: its first visible cell becomes the current one.</summary>
-    Private Shared Sub Klicken(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer)
+    Friend Shared Sub Klicken(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer)
         Dim dgv As Windows.Forms.DataGridView = Ansicht(ugr)
         dgv.CurrentCell = dgv.Rows(intZeile).Cells.Cast(Of Windows.Forms.DataGridViewCell)().First(Function(c) c.Visible)
     End Sub
 
-    ''' <summary>A key pressed in a grid (Down in a grid without rows gives its add row, where the grid allows one).</summary>
-    Private Shared Sub Taste(ByVal ugr As Windows.Forms.Control, ByVal taste As Windows.Forms.Keys)
+    ''' <summary>A key pressed in a grid (Down in a grid without rows gives its add row, where the grid allows one);
+    ''' a key the grid takes as no command goes on as a dialog key (Tab).</summary>
+    Friend Shared Sub Taste(ByVal ugr As Windows.Forms.Control, ByVal taste As Windows.Forms.Keys)
         Dim dgv As Windows.Forms.DataGridView = Ansicht(ugr)
-        dgv.GetType().GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, New Object() {New Windows.Forms.Message, taste})
+        If Not CBool(dgv.GetType().GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, New Object() {New Windows.Forms.Message, taste})) Then
+            dgv.GetType().GetMethod("ProcessDialogKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, New Object() {taste})
+        End If
     End Sub
 
     ''' <summary>Text typed into a cell of a grid, still being edited.</summary>
-    Private Shared Sub Tippen(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer, ByVal strSpalte As String, ByVal strText As String)
+    Friend Shared Sub Tippen(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer, ByVal strSpalte As String, ByVal strText As String)
         Dim dgv As Windows.Forms.DataGridView = Ansicht(ugr)
         dgv.CurrentCell = dgv.Rows(intZeile).Cells.Cast(Of Windows.Forms.DataGridViewCell)().First(Function(c) c.OwningColumn.DataPropertyName = strSpalte)
         dgv.BeginEdit(True)
