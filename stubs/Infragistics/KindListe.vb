@@ -1,8 +1,9 @@
 ' Stands in for Infragistics (helper of the grid and combo in namespace Infragistics.Win.UltraWinGrid):
-' the list of a member path two or more relations deep ("Table.Relation.Relation"): the child rows
-' of the current row of the parent list. One list per BindingContext and path, so the grids and
-' combos of a form bound to the same path share its rows and position. Mono's own related list of
-' a related list throws when its parent list becomes empty; this one then holds no rows.
+' the list of a member path two or more relations deep ("Table.Relation.Relation"), or one below a
+' table bound itself: the child rows of the current row of the parent list. One list per
+' BindingContext and path, so the grids and combos of a form bound to the same path share its rows
+' and position. Mono's own related list throws when its parent list has no current row; this one
+' then holds no rows.
 Imports System.Globalization
 Imports System.Runtime.CompilerServices
 
