@@ -33,15 +33,18 @@ Public Class FormVorkTests
     End Function
 
     ''' <summary>A click into a row of a grid: its first visible cell becomes the current one.</summary>
-    Private Shared Sub Klicken(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer)
+    Friend Shared Sub Klicken(ByVal ugr As Windows.Forms.Control, ByVal intZeile As Integer)
         Dim dgv As Windows.Forms.DataGridView = Ansicht(ugr)
         dgv.CurrentCell = dgv.Rows(intZeile).Cells.Cast(Of Windows.Forms.DataGridViewCell)().First(Function(c) c.Visible)
     End Sub
 
-    ''' <summary>A key pressed in a grid (Down in a grid without rows gives its add row, where the grid allows one).</summary>
-    Private Shared Sub Taste(ByVal ugr As Windows.Forms.Control, ByVal taste As Windows.Forms.Keys)
+    ''' <summary>A key pressed in a grid (Down in a grid without rows gives its add row, where the grid allows one);
+    ''' a key the grid takes as no command goes on as a dialog key (Tab).</summary>
+    Friend Shared Sub Taste(ByVal ugr As Windows.Forms.Control, ByVal taste As Windows.Forms.Keys)
         Dim dgv As Windows.Forms.DataGridView = Ansicht(ugr)
-        dgv.GetType().GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, New Object() {New Windows.Forms.Message, taste})
+        If Not CBool(dgv.GetType().GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, New Object() {New Windows.Forms.Message, taste})) Then
+            dgv.GetType().GetMethod("ProcessDialogKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, New Object() {taste})
+        End If
     End Sub
 
     ''' <summary>Text typed into a cell of a grid, still being edited.</summary>
@@ -199,6 +202,8 @@ Public Class FormVorkTests
                 Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2BHD WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
                 Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M2Hoehe WHERE IDHieb = " & intHieb & " AND IDBa = 1")))
                 Assert.Equal(6, CInt(frmVork.ucbBA.Value))
+                ' loaded anew, the grid shows the species-collective above the bands below it
+                Assert.True(Ansicht(frmVork.ugrBHDuH).DisplayedRowCount(False) > 0)
             End Using
         End Sub)
     End Sub
@@ -315,14 +320,58 @@ Public Class FormVorkTests
         End Sub)
     End Sub
 
-    ''' <summary>A model harvest with one species-collective whose default grades are saved, and its lot 1 (logs).</summary>
-    Private Shared Function HiebMitLos(ByVal frmVork As formVork) As Integer
+    ''' <summary>A model harvest with one species-collective (Fichte) whose default grades are saved, on the grades tab.</summary>
+    Private Shared Function HiebMitGuete(ByVal frmVork As formVork) As Integer
         Dim intHieb As Integer = HiebAufBHD(frmVork)
         NeuesKollektiv(frmVork, 1, 1, 3)
         frmVork.tbctrlVork.SelectedIndex = 2
         frmVork.ugrGute.ActiveRow = frmVork.ugrGute.Rows(0)
         frmVork.btnworktbpgVorkGut.PerformClick()
         frmVork.btnSavetbpgvorkgut.PerformClick()
+        Return intHieb
+    End Function
+
+    <Fact>
+    Public Sub Guete_ILAnteilUeber100EinmalAbgelehnt()
+        Using frmVork As formVork = Oeffnen("Modelldefinition")
+            Dim intHieb As Integer
+            ChainHieb.OhneMsgBox(Sub()
+                intHieb = HiebMitGuete(frmVork)
+                frmVork.btnworktbpgVorkGut.PerformClick()
+            End Sub)
+            ' IL N 80 raised to 90 beside IL K 20, Enter: said once, and the share stays 80
+            Assert.Equal(1, ChainHieb.OhneMsgBox(Sub()
+                Tippen(frmVork.ugrGutIL, 0, "StammAnt_pz", "90")
+                Taste(frmVork.ugrGutIL, Windows.Forms.Keys.Enter)
+            End Sub, "IL-Prozente"))
+            Assert.Equal("80", frmVork.ugrGutIL.Rows(0).Cells("StammAnt_pz").Text)
+            Assert.Equal(80, CInt(ChainHieb.Wert("SELECT StammAnt_pz FROM M3GueteIL WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDGuete = 5")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Guete_ILZeileNeuMitPfeilNachUnten()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebMitGuete(frmVork)
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                ' IL K deleted, Down on IL N: a new row below, where IL K is entered again
+                frmVork.ugrGutIL.Rows(1).Selected = True
+                Taste(frmVork.ugrGutIL, Windows.Forms.Keys.Delete)
+                Klicken(frmVork.ugrGutIL, 0)
+                Taste(frmVork.ugrGutIL, Windows.Forms.Keys.Down)
+                Assert.Equal(2, frmVork.ugrGutIL.Rows.Count)
+                Tippen(frmVork.ugrGutIL, 1, "IDGuete", "IL K")
+                Tippen(frmVork.ugrGutIL, 1, "StammAnt_pz", "20")
+                frmVork.ugrGutIL.ActiveRow = Nothing
+                Assert.Equal(20, CInt(ChainHieb.Wert("SELECT StammAnt_pz FROM M3GueteIL WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDKollektiv = 1 AND IDGuete = 6")))
+            End Using
+        End Sub)
+    End Sub
+
+    ''' <summary>A model harvest with one species-collective whose default grades are saved, and its lot 1 (logs).</summary>
+    Private Shared Function HiebMitLos(ByVal frmVork As formVork) As Integer
+        Dim intHieb As Integer = HiebMitGuete(frmVork)
         frmVork.tbctrlVork.SelectedIndex = 3
         NeuesLos(frmVork, 1, "Stammholz lang", 1, 4)
         Return intHieb
@@ -414,6 +463,22 @@ Public Class FormVorkTests
                 frmVork.btnVorgtbpgvorPreis.PerformClick()
                 Assert.Equal(intVorgaben + 1, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM Vor5Holzpreise")))
                 Assert.Equal("Preise gespeichert !", frmVork.btnVorgtbpgvorPreis.Text)
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Preise_NachNeuemLosAlleZeilenSichtbar()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebMitLos(frmVork)
+                frmVork.tbctrlVork.SelectedIndex = 4
+                ' a second lot: its price row, filled into the price list anew, shows with the first
+                frmVork.tbctrlVork.SelectedIndex = 3
+                frmVork.btnNewtbpgvorLos.PerformClick()
+                NeuesLos(frmVork, 2, "Industrieholz", 2, 6)
+                frmVork.tbctrlVork.SelectedIndex = 4
+                Assert.Equal(CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M5Holzpreise WHERE IDHieb = " & intHieb)), Ansicht(frmVork.ugrPreise).Rows.Count)
             End Using
         End Sub)
     End Sub
