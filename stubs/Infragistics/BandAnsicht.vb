@@ -173,12 +173,24 @@ Namespace Infragistics.Win.UltraWinGrid
             m_grid.AnsichtZeileGewechselt(Me, False)
         End Sub
 
+        Private m_zelleSetzen As Integer
+        Private m_auswahl As Boolean
+
         ''' <summary>A new row nobody filled in is dropped before the list moves to the row clicked (the
-        ''' list would write it first, and refuse it where a required value is missing).</summary>
+        ''' list would write it first, and refuse it where a required value is missing). Mono's view
+        ''' selects the row while its list tells it the new position, before the list tells its bound
+        ''' controls and the lists below: the row becomes the active one when the current cell has
+        ''' changed, after that, and the selection counts once the cell is set.</summary>
         Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean,
                                                                ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
             If rowIndex >= 0 AndAlso rowIndex <> CurrentCellAddress.Y Then m_grid.AnsichtZeileVerlassen(Me, CurrentCellAddress.Y)
-            Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+            m_zelleSetzen += 1
+            Try
+                Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+            Finally
+                m_zelleSetzen -= 1
+                If m_zelleSetzen = 0 AndAlso m_auswahl Then Auswahl()
+            End Try
         End Function
 
         Protected Overrides Sub OnEnter(ByVal e As EventArgs)
@@ -206,9 +218,15 @@ Namespace Infragistics.Win.UltraWinGrid
             ' only a selection the user makes (binding and code move the selection too); the
             ' row selected is the active one by then
             If ContainsFocus Then
-                m_grid.AnsichtZeileGewechselt(Me, False)
-                m_grid.AnsichtAuswahl()
+                m_auswahl = True
+                If m_zelleSetzen = 0 Then Auswahl()
             End If
+        End Sub
+
+        Private Sub Auswahl()
+            m_auswahl = False
+            m_grid.AnsichtZeileGewechselt(Me, False)
+            m_grid.AnsichtAuswahl()
         End Sub
 
         Protected Overrides Sub OnKeyUp(ByVal e As KeyEventArgs)

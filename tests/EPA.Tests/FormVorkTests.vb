@@ -332,6 +332,27 @@ Public Class FormVorkTests
     End Function
 
     <Fact>
+    Public Sub Guete_KollektivGeklicktZeigtSeineAnteile()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                HiebMitGuete(frmVork)
+                ' a second collective with stem shares of its own
+                frmVork.tbctrlVork.SelectedIndex = 1
+                NeuesKollektiv(frmVork, 1, 2, 3)
+                frmVork.tbctrlVork.SelectedIndex = 2
+                Klicken(frmVork.ugrGute, 1)
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                frmVork.ucbePr1.Text = "60"
+                frmVork.ucbePr2.Text = "40"
+                frmVork.btnSavetbpgvorkgut.PerformClick()
+                ' the first collective clicked shows its own (the defaults 70 and 30)
+                Klicken(frmVork.ugrGute, 0)
+                Assert.Equal(70, CInt(frmVork.ucbePr1.Value))
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Guete_ILAnteilUeber100EinmalAbgelehnt()
         Using frmVork As formVork = Oeffnen("Modelldefinition")
             Dim intHieb As Integer
