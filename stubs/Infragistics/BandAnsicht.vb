@@ -183,7 +183,11 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' changed, after that, and the selection counts once the cell is set.</summary>
         Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean,
                                                                ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
-            If rowIndex >= 0 AndAlso rowIndex <> CurrentCellAddress.Y Then m_grid.AnsichtZeileVerlassen(Me, CurrentCellAddress.Y)
+            If rowIndex >= 0 AndAlso rowIndex <> CurrentCellAddress.Y Then
+                ' where the view moves its list (not where it follows it), the row left takes its controls' values
+                If m_liste IsNot Nothing AndAlso m_liste.Position <> rowIndex Then Bindung.ZeileVerlassen(m_liste)
+                m_grid.AnsichtZeileVerlassen(Me, CurrentCellAddress.Y)
+            End If
             m_zelleSetzen += 1
             Try
                 Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)

@@ -1,7 +1,8 @@
 ' Stands in for Infragistics (helper of the controls in this library): member paths written in
 ' another case than the DataSet's names ("Vor3GueteQualBa" for "Vor3GueteQualBA") are turned into
 ' the DataSet's own spelling, so that a control's DataBindings and the grid bound to the table
-' share one CurrencyManager also where the BindingContext tells names apart by case (Mono).
+' share one CurrencyManager also where the BindingContext tells names apart by case (Mono); and the
+' values of the controls reach the list's rows as .NET's bindings bring them there.
 Namespace Infragistics.Win
 
     Friend NotInheritable Class Bindung
@@ -29,7 +30,7 @@ Namespace Infragistics.Win
             Return String.Join(".", teile)
         End Function
 
-        ''' <summary>Rewrites each binding added to the control whose path is spelled otherwise.</summary>
+        ''' <summary>Rewrites each binding added to the control whose path is spelled otherwise; each writes in an edit.</summary>
         Friend Shared Sub Anpassen(ByVal control As Control)
             AddHandler control.DataBindings.CollectionChanged, AddressOf Hinzugefuegt
         End Sub
@@ -37,6 +38,7 @@ Namespace Infragistics.Win
         Private Shared Sub Hinzugefuegt(ByVal sender As Object, ByVal e As CollectionChangeEventArgs)
             Dim b As Binding = TryCast(e.Element, Binding)
             If e.Action <> CollectionChangeAction.Add OrElse b Is Nothing Then Return
+            AddHandler b.Parse, Sub(s, a) Bearbeiten(b.BindingManagerBase)
             Dim pfad As String = Bindung.Pfad(b.DataSource, b.BindingMemberInfo.BindingMember)
             If pfad = b.BindingMemberInfo.BindingMember Then Return
             Dim bindings As ControlBindingsCollection = DirectCast(sender, ControlBindingsCollection)
@@ -45,11 +47,34 @@ Namespace Infragistics.Win
                 If x Is b Then drin = True
             Next
             If Not drin Then Return
+            Dim neu As New Binding(b.PropertyName, b.DataSource, pfad, b.FormattingEnabled, b.DataSourceUpdateMode)
             ' a binding taken out stays joined to its list in Mono: it passes no values any more
             b.ControlUpdateMode = ControlUpdateMode.Never
             b.DataSourceUpdateMode = DataSourceUpdateMode.Never
             bindings.Remove(b)
-            bindings.Add(New Binding(b.PropertyName, b.DataSource, pfad, b.FormattingEnabled, b.DataSourceUpdateMode))
+            bindings.Add(neu)
+        End Sub
+
+        ''' <summary>The list's current row takes the values written in an edit, as .NET's binding writes them
+        ''' (Mono's binding writes the row at once, and the list then sets each control bound to it anew,
+        ''' losing what the code set there and had not yet written).</summary>
+        Private Shared Sub Bearbeiten(ByVal liste As BindingManagerBase)
+            Dim zeile As IEditableObject = If(liste Is Nothing OrElse liste.Position < 0, Nothing, TryCast(liste.Current, IEditableObject))
+            If zeile IsNot Nothing Then zeile.BeginEdit()
+        End Sub
+
+        ''' <summary>Before a list moves to another row: each control bound to it that shows another value than
+        ''' the row (set by the code or typed, not yet written) writes it into the row, as .NET's list has them
+        ''' written when its position changes (Mono's list does not).</summary>
+        Friend Shared Sub ZeileVerlassen(ByVal liste As BindingManagerBase)
+            If liste Is Nothing OrElse liste.Position < 0 Then Return
+            For Each b As Binding In liste.Bindings
+                Dim feld As PropertyDescriptor = liste.GetItemProperties().Find(b.BindingMemberInfo.BindingField, True)
+                If b.Control Is Nothing OrElse feld Is Nothing OrElse b.DataSourceUpdateMode = DataSourceUpdateMode.Never Then Continue For
+                If Convert.ToString(TypeDescriptor.GetProperties(b.Control)(b.PropertyName).GetValue(b.Control)) = Convert.ToString(feld.GetValue(liste.Current)) Then Continue For
+                Bearbeiten(liste)
+                b.WriteValue()
+            Next
         End Sub
     End Class
 

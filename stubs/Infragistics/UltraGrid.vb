@@ -228,7 +228,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 Dim cm As CurrencyManager = m_layout.Manager(zeile.BandIntern)
                 If cm Is Nothing Then Return
                 Dim i As Integer = Position(cm.List, zeile.Objekt)
-                If i >= 0 AndAlso cm.Position <> i Then cm.Position = i
+                If i < 0 OrElse cm.Position = i Then Return
+                Bindung.ZeileVerlassen(cm)
+                cm.Position = i
             Finally
                 m_intern -= 1
             End Try

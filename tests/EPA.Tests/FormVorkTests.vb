@@ -353,6 +353,37 @@ Public Class FormVorkTests
     End Sub
 
     <Fact>
+    Public Sub Guete_ZopfUndTransportlaengeNachSpeichernGezeigt()
+        ChainHieb.OhneMsgBox(Sub()
+            Dim intHieb As Integer
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                intHieb = HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 1, 1, 3)
+                NeuesKollektiv(frmVork, 1, 2, 3)
+            End Using
+            ' the harvest opened anew: the first collective's grades edited, Transportlänge 12 typed beside the
+            ' preset Zopf 7, saved; the collective shows both when chosen again
+            Using frmVork As New formVork
+                frmVork.Text = "Modelldefinition"
+                frmVork.Show()
+                frmVork.txtJahr.Text = CStr(ChainHieb.Wert("SELECT Jahr FROM M1HiebID WHERE IDHieb = " & intHieb))
+                frmVork.ucbHiebID.Value = intHieb
+                Rufe(frmVork, "ucbHiebID_AfterCloseUp", frmVork.ucbHiebID, EventArgs.Empty)
+                frmVork.btnworkVork.PerformClick()
+                frmVork.tbctrlVork.SelectedIndex = 2
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                frmVork.ucbeTransl.Focus()
+                frmVork.ucbeTransl.Text = "12"
+                frmVork.btnSavetbpgvorkgut.Focus()
+                frmVork.btnSavetbpgvorkgut.PerformClick()
+                Klicken(frmVork.ugrGute, 1)
+                Klicken(frmVork.ugrGute, 0)
+                Assert.Equal("7 12", frmVork.ucbeBHDv.Text & " " & frmVork.ucbeTransl.Text)
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Guete_ILAnteilUeber100EinmalAbgelehnt()
         Using frmVork As formVork = Oeffnen("Modelldefinition")
             Dim intHieb As Integer
