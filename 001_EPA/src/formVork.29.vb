@@ -42,9 +42,9 @@ Partial Public Class formVork
     End Sub
 
     ''' <summary>
-    ''' Back to choosing a harvest: the address panel usable and the tabs locked, as a harvest
-    ''' delete leaves the form. The harvest lists are read anew, so a harvest chosen again shows
-    ''' what was saved.
+    ''' Back to choosing a harvest: the address panel usable and the tabs locked on the info tab,
+    ''' as a harvest delete leaves the form (a harvest opened fills another tab when it is chosen).
+    ''' The harvest lists are read anew, so a harvest chosen again shows what was saved.
     ''' </summary>
     Private Sub btnSelVorK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelVorK.Click
         dsvork.Tables("M1HiebSel").Clear()
@@ -52,6 +52,7 @@ Partial Public Class formVork
         dsvork.Tables("IDHiebSel").Clear()
         daHiebID.Fill(dsvork, "IDHiebSel")
         blnedit = False
+        tbctrlVork.SelectedIndex = 0
         tbctrlVork.Enabled = False
         pnlAdr.Enabled = True
         clearVork()

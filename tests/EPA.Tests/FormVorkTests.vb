@@ -593,4 +593,24 @@ Public Class FormVorkTests
         End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Hieb_AuswaehlenAufBHDReiter_GeoeffneterHiebZeigtSeinKollektiv()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen()
+                Dim intHieb As Integer = HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 1, 1, 3)
+                ' 'Hieb auswählen' on the BHD tab, a second harvest with Buche, then the first opened again
+                frmVork.btnSelVorK.PerformClick()
+                HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 6, 1, 3)
+                frmVork.btnSelVorK.PerformClick()
+                frmVork.ucbHiebID.Value = intHieb
+                Rufe(frmVork, "ucbHiebID_AfterCloseUp", frmVork.ucbHiebID, EventArgs.Empty)
+                frmVork.btnworkVork.PerformClick()
+                frmVork.tbctrlVork.SelectedIndex = 1
+                Assert.Equal("Fichte", frmVork.lblBaumart.Text)
+            End Using
+        End Sub)
+    End Sub
+
 End Class
