@@ -74,7 +74,10 @@ Partial Class formStammEPA
     Private Sub dgvEHDef_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles dgvEHDef.DataBindingComplete
         drvNeu = Nothing
         dgvEHDef.AllowUserToAddRows = True
-        AddHandler CType(CType(dgvEHDef.DataSource, BindingSource).DataSource, DataTable).TableNewRow, AddressOf NeueZeile
+        ' once per table: the binding completes again after each ResetBindings
+        Dim dtTabelle As DataTable = CType(CType(dgvEHDef.DataSource, BindingSource).DataSource, DataTable)
+        RemoveHandler dtTabelle.TableNewRow, AddressOf NeueZeile
+        AddHandler dtTabelle.TableNewRow, AddressOf NeueZeile
     End Sub
 
     Private Sub NeueZeile(ByVal sender As Object, ByVal e As DataTableNewRowEventArgs)
