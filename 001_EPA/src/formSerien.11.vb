@@ -32,8 +32,6 @@ Partial Public Class formSerien
         Dim dtListe As DataTable
         Try
             LadeSerien()
-            ' the species tables the calculation chain reads, as formVork_Load reads them
-            If clsGlobal.ghtBAGerm.Count = 0 Then clsDbEPA.ReadDef1BaZuordnung()
             clsDbEPA.AddTableToDS(ds, "Herkunft", clsGlobal.cnnDbHieb, "SELECT IDHerkunft, ForstamtName FROM Def1Forstamt ORDER BY IDHerkunft")
             ucbHerkunft.DataSource = ds.Tables("Herkunft")
             ucbHerkunft.ValueMember = "IDHerkunft"

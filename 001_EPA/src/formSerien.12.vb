@@ -125,6 +125,8 @@ Partial Public Class formSerien
         Try
             If ucbSerienNr.ActiveRow Is Nothing Then Exit Sub
             intID = CInt(ucbSerienNr.ActiveRow.Cells("IDSerie").Value)
+            ' the species tables the calculation chain reads, as formVork_Load reads them (its Zurück empties them)
+            If clsGlobal.ghtBAGerm.Count = 0 Then clsDbEPA.ReadDef1BaZuordnung()
             clsEPA.DeleteTabelle("EHPotentiale", "IDSerie = " & intID)
             DeleteTabelleEPASerienHiebe(intID)
             dqSerie = clsDbEPA.GetDataSerie(CShort(intID))

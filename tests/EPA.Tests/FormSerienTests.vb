@@ -164,7 +164,9 @@ Public Class FormSerienTests
             Assert.Equal(2, frm.ugrEHPoteniale.Rows.Count)
             ' the results beside the status log, not over it
             Assert.True(frm.grpBerEnde.Left + frm.ugrEHPoteniale.Left >= frm.grpStatus.Right)
-            ' calculated again: the harvests of the last run go, with their rows, before the stand gets the same ID anew
+            ' calculated again: the harvests of the last run go, with their rows, before the stand gets the same ID anew;
+            ' formVork's Zurück in between has emptied the species tables
+            clsGlobal.DeleteBAHashtables()
             ChainHieb.OhneMsgBox(Sub() frm.pbtBerechnung.PerformClick())
             Assert.Equal("", frm.tbFehlerListe.Text)
             Assert.Contains("Bestand erhält neue HiebID=2", frm.tbHinweisListe.Text)
