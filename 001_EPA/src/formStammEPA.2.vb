@@ -64,6 +64,16 @@ Partial Class formStammEPA
     End Sub
 
     ''' <summary>
+    ''' speichern sends the table's changes, which lack the row still in edit (a new row joins the
+    ''' table only when its edit ends). The grid left for speichern ends the cell's edit, and the
+    ''' row's edit ends here; a new row with nothing but its key stays out, to be dropped.
+    ''' </summary>
+    Private Sub dgvEHDef_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles dgvEHDef.Validated
+        If dgvEHDef.DataSource Is Nothing OrElse NurSchluessel() Then Exit Sub
+        CType(dgvEHDef.DataSource, BindingSource).EndEdit()
+    End Sub
+
+    ''' <summary>
     ''' Mono's own add row goes wrong with a bound table: it commits an empty row at once and then
     ''' loses cells (an error on the next click, Tab or table change). Entering the add row adds a row
     ''' to the table here instead, with the next free key; the add row comes back once the cursor
@@ -103,12 +113,17 @@ Partial Class formStammEPA
     ''' </summary>
     Private Sub NeueZeileErlauben()
         If drvNeu Is Nothing Then Exit Sub
-        If drvNeu.Row.RowState = DataRowState.Added AndAlso Array.FindAll(drvNeu.Row.ItemArray, Function(o) Not IsDBNull(o)).Length = 1 Then drvNeu.Delete()
+        If drvNeu.Row.RowState = DataRowState.Added AndAlso NurSchluessel() Then drvNeu.Delete()
         drvNeu = Nothing
         Dim intSpalte As Integer = dgvEHDef.CurrentCell.ColumnIndex
         dgvEHDef.AllowUserToAddRows = True
         CType(dgvEHDef.DataSource, BindingSource).ResetBindings(False)
         dgvEHDef.CurrentCell = dgvEHDef.CurrentRow.Cells(intSpalte)
     End Sub
+
+    ''' <summary>The new row holds nothing but its key.</summary>
+    Private Function NurSchluessel() As Boolean
+        Return drvNeu IsNot Nothing AndAlso Array.FindAll(drvNeu.Row.ItemArray, Function(o) Not IsDBNull(o)).Length = 1
+    End Function
 
 End Class

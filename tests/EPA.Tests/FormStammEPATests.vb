@@ -28,6 +28,12 @@ Public Class FormStammEPATests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>speichern clicked: the mouse press takes the focus to the button.</summary>
+    Private Shared Sub Speichern(ByVal frm As formStammEPA)
+        GetType(Control).GetMethod("Select", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(Boolean), GetType(Boolean)}, Nothing).Invoke(frm.btnSpeichern, {True, True})
+        frm.btnSpeichern.PerformClick()
+    End Sub
+
     ''' <summary>The form on fresh databases, showing the table EHDefHiebskennung.</summary>
     Private Shared Function Hiebskennungen() As formStammEPA
         TestDb.Frisch()
@@ -130,6 +136,22 @@ Public Class FormStammEPATests
             frm.btnSpeichern.PerformClick()
             Assert.Equal("4711", clsDataEPA.GetDefHiebKennung().Rows.Find(36S)("Hiebskennung").ToString())
             Assert.Equal(Tabelle(frm).Rows.Count, dgv.NewRowIndex)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RowStillInEdit_SavedFromWithinIt_ReachesTheDatabase()
+        Using frm As formStammEPA = Hiebskennungen()
+            Dim dgv As DataGridView = frm.dgvEHDef
+            Bearbeiten(dgv, 0, 1)
+            dgv.EditingControl.Text = "815"
+            Speichern(frm)
+            Klicken(dgv, dgv.NewRowIndex, 0)
+            Bearbeiten(dgv, dgv.CurrentCell.RowIndex, 1)
+            dgv.EditingControl.Text = "4711"
+            Speichern(frm)
+            Assert.Equal("815", clsDataEPA.GetDefHiebKennung().Rows.Find(11S)("Hiebskennung").ToString())
+            Assert.Equal("4711", clsDataEPA.GetDefHiebKennung().Rows.Find(36S)("Hiebskennung").ToString())
         End Using
     End Sub
 
