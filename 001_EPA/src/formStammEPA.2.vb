@@ -64,6 +64,38 @@ Partial Class formStammEPA
     End Sub
 
     ''' <summary>
+    ''' Mono's grid never raises RowValidating, and raises RowLeave and RowEnter for each cell: a row
+    ''' with a flagged cell was left and its empty value saved. The form's check runs here once the
+    ''' cursor is in another row, and a row it keeps gets the cursor back; as in .NET, the grid keeps
+    ''' the focus while the cursor is in such a row, so speichern or another table is not clicked.
+    ''' </summary>
+    Private celVerlassen As DataGridViewCell
+
+    Private Sub dgvEHDef_RowLeave(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvEHDef.RowLeave
+        celVerlassen = dgvEHDef.CurrentCell
+    End Sub
+
+    Private Sub dgvEHDef_RowEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvEHDef.RowEnter
+        Dim celZurueck As DataGridViewCell = celVerlassen
+        If celZurueck Is Nothing OrElse celZurueck.RowIndex = e.RowIndex Then Exit Sub
+        If ZeileBleibt(celZurueck) Then BeginInvoke(New MethodInvoker(Sub() dgvEHDef.CurrentCell = celZurueck))
+    End Sub
+
+    Private Sub dgvEHDef_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles dgvEHDef.Validating
+        If dgvEHDef.CurrentCell Is Nothing Then Exit Sub
+        ' the edit box that held the keyboard goes with the edit: the grid takes it back
+        dgvEHDef.EndEdit()
+        If Not dgvEHDef.ContainsFocus Then dgvEHDef.Focus()
+        e.Cancel = ZeileBleibt(dgvEHDef.CurrentCell)
+    End Sub
+
+    Private Function ZeileBleibt(ByVal dgvCell As DataGridViewCell) As Boolean
+        Dim dgvcea As New DataGridViewCellCancelEventArgs(dgvCell.ColumnIndex, dgvCell.RowIndex)
+        dgvEHDef_RowValidating(dgvEHDef, dgvcea)
+        Return dgvcea.Cancel
+    End Function
+
+    ''' <summary>
     ''' Mono's own add row goes wrong with a bound table: it commits an empty row at once and then
     ''' loses cells (an error on the next click, Tab or table change). Entering the add row adds a row
     ''' to the table here instead, with the next free key; the add row comes back once the cursor
@@ -73,6 +105,7 @@ Partial Class formStammEPA
 
     Private Sub dgvEHDef_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles dgvEHDef.DataBindingComplete
         drvNeu = Nothing
+        celVerlassen = Nothing
         dgvEHDef.AllowUserToAddRows = True
         ' once per table: the binding completes again after each ResetBindings
         Dim dtTabelle As DataTable = CType(CType(dgvEHDef.DataSource, BindingSource).DataSource, DataTable)
@@ -99,10 +132,11 @@ Partial Class formStammEPA
 
     ''' <summary>
     ''' Mono's grid shows the written new row twice, so the rows are made anew from the table. A new
-    ''' row left with nothing but its key is dropped, as the add row drops it.
+    ''' row left with nothing but its key is dropped, as the add row drops it. A row with a flagged
+    ''' cell has the cursor back by now, and stays the new row.
     ''' </summary>
     Private Sub NeueZeileErlauben()
-        If drvNeu Is Nothing Then Exit Sub
+        If drvNeu Is Nothing OrElse CType(dgvEHDef.DataSource, BindingSource).IndexOf(drvNeu) = dgvEHDef.CurrentCell.RowIndex Then Exit Sub
         If drvNeu.Row.RowState = DataRowState.Added AndAlso Array.FindAll(drvNeu.Row.ItemArray, Function(o) Not IsDBNull(o)).Length = 1 Then drvNeu.Delete()
         drvNeu = Nothing
         Dim intSpalte As Integer = dgvEHDef.CurrentCell.ColumnIndex

@@ -16,6 +16,13 @@ Public Class FormStammEPATests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>A button clicked: it takes the focus first, and is clicked only where the grid lets the focus go.</summary>
+    Private Shared Sub Druecken(ByVal btn As Button)
+        GetType(Control).GetMethod("Select", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(Boolean), GetType(Boolean)}, Nothing).Invoke(btn, {True, True})
+        If btn.FindForm().ActiveControl Is btn Then btn.PerformClick()
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>Two clicks into a cell: the second edits it (and opens a lookup's list).</summary>
     Private Shared Sub Bearbeiten(ByVal dgv As DataGridView, ByVal intZeile As Integer, ByVal intSpalte As Integer)
         Klicken(dgv, intZeile, intSpalte)
@@ -130,6 +137,22 @@ Public Class FormStammEPATests
             frm.btnSpeichern.PerformClick()
             Assert.Equal("4711", clsDataEPA.GetDefHiebKennung().Rows.Find(36S)("Hiebskennung").ToString())
             Assert.Equal(Tabelle(frm).Rows.Count, dgv.NewRowIndex)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EmptiedCell_KeepsItsRowWithTheRowError_AndIsNotSaved()
+        Using frm As formStammEPA = Hiebskennungen()
+            frm.optEHDefBehandlungseinheit.Checked = True
+            Dim dgv As DataGridView = frm.dgvEHDef
+            Bearbeiten(dgv, 1, 1)
+            dgv.EditingControl.Text = ""
+            Taste(dgv, Keys.Tab)
+            Taste(dgv, Keys.Down)
+            Assert.Equal(1, dgv.CurrentCell.RowIndex)
+            Assert.Equal("Diese Zeile hat noch nicht korrigierte Fehler", dgv.Rows(1).ErrorText)
+            Druecken(frm.btnSpeichern)
+            Assert.Equal("KI", clsDataEPA.GetDefBHE().Rows.Find(2S)("BHEKuerzel"))
         End Using
     End Sub
 
