@@ -16,6 +16,13 @@ Public Class FormStammEPATests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>A button clicked: it takes the focus first, and is clicked only where the grid lets the focus go.</summary>
+    Private Shared Sub Druecken(ByVal btn As Button)
+        GetType(Control).GetMethod("Select", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(Boolean), GetType(Boolean)}, Nothing).Invoke(btn, {True, True})
+        If btn.FindForm().ActiveControl Is btn Then btn.PerformClick()
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>Two clicks into a cell: the second edits it (and opens a lookup's list).</summary>
     Private Shared Sub Bearbeiten(ByVal dgv As DataGridView, ByVal intZeile As Integer, ByVal intSpalte As Integer)
         Klicken(dgv, intZeile, intSpalte)
@@ -26,12 +33,6 @@ Public Class FormStammEPATests
     Private Shared Sub Taste(ByVal dgv As DataGridView, ByVal taste As Keys)
         If dgv.ContainsFocus Then GetType(DataGridView).GetMethod("ProcessDataGridViewKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, {New KeyEventArgs(taste)})
         Application.DoEvents()
-    End Sub
-
-    ''' <summary>speichern clicked: the mouse press takes the focus to the button.</summary>
-    Private Shared Sub Speichern(ByVal frm As formStammEPA)
-        GetType(Control).GetMethod("Select", BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(Boolean), GetType(Boolean)}, Nothing).Invoke(frm.btnSpeichern, {True, True})
-        frm.btnSpeichern.PerformClick()
     End Sub
 
     ''' <summary>The form on fresh databases, showing the table EHDefHiebskennung.</summary>
@@ -145,13 +146,29 @@ Public Class FormStammEPATests
             Dim dgv As DataGridView = frm.dgvEHDef
             Bearbeiten(dgv, 0, 1)
             dgv.EditingControl.Text = "815"
-            Speichern(frm)
+            Druecken(frm.btnSpeichern)
             Klicken(dgv, dgv.NewRowIndex, 0)
             Bearbeiten(dgv, dgv.CurrentCell.RowIndex, 1)
             dgv.EditingControl.Text = "4711"
-            Speichern(frm)
+            Druecken(frm.btnSpeichern)
             Assert.Equal("815", clsDataEPA.GetDefHiebKennung().Rows.Find(11S)("Hiebskennung").ToString())
             Assert.Equal("4711", clsDataEPA.GetDefHiebKennung().Rows.Find(36S)("Hiebskennung").ToString())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EmptiedCell_KeepsItsRowWithTheRowError_AndIsNotSaved()
+        Using frm As formStammEPA = Hiebskennungen()
+            frm.optEHDefBehandlungseinheit.Checked = True
+            Dim dgv As DataGridView = frm.dgvEHDef
+            Bearbeiten(dgv, 1, 1)
+            dgv.EditingControl.Text = ""
+            Taste(dgv, Keys.Tab)
+            Taste(dgv, Keys.Down)
+            Assert.Equal(1, dgv.CurrentCell.RowIndex)
+            Assert.Equal("Diese Zeile hat noch nicht korrigierte Fehler", dgv.Rows(1).ErrorText)
+            Druecken(frm.btnSpeichern)
+            Assert.Equal("KI", clsDataEPA.GetDefBHE().Rows.Find(2S)("BHEKuerzel"))
         End Using
     End Sub
 
