@@ -106,6 +106,18 @@ Partial Class formStammEPA
     End Function
 
     ''' <summary>
+    ''' Mono's button clicks on its key (Alt+S) without the check a click makes, and Mono's grid goes
+    ''' into edit on that key: a row in edit was not saved, a flagged row was, and the save's reload
+    ''' left the grid without its rows, so that the program died when the grid next lost the focus.
+    ''' speichern takes the focus first here, as a click does, and is clicked only if the grid lets it go.
+    ''' </summary>
+    Protected Overrides Function ProcessMnemonic(ByVal charCode As Char) As Boolean
+        If Not IsMnemonic(charCode, btnSpeichern.Text) Then Return MyBase.ProcessMnemonic(charCode)
+        btnSpeichern.Select()
+        Return ActiveControl IsNot btnSpeichern OrElse MyBase.ProcessMnemonic(charCode)
+    End Function
+
+    ''' <summary>
     ''' Mono's own add row goes wrong with a bound table: it commits an empty row at once and then
     ''' loses cells (an error on the next click, Tab or table change). Entering the add row adds a row
     ''' to the table here instead, with the next free key; the add row comes back once the cursor

@@ -157,6 +157,23 @@ Public Class FormStammEPATests
     End Sub
 
     <Fact>
+    Public Sub AltS_WithALookupInEdit_SavesTheRow_AndTheGridKeepsItsRows()
+        Using frm As formStammEPA = Hiebskennungen()
+            Dim dgv As DataGridView = frm.dgvEHDef
+            Bearbeiten(dgv, 0, 1)
+            dgv.EditingControl.Text = "815"
+            Klicken(dgv, 1, dgv.Columns("colbxBHT").Index)
+            Taste(dgv, Keys.F2)
+            GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv.EditingControl, {New KeyEventArgs(Keys.Down)})
+            ' Alt+S, as its key reaches the form from the focused edit box
+            GetType(Control).GetMethod("ProcessDialogChar", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv.EditingControl, {"s"c})
+            Assert.Equal(Tabelle(frm).Rows.Count + 1, dgv.Rows.Count)
+            Assert.Equal("815", clsDataEPA.GetDefHiebKennung().Rows.Find(11S)("Hiebskennung").ToString())
+            Assert.Equal(3S, clsDataEPA.GetDefHiebKennung().Rows.Find(12S)("BHTID"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EmptiedCell_KeepsItsRowWithTheRowError_AndIsNotSaved()
         Using frm As formStammEPA = Hiebskennungen()
             frm.optEHDefBehandlungseinheit.Checked = True
