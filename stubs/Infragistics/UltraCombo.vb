@@ -410,8 +410,15 @@ Namespace Infragistics.Win.UltraWinGrid
             If m_liste.Quelle IsNot Nothing Then Fuellen()
         End Sub
 
+        ''' <summary>The list opens on the row of the value; opening it takes no row (a combo joined to
+        ''' its list here keeps its value).</summary>
         Protected Overrides Sub OnDropDown(ByVal e As EventArgs)
-            Fuellen()
+            m_intern += 1
+            Try
+                Fuellen()
+            Finally
+                m_intern -= 1
+            End Try
             MyBase.OnDropDown(e)
         End Sub
 

@@ -320,6 +320,22 @@ Public Class FormVorkTests
         End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Guete_BaumartListeGeoeffnetUndGeschlossenAendertNichts()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 6, 1, 3)
+                frmVork.tbctrlVork.SelectedIndex = 2
+                ' the species list opened and closed again: Buche stays
+                frmVork.ucbGutBA.DroppedDown = True
+                frmVork.ucbGutBA.DroppedDown = False
+                Assert.Equal("Buche", frmVork.ucbGutBA.Text)
+                Assert.Equal(6, CInt(frmVork.ugrGute.Rows(0).Cells("IDBa").Value))
+            End Using
+        End Sub)
+    End Sub
+
     ''' <summary>A model harvest with one species-collective (Fichte) whose default grades are saved, on the grades tab.</summary>
     Private Shared Function HiebMitGuete(ByVal frmVork As formVork) As Integer
         Dim intHieb As Integer = HiebAufBHD(frmVork)
