@@ -190,11 +190,20 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim eltern As CurrencyManager = TryCast(bc(oben.Key, oben.Value), CurrencyManager)
             If pfad.IndexOf("."c) = i AndAlso TypeOf Quelle Is DataSet Then
                 If Not bc.Contains(Quelle, pfad) AndAlso (eltern Is Nothing OrElse eltern.Position < 0) Then Return Nothing
+                If Not bc.Contains(Quelle, pfad) Then AddHandler eltern.PositionChanged, AddressOf ErsteZeile
                 Return New KeyValuePair(Of Object, String)(Quelle, pfad)
             End If
             Dim rel As DataRelation = Tabelle(Quelle, pfad.Substring(0, i)).ChildRelations(pfad.Substring(i + 1))
             Return New KeyValuePair(Of Object, String)(KindListe.Holen(bc, Quelle, pfad, eltern, rel).Ansicht, "")
         End Function
+
+        ''' <summary>Mono's related list throws when its parent list is emptied (a table cleared), which stops the
+        ''' parent list's reset: filled anew, the parent list kept no current row, where .NET's (and Mono's own,
+        ''' when nothing throws) stands on its first row. It is put there before the related list hears of it.</summary>
+        Private Shared Sub ErsteZeile(ByVal sender As Object, ByVal e As EventArgs)
+            Dim cm As CurrencyManager = DirectCast(sender, CurrencyManager)
+            If cm.Position < 0 AndAlso cm.Count > 0 Then cm.Position = 0
+        End Sub
 
         ''' <summary>The tables a band's member path runs through (where new rows may let it bind).</summary>
         Friend Function PfadTabellen(ByVal band As UltraGridBand) As List(Of DataTable)

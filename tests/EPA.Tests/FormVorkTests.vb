@@ -294,6 +294,24 @@ Public Class FormVorkTests
     End Sub
 
     <Fact>
+    Public Sub BHD_ZurueckNachNeuSchliesstDasFormular()
+        Using frmVork As formVork = Oeffnen("Modelldefinition")
+            ChainHieb.OhneMsgBox(Sub()
+                HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 6, 1, 3)
+                frmVork.tbctrlVork.SelectedIndex = 2
+                frmVork.tbctrlVork.SelectedIndex = 1
+                ' Neu clicked (the button takes the focus): the form is in edit
+                frmVork.btnNewtbpgBHD.Focus()
+                frmVork.btnNewtbpgBHD.PerformClick()
+            End Sub)
+            ' Zurück, Yes to 'cancel editing': the collectives are loaded anew and the form closes
+            Assert.Equal(1, ChainHieb.OhneMsgBox(Sub() frmVork.btnZurVork.PerformClick(), "Editiervorgang abbrechen"))
+            Assert.False(frmVork.Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Guete_ZweitesKollektivMitEigenenAngaben()
         ChainHieb.OhneMsgBox(Sub()
             ' an estimate: each collective's BHD range comes from its mean BHD
