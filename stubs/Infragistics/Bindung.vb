@@ -30,15 +30,19 @@ Namespace Infragistics.Win
             Return String.Join(".", teile)
         End Function
 
-        ''' <summary>Rewrites each binding added to the control whose path is spelled otherwise; each writes in an edit.</summary>
+        ''' <summary>Rewrites each binding added to the control whose path is spelled otherwise; each writes in an edit,
+        ''' and only a value changed.</summary>
         Friend Shared Sub Anpassen(ByVal control As Control)
             AddHandler control.DataBindings.CollectionChanged, AddressOf Hinzugefuegt
+            AddHandler control.Validating, Sub(s, e) Stummschalten(control)
         End Sub
 
         Private Shared Sub Hinzugefuegt(ByVal sender As Object, ByVal e As CollectionChangeEventArgs)
             Dim b As Binding = TryCast(e.Element, Binding)
             If e.Action <> CollectionChangeAction.Add OrElse b Is Nothing Then Return
             AddHandler b.Parse, Sub(s, a) Bearbeiten(b.BindingManagerBase)
+            ' after the binding's own handler: it writes again at the next validation
+            AddHandler b.Control.Validating, Sub(s, a) If m_stumm.Remove(b) Then b.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation
             Dim pfad As String = Bindung.Pfad(b.DataSource, b.BindingMemberInfo.BindingMember)
             If pfad = b.BindingMemberInfo.BindingMember Then Return
             Dim bindings As ControlBindingsCollection = DirectCast(sender, ControlBindingsCollection)
@@ -53,6 +57,23 @@ Namespace Infragistics.Win
             b.DataSourceUpdateMode = DataSourceUpdateMode.Never
             bindings.Remove(b)
             bindings.Add(neu)
+        End Sub
+
+        ''' <summary>Bindings kept from writing in the validation running.</summary>
+        Private Shared ReadOnly m_stumm As New List(Of Binding)
+
+        ''' <summary>Before the bindings of a control write its values (Mono's at each validation): one whose value
+        ''' is the row's writes nothing, as .NET's writes only a value changed (a write opens an edit on the row,
+        ''' and the form's own writes into the row, a save on another tab, went into that edit and were lost).</summary>
+        Private Shared Sub Stummschalten(ByVal control As Control)
+            For Each b As Binding In control.DataBindings
+                Dim liste As BindingManagerBase = b.BindingManagerBase
+                Dim feld As PropertyDescriptor = If(liste Is Nothing OrElse liste.Position < 0, Nothing, liste.GetItemProperties().Find(b.BindingMemberInfo.BindingField, True))
+                If feld Is Nothing OrElse b.DataSourceUpdateMode <> DataSourceUpdateMode.OnValidation Then Continue For
+                If Convert.ToString(TypeDescriptor.GetProperties(control)(b.PropertyName).GetValue(control)) <> Convert.ToString(feld.GetValue(liste.Current)) Then Continue For
+                b.DataSourceUpdateMode = DataSourceUpdateMode.Never
+                m_stumm.Add(b)
+            Next
         End Sub
 
         ''' <summary>The list's current row takes the values written in an edit, as .NET's binding writes them

@@ -336,6 +336,25 @@ Public Class FormVorkTests
         End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Guete_BaumartBetretenHoeheAufBHDGespeichert()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 6, 1, 3)
+                ' left in the edit of BHD/Höhe (Yes to "Editiervorgang abbrechen?"), the Güte tab leaves the species box enabled
+                frmVork.nudMHoehe.Focus()
+                frmVork.tbctrlVork.SelectedIndex = 2
+                ' the box entered and left as it was: the mean height changed on BHD/Höhe afterwards is saved
+                frmVork.ucbGutBA.Focus()
+                frmVork.tbctrlVork.SelectedIndex = 1
+                frmVork.nudMHoehe.Value = 26
+                frmVork.btnSavetbpgBHD.PerformClick()
+                Assert.Equal(26, CInt(ChainHieb.Wert("SELECT mHoehe_m FROM M2BaKollInfo WHERE IDHieb = " & intHieb)))
+            End Using
+        End Sub, "Editiervorgang")
+    End Sub
+
     ''' <summary>A model harvest with one species-collective (Fichte) whose default grades are saved, on the grades tab.</summary>
     Private Shared Function HiebMitGuete(ByVal frmVork As formVork) As Integer
         Dim intHieb As Integer = HiebAufBHD(frmVork)
