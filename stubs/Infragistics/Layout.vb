@@ -189,8 +189,10 @@ Namespace Infragistics.Win.UltraWinGrid
             If oben.Key Is Nothing Then Return oben
             Dim eltern As CurrencyManager = TryCast(bc(oben.Key, oben.Value), CurrencyManager)
             If pfad.IndexOf("."c) = i AndAlso TypeOf Quelle Is DataSet Then
-                If Not bc.Contains(Quelle, pfad) AndAlso (eltern Is Nothing OrElse eltern.Position < 0) Then Return Nothing
-                If Not bc.Contains(Quelle, pfad) Then AddHandler eltern.PositionChanged, AddressOf ErsteZeile
+                If Not bc.Contains(Quelle, pfad) Then
+                    If eltern Is Nothing OrElse eltern.Position < 0 Then Return Nothing
+                    AddHandler eltern.PositionChanged, AddressOf ErsteZeile
+                End If
                 Return New KeyValuePair(Of Object, String)(Quelle, pfad)
             End If
             Dim rel As DataRelation = Tabelle(Quelle, pfad.Substring(0, i)).ChildRelations(pfad.Substring(i + 1))
