@@ -153,6 +153,19 @@ Partial Class formStammEPA
     End Sub
 
     ''' <summary>
+    ''' Mono's grid, deleting the row above the add row, moves the cursor into the add row before it
+    ''' takes the deleted row away; the row added on entering it (here, or by Mono's own add row)
+    ''' left the cursor in the removed row ('Index was out of range' on the next click, 'Invalid
+    ''' ColumnIndex' on another table). The add row is hidden while Delete removes rows, so the
+    ''' cursor goes to the row above and nothing is added.
+    ''' </summary>
+    Private Sub dgvEHDef_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvEHDef.KeyDown
+        If e.KeyCode <> Keys.Delete OrElse drvNeu IsNot Nothing Then Exit Sub
+        dgvEHDef.AllowUserToAddRows = False
+        BeginInvoke(New MethodInvoker(Sub() dgvEHDef.AllowUserToAddRows = True))
+    End Sub
+
+    ''' <summary>
     ''' Mono's grid shows the written new row twice, so the rows are made anew from the table. A new
     ''' row left with nothing but its key is dropped, as the add row drops it. A row with a flagged
     ''' cell has the cursor back by now, and stays the new row.

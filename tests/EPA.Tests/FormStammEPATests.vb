@@ -127,6 +127,25 @@ Public Class FormStammEPATests
     End Sub
 
     <Fact>
+    Public Sub LastRow_Deleted_IsSaved_AndTheGridAndTheTableChoiceKeepWorking()
+        Using frm As formStammEPA = Hiebskennungen()
+            frm.optEHDefBHT.Checked = True
+            Dim dgv As DataGridView = frm.dgvEHDef
+            Klicken(dgv, 4, 1)
+            Klicken(dgv, 4, -1)
+            ' Delete as its key reaches the grid (KeyDown first)
+            GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, {New KeyEventArgs(Keys.Delete)})
+            Application.DoEvents()
+            Klicken(dgv, 2, 1)
+            Druecken(frm.btnSpeichern)
+            Assert.Equal(4, clsDataEPA.GetDefBHT().Rows.Count)
+            Assert.Equal(5, dgv.Rows.Count)
+            frm.optEHDefFoA98.Checked = True
+            frm.Refresh()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AddRow_TypedInto_IsSavedWithTheNextKey_AndTheAddRowComesBack()
         Using frm As formStammEPA = Hiebskennungen()
             Dim dgv As DataGridView = frm.dgvEHDef
