@@ -19,6 +19,11 @@ Namespace Infragistics.Win.UltraWinGrid
             SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
             RowHeadersWidth = 24
             AutoGenerateColumns = True
+            ' the user's scroll goes before a cell not shown yet (see OnPaint); Mono repaints only where its own first column changes
+            AddHandler HorizontalScrollBar.Scroll, Sub()
+                                                       m_zelleZeigen = False
+                                                       Invalidate()
+                                                   End Sub
         End Sub
 
         ''' <summary>Shows the band's settings: columns (hidden, caption, order, width, format, no edit), add/update rights.</summary>
@@ -170,8 +175,74 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
             MyBase.OnCurrentCellChanged(e)
+            m_zelleZeigen = True
             m_grid.AnsichtZeileGewechselt(Me, False)
         End Sub
+
+        Private Function SichtbareSpalten() As List(Of DataGridViewColumn)
+            Dim spalten As New List(Of DataGridViewColumn)
+            For Each c As DataGridViewColumn In Columns
+                If c.Visible Then spalten.Add(c)
+            Next
+            spalten.Sort(Function(x, y) x.DisplayIndex.CompareTo(y.DisplayIndex))
+            Return spalten
+        End Function
+
+        Private Shared ReadOnly s_ersteSpalte As Reflection.FieldInfo = GetType(DataGridView).GetField("first_col_index", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Private m_zelleZeigen As Boolean
+
+        ''' <summary>Mono's grid finds the first column it shows from the scroll offset by counting its columns
+        ''' in index order, hidden ones with their widths, shows from that place in display order, and scrolls
+        ''' to a cell moved to by the same count, while its scroll range holds the visible columns alone: with
+        ''' the band's hidden and reordered columns the last ones never came into view. The view shows from the
+        ''' first visible column (in display order) that begins at the offset or after it, no further than
+        ''' where the last one fits, and a cell just moved to whole.</summary>
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            Dim spalten As List(Of DataGridViewColumn) = SichtbareSpalten()
+            If s_ersteSpalte IsNot Nothing AndAlso spalten.Count > 0 Then
+                Dim links(spalten.Count) As Integer
+                For i As Integer = 0 To spalten.Count - 1
+                    links(i + 1) = links(i) + spalten(i).Width
+                Next
+                Dim breite As Integer = ClientSize.Width - If(RowHeadersVisible, RowHeadersWidth, 0) - If(VerticalScrollBar.Visible, VerticalScrollBar.Width, 0)
+                Dim ende As Integer = 0
+                Do While ende < spalten.Count - 1 AndAlso links(spalten.Count) - links(ende) > breite
+                    ende += 1
+                Loop
+                Dim erste As Integer = 0
+                Do While erste < ende AndAlso links(erste) < HorizontalScrollingOffset
+                    erste += 1
+                Loop
+                Dim zelle As Integer = If(m_zelleZeigen AndAlso CurrentCell IsNot Nothing, spalten.IndexOf(CurrentCell.OwningColumn), -1)
+                m_zelleZeigen = False
+                If zelle >= 0 Then
+                    erste = Math.Min(erste, zelle)
+                    Do While erste < zelle AndAlso links(zelle + 1) - links(erste) > breite
+                        erste += 1
+                    Loop
+                    HorizontalScrollingOffset = links(erste)
+                    HorizontalScrollBar.Value = Math.Min(links(erste), HorizontalScrollBar.Maximum)
+                End If
+                s_ersteSpalte.SetValue(Me, spalten(erste).DisplayIndex)
+            End If
+            MyBase.OnPaint(e)
+        End Sub
+
+        ''' <summary>Mono's grid moves Right, Left, Home and End to the column beside (or at the end) in display
+        ''' order and, where that one is hidden, on to the next visible one in index order (back, or past the
+        ''' visible ones between): they move to the next visible column in display order.</summary>
+        Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
+            Dim spalten As List(Of DataGridViewColumn) = SichtbareSpalten()
+            Dim hier As Integer = If(CurrentCell Is Nothing, -1, spalten.IndexOf(CurrentCell.OwningColumn))
+            Dim ziel As Integer = hier
+            If e.KeyData = Keys.Right Then ziel = Math.Min(hier + 1, spalten.Count - 1)
+            If e.KeyData = Keys.Left Then ziel = Math.Max(hier - 1, 0)
+            If e.KeyData = Keys.Home Then ziel = 0
+            If e.KeyData = Keys.End Then ziel = spalten.Count - 1
+            If hier < 0 OrElse ziel = hier Then Return MyBase.ProcessDataGridViewKey(e)
+            CurrentCell = Rows(CurrentCell.RowIndex).Cells(spalten(ziel).Index)
+            Return True
+        End Function
 
         Private m_zelleSetzen As Integer
         Private m_auswahl As Boolean

@@ -27,6 +27,14 @@ Public Class FormSerienTests
         Return frm
     End Function
 
+    ''' <summary>The view painted, its last visible column (by display order) lies whole in it.</summary>
+    Private Shared Function LetzteSpalteGezeigt(ByVal dgv As DataGridView) As DataGridViewColumn
+        dgv.Refresh()
+        Dim letzte As DataGridViewColumn = dgv.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).Last()
+        Assert.InRange(dgv.GetColumnDisplayRectangle(letzte.Index, False).Right, letzte.Width, dgv.ClientSize.Width)
+        Return letzte
+    End Function
+
     Private Shared Function Zeilen(ByVal strSQL As String, ByVal intSerie As Integer) As DataTable
         Return clsDbEPA.GetSerieQuelltable(strSQL, intSerie)
     End Function
@@ -197,7 +205,21 @@ Public Class FormSerienTests
             frm.rbSumme.Checked = True
             Assert.True(frm.dgvSummen.Visible)
             Assert.Equal(CSng(dtPot.Rows(0)(2)) + CSng(dtPot.Rows(1)(2)), CSng(frm.dgvSummen.Rows(0).Cells("WirtPot_MpsHoch").Value), 3)
+            ' each visible column of the views with hidden columns comes into view: the thumb dragged to the end, Right from the first cell
+            frm.rbTechnisch.Checked = True
+            Dim dgv As DataGridView = FormVorkTests.Ansicht(frm.ugrEHTechnisch)
+            Dim hsb As HScrollBar = dgv.Controls.OfType(Of HScrollBar)().First()
+            dgv.Refresh()
+            hsb.Value = hsb.Maximum - hsb.LargeChange + 1
+            GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(hsb, {New ScrollEventArgs(ScrollEventType.ThumbPosition, hsb.Value)})
+            LetzteSpalteGezeigt(dgv)
             frm.rbWirtschaft.Checked = True
+            dgv = FormVorkTests.Ansicht(frm.ugrEHWirtschaft)
+            dgv.CurrentCell = dgv.Rows(0).Cells(0)
+            For i As Integer = 1 To dgv.Columns.Count
+                GetType(DataGridView).GetMethod("ProcessDataGridViewKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(dgv, {New KeyEventArgs(Keys.Right)})
+            Next
+            Assert.Equal(LetzteSpalteGezeigt(dgv).Index, dgv.CurrentCell.ColumnIndex)
             frm.btnExcelEPA.PerformClick()
             Using datei As New FileStream(Path.Combine(clsDbEPA.strEXCELExportPath, "EPA_Serie" & intSerie & ".xls"), FileMode.Open)
                 Dim blatt As NPOI.SS.UserModel.ISheet = New NPOI.HSSF.UserModel.HSSFWorkbook(datei).GetSheetAt(0)
