@@ -137,8 +137,9 @@ Partial Class formStammEPA
 
     Private Sub NeueZeile(ByVal sender As Object, ByVal e As DataTableNewRowEventArgs)
         Dim colKey As DataColumn = e.Row.Table.PrimaryKey(0)
-        Dim objMax As Object = e.Row.Table.Compute("MAX(" & colKey.ColumnName & ")", "")
-        e.Row(colKey) = If(IsDBNull(objMax), 0, CInt(objMax)) + 1
+        ' a row deleted but not yet saved keeps its key in the database until speichern
+        Dim dvSchluessel As New DataView(e.Row.Table, "", colKey.ColumnName & " DESC", DataViewRowState.CurrentRows Or DataViewRowState.Deleted)
+        e.Row(colKey) = If(dvSchluessel.Count = 0, 0, CInt(dvSchluessel(0)(colKey.ColumnName))) + 1
     End Sub
 
     Private Sub dgvEHDef_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvEHDef.CellEnter

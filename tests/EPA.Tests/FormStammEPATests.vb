@@ -146,6 +146,24 @@ Public Class FormStammEPATests
     End Sub
 
     <Fact>
+    Public Sub LastRow_Deleted_ThenANewRow_IsSavedWithTheKeyAfterIt()
+        Using frm As formStammEPA = Hiebskennungen()
+            Dim dgv As DataGridView = frm.dgvEHDef
+            Klicken(dgv, 14, -1)
+            GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, {New KeyEventArgs(Keys.Delete)})
+            Application.DoEvents()
+            Klicken(dgv, dgv.NewRowIndex, 0)
+            Bearbeiten(dgv, dgv.CurrentCell.RowIndex, 1)
+            dgv.EditingControl.Text = "4711"
+            ChainHieb.OhneMsgBox(Sub() Druecken(frm.btnSpeichern))
+            Assert.Null(clsDataEPA.GetDefHiebKennung().Rows.Find(35S))
+            Assert.Equal("4711", clsDataEPA.GetDefHiebKennung().Rows.Find(36S)("Hiebskennung").ToString())
+            Assert.Equal(36S, dgv.Rows(14).Cells(0).Value)
+            Assert.Equal(15, dgv.Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AddRow_TypedInto_IsSavedWithTheNextKey_AndTheAddRowComesBack()
         Using frm As formStammEPA = Hiebskennungen()
             Dim dgv As DataGridView = frm.dgvEHDef
