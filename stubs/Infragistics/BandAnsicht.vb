@@ -179,7 +179,8 @@ Namespace Infragistics.Win.UltraWinGrid
             m_grid.AnsichtZeileGewechselt(Me, False)
         End Sub
 
-        Private Function SichtbareSpalten() As List(Of DataGridViewColumn)
+        ''' <summary>The visible columns in their shown order.</summary>
+        Friend Function SichtbareSpalten() As List(Of DataGridViewColumn)
             Dim spalten As New List(Of DataGridViewColumn)
             For Each c As DataGridViewColumn In Columns
                 If c.Visible Then spalten.Add(c)

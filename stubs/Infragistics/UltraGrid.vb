@@ -488,11 +488,7 @@ Namespace Infragistics.Win.UltraWinGrid
         End Function
 
         Private Sub TabelleBand(ByVal erg As List(Of Object()), ByVal a As BandAnsicht, ByVal zeilen As RowsCollection, ByVal ebene As Integer)
-            Dim spalten As New List(Of DataGridViewColumn)
-            For Each c As DataGridViewColumn In a.Columns
-                If c.Visible Then spalten.Add(c)
-            Next
-            spalten.Sort(Function(x, y) x.DisplayIndex.CompareTo(y.DisplayIndex))
+            Dim spalten As List(Of DataGridViewColumn) = a.SichtbareSpalten()
             Dim kopf As New List(Of Object)(New Object(ebene - 1) {})
             For Each c As DataGridViewColumn In spalten
                 kopf.Add(c.HeaderText)
