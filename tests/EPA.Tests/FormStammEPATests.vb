@@ -35,6 +35,11 @@ Public Class FormStammEPATests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>A key as it first reaches a control (its KeyDown, before the grid or edit box handles it).</summary>
+    Private Shared Sub TasteAb(ByVal ctl As Control, ByVal taste As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, {New KeyEventArgs(taste)})
+    End Sub
+
     ''' <summary>The form on fresh databases, showing the table EHDefHiebskennung.</summary>
     Private Shared Function Hiebskennungen() As formStammEPA
         TestDb.Frisch()
@@ -102,7 +107,7 @@ Public Class FormStammEPATests
             ' by keyboard alone: F2, Down in the list, Tab (the first Tab ends the edit, the second moves on)
             Klicken(dgv, 11, intBHT)
             Taste(dgv, Keys.F2)
-            GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv.EditingControl, {New KeyEventArgs(Keys.Down)})
+            TasteAb(dgv.EditingControl, Keys.Down)
             Taste(dgv, Keys.Tab)
             Taste(dgv, Keys.Tab)
             Assert.Equal(intBHT + 1, dgv.CurrentCell.ColumnIndex)
@@ -134,7 +139,7 @@ Public Class FormStammEPATests
             Klicken(dgv, 4, 1)
             Klicken(dgv, 4, -1)
             ' Delete as its key reaches the grid (KeyDown first)
-            GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, {New KeyEventArgs(Keys.Delete)})
+            TasteAb(dgv, Keys.Delete)
             Application.DoEvents()
             Klicken(dgv, 2, 1)
             Druecken(frm.btnSpeichern)
@@ -150,7 +155,7 @@ Public Class FormStammEPATests
         Using frm As formStammEPA = Hiebskennungen()
             Dim dgv As DataGridView = frm.dgvEHDef
             Klicken(dgv, 14, -1)
-            GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv, {New KeyEventArgs(Keys.Delete)})
+            TasteAb(dgv, Keys.Delete)
             Application.DoEvents()
             Klicken(dgv, dgv.NewRowIndex, 0)
             Bearbeiten(dgv, dgv.CurrentCell.RowIndex, 1)
@@ -201,7 +206,7 @@ Public Class FormStammEPATests
             dgv.EditingControl.Text = "815"
             Klicken(dgv, 1, dgv.Columns("colbxBHT").Index)
             Taste(dgv, Keys.F2)
-            GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv.EditingControl, {New KeyEventArgs(Keys.Down)})
+            TasteAb(dgv.EditingControl, Keys.Down)
             ' Alt+S, as its key reaches the form from the focused edit box
             GetType(Control).GetMethod("ProcessDialogChar", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgv.EditingControl, {"s"c})
             Assert.Equal(Tabelle(frm).Rows.Count + 1, dgv.Rows.Count)
