@@ -266,9 +266,9 @@ Partial Public Class formVork
 
         Else
 
-            ' Unchecking re-enables the diameter group for every assortment, even where showsorti
-            ' disabled it for NbLb 2.
-            grpDurchm.Enabled = True
+            ' Unchecking re-enables the diameter group, except where showsorti disables it for
+            ' assortment 2 or 3 with NbLb 2.
+            grpDurchm.Enabled = Not ((CInt(ucbHKSSort.Value) = 2 OrElse CInt(ucbHKSSort.Value) = 3) AndAlso CDbl(lblNbLb.Text) = 2)
 
         End If
 
@@ -318,6 +318,8 @@ Partial Public Class formVork
 
     Private Sub ucbHKSSort_AfterCloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbHKSSort.AfterCloseUp
 
+        If IsNothing(ucbHKSSort.ActiveRow) Then Exit Sub
+
         'alle Durchmesserfelder zurücksetzen
         cbent.Checked = False
         cbMitt.Checked = False
@@ -337,8 +339,10 @@ Partial Public Class formVork
         ucbeueberm.Value = ucbHKSSort.ActiveRow.Cells("ZugabeWert").Value
         ' Setting this text raises lblEH_TextChanged, which hides or shows the minimum-centimetre
         ' fields again after showlaeng has set them, so a "cm" unit hides those fields even when
-        ' showlaeng showed them. The handler runs only if the text actually changes.
+        ' showlaeng showed them. The handler is also called directly, since it is raised only if
+        ' the text actually changes.
         lblEH.Text = ucbHKSSort.ActiveRow.Cells("ZugabeEinheit").Text
+        lblEH_TextChanged(lblEH, EventArgs.Empty)
 
         Select Case CInt(ucbHKSSort.Value)
             Case 1
@@ -387,9 +391,10 @@ Partial Public Class formVork
 
 
     Private Sub ucbLaeZu_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbLaeZu.Leave
+        If IsNothing(ucbLaeZu.ActiveRow) Then Exit Sub
         ucbLaeZu.Value = ucbLaeZu.ActiveRow.Cells("Wert").Value
-        ' A unit of Nothing is shown as "%".
-        If IsNothing(ucbLaeZu.ActiveRow.Cells("Einheit").Value) Then
+        ' A unit of Nothing or a database null is shown as "%".
+        If IsNothing(ucbLaeZu.ActiveRow.Cells("Einheit").Value) OrElse IsDBNull(ucbLaeZu.ActiveRow.Cells("Einheit").Value) Then
             lblEH.Text = "%"
         Else
             lblEH.Text = CStr(ucbLaeZu.ActiveRow.Cells("Einheit").Value)

@@ -11,6 +11,7 @@ Partial Public Class formVork
     ''' message box is the only report.
     ''' </summary>
     Private Sub ucbVorSort_AfterCloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbVorSort.AfterCloseUp
+        If IsNothing(ucbVorSort.ActiveRow) Then Exit Sub
         Try
             If Me.ucbVorSort.ActiveRow.Cells("HKSSorteID").Value Is DBNull.Value Then
                 Me.ucbHKSSort.Value = 0

@@ -392,6 +392,8 @@ Partial Public Class formstamm
                 ucbLaeZu.Value = RowSorti.Item("ZugabeWert")
                 ucbeueberm.Value = RowSorti.Item("ZugabeWert")
                 lblEH.Text = RowSorti.Item("ZugabeEinheit")
+                ' Called directly, as the event is raised only when the text changes.
+                lblEH_TextChanged(lblEH, EventArgs.Empty)
                 uneLZugMincm.Value = RowSorti.Item("ZugabeMin_cm")
                 ucbRund.Value = RowSorti.Item("LaengeRund_m")
                 ucbEHBegr.Value = RowSorti.Item("EinheitMengeID")

@@ -58,6 +58,7 @@ Partial Public Class formstamm
     End Sub
 
     Private Sub ucbHKSSort_AfterCloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbHKSSort.AfterCloseUp
+        If IsNothing(ucbHKSSort.ActiveRow) Then Exit Sub
         ' The flags are cleared before showsorti so that a box disabled in the new group cannot
         ' keep a check from the old group.
         cbent.Checked = False
@@ -508,8 +509,8 @@ Partial Public Class formstamm
 
     Private Sub lblEH_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblEH.TextChanged
 
-        ' Any assignment to lblEH.Text triggers this. The cm unit hides the minimum cm entry, and
-        ' every other unit shows it.
+        ' A changed lblEH.Text raises this, and a newly set unit calls it. The cm unit hides the
+        ' minimum cm entry, and every other unit shows it.
         If lblEH.Text = "cm" Then
             uneLZugMincm.Hide()
             lblZmincm.Hide()
