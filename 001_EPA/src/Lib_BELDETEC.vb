@@ -502,6 +502,8 @@ Module Lib_BELDETEC
 
                 dsBELDETEC.Tables("Flurstueck").Rows.Add(rowFlurst)
 
+            Else
+                reader.Close()
             End If
 
 
@@ -635,8 +637,8 @@ Module Lib_BELDETEC
                         rowFlurst("XholzLaenge_m") = reader.GetValue(15)
                         rowFlurst("KbruchAnt_pz") = reader.GetValue(16)
                         rowFlurst("IDGQual") = reader.GetValue(17)
-                        If reader.GetValue(17) Is Nothing Then
-                            rowFlurst("IDGQual") = reader.GetValue(17)
+                        If reader.IsDBNull(17) Then
+                            rowFlurst("IDGQual") = reader.GetValue(18)
                         End If
                         If blnaddba Then
                             dsBELDETEC.Tables("FlurstueckBA").Rows.Add(rowFlurst)
@@ -889,9 +891,11 @@ Module Lib_BELDETEC
                 rowFlurst("IDHieb") = inthiebid
                 rowFlurst("IDBP") = 0
 
+                dsBELDETEC.Tables("Flurstueck").Rows.Add(rowFlurst)
+            Else
+                reader.Close()
             End If
 
-            dsBELDETEC.Tables("Flurstueck").Rows.Add(rowFlurst)
             daFlurst.Update(dsBELDETEC, "Flurstueck")
             dsBELDETEC.Tables("Flurstueck").AcceptChanges()
 
@@ -1510,7 +1514,7 @@ Module Lib_BELDETEC
                             rdsTemp.GetValue(25) < mittenstreichmass Then
                                 strba = strba & "HINWEIS: Mindest-Mittendurchmesser für STH < " & mittenstreichmass & vbNewLine
                             End If
-                            If rdsTemp.GetValue(1) = 2 And rdsTemp.GetValue(29) = True Then
+                            If rdsTemp.GetValue(39) = 2 And rdsTemp.GetValue(29) = True Then
                                 strba = strba & "FEHLER: Entrindung für Laubholz" & vbNewLine
                                 proofLos = False
                             End If
@@ -1750,6 +1754,7 @@ Module Lib_BELDETEC
                 If reader.HasRows = True Then
                     getwaldorte = True
                 Else
+                    reader.Close()
                     Exit Function
                 End If
             End If
