@@ -36,13 +36,13 @@ Partial Public Class clsDbEPA
 
             dbReaderSelect = cmdDbSelect.ExecuteReader
 
-            ' Only the last non-null group read is kept; sums from earlier groups are overwritten,
-            ' not added.
+            ' The sums of all non-null groups read are added up, so a cut found both as main cut
+            ' and as partner cut counts fully.
             If dbReaderSelect.HasRows Then
                 Do While dbReaderSelect.Read
                     If dbReaderSelect.IsDBNull(0) = False Then
                         ' 0=Anteil
-                        sngTemp = CDbl(dbReaderSelect.GetValue(0))
+                        sngTemp += CDbl(dbReaderSelect.GetValue(0))
                     End If
                 Loop
             End If
@@ -104,6 +104,7 @@ Partial Public Class clsDbEPA
         Catch excDb As Exception
             Dim strError As String = "Fehler " & "Routine clsDbEPA.FnGetEHVariantenTyp:" & excDb.Message
             MsgBox(strError)
+            Throw
         Finally
             If dbReaderSelect IsNot Nothing AndAlso Not dbReaderSelect.IsClosed Then dbReaderSelect.Close()
             If dbReaderSelect IsNot Nothing Then dbReaderSelect = Nothing
@@ -219,6 +220,7 @@ Partial Public Class clsDbEPA
         Dim hl As Integer
         Dim ic As Integer = 0
         Dim HiebIdListe As ArrayList
+        Dim trans As OleDbTransaction = Nothing
         Dim cmdDbDelete As New OleDbCommand
         Dim mparam As New OleDbParameter
 
@@ -230,13 +232,14 @@ Partial Public Class clsDbEPA
 
             If clsGlobal.cnnDbHieb.State = ConnectionState.Closed Then clsGlobal.cnnDbHieb.Open()
 
-            ' Each statement commits on its own; an exception inside the loop leaves earlier cuts
-            ' deleted and skips the reset.
+            ' All statements run in one transaction; an exception inside the loop rolls back earlier
+            ' deletes and the reset is not applied.
+            trans = clsGlobal.cnnDbHieb.BeginTransaction()
             For hl = 0 To HiebIdListe.Count - 1
                 ' The ArrayList item is converted implicitly to Integer.
                 ic = HiebIdListe.Item(hl)
                 strSQLDelete = strDelete & " FROM M1HiebID WHERE IDHieb = ? "
-                cmdDbDelete = New OleDbCommand(strSQLDelete, clsGlobal.cnnDbHieb)
+                cmdDbDelete = New OleDbCommand(strSQLDelete, clsGlobal.cnnDbHieb, trans)
                 mparam = cmdDbDelete.Parameters.Add("@IDHieb", OleDbType.Integer)
                 mparam.SourceColumn = "IDHieb"
                 mparam.Value = ic
@@ -246,18 +249,21 @@ Partial Public Class clsDbEPA
             ' Runs after the deletes so the series' assignments no longer point to the cuts just
             ' removed.
             strSQLDelete = "UPDATE M0SerienZuordnung SET HiebIDNeu = 0, HiebIDNeuPartner = 0 WHERE IDSerie = ? "
-            cmdDbDelete = New OleDbCommand(strSQLDelete, clsGlobal.cnnDbHieb)
+            cmdDbDelete = New OleDbCommand(strSQLDelete, clsGlobal.cnnDbHieb, trans)
             mparam = cmdDbDelete.Parameters.Add("@IDSerie", OleDbType.Integer)
             mparam.SourceColumn = "IDSerie"
             mparam.Value = SerieID
             cmdDbDelete.ExecuteNonQuery()
+            trans.Commit()
 
             If mparam IsNot Nothing Then mparam = Nothing
             If cmdDbDelete IsNot Nothing Then cmdDbDelete = Nothing
 
         Catch excDb As Exception
+            If trans IsNot Nothing AndAlso trans.Connection IsNot Nothing Then trans.Rollback()
             strError = "Fehler clsDbEPA.DeleteTabelleEPASerienHiebe: " & excDb.Message
             MsgBox(strError)
+            Throw
         Finally
         End Try
 

@@ -32,6 +32,11 @@ Namespace Global.System.Data.OleDb
             Me.Connection = connection
         End Sub
 
+        Public Sub New(cmdText As String, connection As OleDbConnection, transaction As OleDbTransaction)
+            Me.New(cmdText, connection)
+            Me.Transaction = transaction
+        End Sub
+
         Public Overrides Property CommandText As String = ""
         Public Overrides Property CommandTimeout As Integer = 30
         Public Overrides Property CommandType As CommandType = CommandType.Text
