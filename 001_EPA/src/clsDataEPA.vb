@@ -44,9 +44,12 @@ Public Class clsDataEPA
         dt = New DataTable()
         ' The connection is opened here, so Fill leaves it open and the explicit Close is
         ' required.
-        DbConnection.Open()
-        DbDataAdapter.Fill(dt)
-        DbConnection.Close()
+        Try
+            DbConnection.Open()
+            DbDataAdapter.Fill(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
         Return dt
 
@@ -87,14 +90,17 @@ Public Class clsDataEPA
         DbCommandBuilder = DbProviderFactory.CreateCommandBuilder
         DbCommandBuilder.DataAdapter = DbDataAdapter
 
-        DbConnection.Open()
+        Try
+            DbConnection.Open()
 
-        ' Only rows whose RowState is Added, Modified or Deleted are written. On success each one
-        ' becomes Unchanged, so an unchanged table causes no writes. The generated WHERE clause
-        ' compares original values, so a row changed in the database since loading raises a
-        ' DBConcurrencyException.
-        DbDataAdapter.Update(dt)
-        DbConnection.Close()
+            ' Only rows whose RowState is Added, Modified or Deleted are written. On success each one
+            ' becomes Unchanged, so an unchanged table causes no writes. The generated WHERE clause
+            ' compares original values, so a row changed in the database since loading raises a
+            ' DBConcurrencyException.
+            DbDataAdapter.Update(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -128,11 +134,13 @@ Public Class clsDataEPA
         DbCommandBuilder = DbProviderFactory.CreateCommandBuilder
         DbCommandBuilder.DataAdapter = DbDataAdapter
 
-        DbConnection.Open()
+        Try
+            DbConnection.Open()
 
-        DbDataAdapter.Update(dt)
-
-        DbConnection.Close()
+            DbDataAdapter.Update(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -166,11 +174,13 @@ Public Class clsDataEPA
         DbCommandBuilder = DbProviderFactory.CreateCommandBuilder
         DbCommandBuilder.DataAdapter = DbDataAdapter
 
-        DbConnection.Open()
+        Try
+            DbConnection.Open()
 
-        DbDataAdapter.Update(dt)
-
-        DbConnection.Close()
+            DbDataAdapter.Update(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -204,11 +214,13 @@ Public Class clsDataEPA
         DbCommandBuilder = DbProviderFactory.CreateCommandBuilder
         DbCommandBuilder.DataAdapter = DbDataAdapter
 
-        DbConnection.Open()
+        Try
+            DbConnection.Open()
 
-        DbDataAdapter.Update(dt)
-
-        DbConnection.Close()
+            DbDataAdapter.Update(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -241,11 +253,13 @@ Public Class clsDataEPA
         DbCommandBuilder = DbProviderFactory.CreateCommandBuilder
         DbCommandBuilder.DataAdapter = DbDataAdapter
 
-        DbConnection.Open()
+        Try
+            DbConnection.Open()
 
-        DbDataAdapter.Update(dt)
-
-        DbConnection.Close()
+            DbDataAdapter.Update(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -278,11 +292,13 @@ Public Class clsDataEPA
         DbCommandBuilder = DbProviderFactory.CreateCommandBuilder
         DbCommandBuilder.DataAdapter = DbDataAdapter
 
-        DbConnection.Open()
+        Try
+            DbConnection.Open()
 
-        DbDataAdapter.Update(dt)
-
-        DbConnection.Close()
+            DbDataAdapter.Update(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -313,9 +329,12 @@ Public Class clsDataEPA
         DbDataAdapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
 
         dt = New DataTable()
-        DbConnection.Open()
-        DbDataAdapter.Fill(dt)
-        DbConnection.Close()
+        Try
+            DbConnection.Open()
+            DbDataAdapter.Fill(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
         Return dt
 
@@ -349,9 +368,12 @@ Public Class clsDataEPA
         DbDataAdapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
 
         dt = New DataTable()
-        DbConnection.Open()
-        DbDataAdapter.Fill(dt)
-        DbConnection.Close()
+        Try
+            DbConnection.Open()
+            DbDataAdapter.Fill(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
         Return dt
 
@@ -385,9 +407,12 @@ Public Class clsDataEPA
         DbDataAdapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
 
         dt = New DataTable()
-        DbConnection.Open()
-        DbDataAdapter.Fill(dt)
-        DbConnection.Close()
+        Try
+            DbConnection.Open()
+            DbDataAdapter.Fill(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
         Return dt
 
@@ -423,9 +448,12 @@ Public Class clsDataEPA
         DbDataAdapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
 
         dt = New DataTable()
-        DbConnection.Open()
-        DbDataAdapter.Fill(dt)
-        DbConnection.Close()
+        Try
+            DbConnection.Open()
+            DbDataAdapter.Fill(dt)
+        Finally
+            DbConnection.Close()
+        End Try
 
         Return dt
 
