@@ -222,28 +222,28 @@ Partial Public Class clsDbEPA
                 Case 1 'OB gewertet (LosNr > 0)
                     sqlStmt = "SELECT Sum(ResSorterloes.Vol_EfmoR) AS [SumVol_EfmoR], Sum(ResSorterloes.Vol_EfmmR) AS [SumVol_EfmmR] " & _
                                 "FROM(ResSorterloes) " & _
-                                    "HAVING (((ResSorterloes.IDHieb)= ? ) AND ((ResSorterloes.IDBa)= ? ) " & _
+                                    "WHERE (((ResSorterloes.IDHieb)= ? ) AND ((ResSorterloes.IDBa)= ? ) " & _
                                          " AND     ((ResSorterloes.IDKollektiv)= ? ) AND ((ResSorterloes.IDLosNr) > 0));"
 
                 Case 2 'Zwischenlager (LosNr < 0)
                     sqlStmt = "SELECT Sum(ResSorterloes.Vol_EfmoR) AS [SumVol_EfmoR], Sum(ResSorterloes.Vol_EfmmR) AS [SumVol_EfmmR] " & _
                                     " FROM ResSorterloes " & _
                                     " WHERE ((((ResSorterloes.IDLosNr)>-4) And ((ResSorterloes.IDLosNr)<0))) " & _
-                                    " HAVING (((ResSorterloes.IDHieb)= ? ) AND ((ResSorterloes.IDBa)= ? ) " & _
+                                    " AND (((ResSorterloes.IDHieb)= ? ) AND ((ResSorterloes.IDBa)= ? ) " & _
                                     "AND ((ResSorterloes.IDKollektiv)= ? ));"
 
                 Case 3 'Werksbruch (IDLosNr = -4, -5)
                     sqlStmt = "SELECT Sum(ResSorterloes.Vol_EfmoR) AS [SumVol_EfmoR], Sum(ResSorterloes.Vol_EfmmR) AS [SumVol_EfmmR] " & _
                                " FROM ResSorterloes " & _
                               " WHERE ((((ResSorterloes.IDLosNr)= -4) OR ((ResSorterloes.IDLosNr)= -5))) " & _
-                                 " HAVING (((ResSorterloes.IDHieb)= ? ) AND ((ResSorterloes.IDBa)= ? ) " & _
+                                 " AND (((ResSorterloes.IDHieb)= ? ) AND ((ResSorterloes.IDBa)= ? ) " & _
                                  "AND ((ResSorterloes.IDKollektiv)= ? ));"
 
                 Case 4 'Wurzeln (IDLosNr = -6, -7)
                     sqlStmt = "SELECT Sum(ResSorterloes.Vol_EfmoR) AS [SumVol_EfmoR], Sum(ResSorterloes.Vol_EfmmR) AS [SumVol_EfmmR] " & _
                              " FROM ResSorterloes " & _
                            " WHERE ((((ResSorterloes.IDLosNr)= -6) OR ((ResSorterloes.IDLosNr)= -7))) " & _
-                              " HAVING (((ResSorterloes.IDHieb)= ? ) AND ((ResSorterloes.IDBa)= ? ) " & _
+                              " AND (((ResSorterloes.IDHieb)= ? ) AND ((ResSorterloes.IDBa)= ? ) " & _
                               "AND ((ResSorterloes.IDKollektiv)= ? ));"
             End Select
 
