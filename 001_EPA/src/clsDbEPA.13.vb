@@ -1062,9 +1062,9 @@ Partial Public Class clsDbEPA
             '(5) Ergebnis auslesen
             'prüfen, ob die SQL Daten geliefert hat
             If sqlDRTable.HasRows Then
-                ' These four locals are declared once outside the loop and are not reset per row.
-                ' A NULL column therefore keeps the value from the previous row, or the type
-                ' default on the first row, and that value is passed to Hinzufügen.
+                ' These four locals are declared once outside the loop and are reset to their
+                ' type defaults at the start of each row. A NULL column therefore passes the
+                ' type default to Hinzufügen.
                 Dim shtBaID As Short
                 Dim sngSummeZschlB_pz As Single
                 Dim blnEntrindet As Boolean
@@ -1075,6 +1075,10 @@ Partial Public Class clsDbEPA
                 'von mir daher auf .NET Stil umgestellt
                 While sqlDRTable.Read()
                     'Baumart definieren (vor allem auch dadurch ist klar, dass der Zuschlag auf Baumartebene definiert wurde)
+                    shtBaID = 0
+                    blnEntrindet = False
+                    sht_Hoehenstufe = 0
+                    sngSummeZschlB_pz = 0
                     If Not sqlDRTable.IsDBNull(0) Then shtBaID = sqlDRTable.GetInt16(0)
                     If Not sqlDRTable.IsDBNull(1) Then blnEntrindet = sqlDRTable.GetBoolean(1)
                     If Not sqlDRTable.IsDBNull(2) Then sht_Hoehenstufe = sqlDRTable.GetInt16(2)
