@@ -170,7 +170,7 @@ Partial Public Class clsDbEPA
             ' including after an error.
             GetM6StueckmasseEnergieHolz = lstResult
 
-            If Not myReader.IsClosed Then
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then
                 myReader.Close()
             End If
 
@@ -335,7 +335,7 @@ Partial Public Class clsDbEPA
             MsgBox(strMessage)
         Finally
 
-            If Not myReader.IsClosed Then
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then
                 myReader.Close()
             End If
 
@@ -422,7 +422,7 @@ Partial Public Class clsDbEPA
 
         Finally
 
-            If Not myReader.IsClosed Then
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then
                 myReader.Close()
             End If
 
@@ -509,7 +509,7 @@ Partial Public Class clsDbEPA
 
         Finally
 
-            If Not myReader.IsClosed Then
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then
                 myReader.Close()
             End If
 
@@ -679,7 +679,7 @@ Partial Public Class clsDbEPA
             MsgBox(strMessage)
         Finally
 
-            If Not myReader.IsClosed Then
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then
                 myReader.Close()
             End If
 
@@ -778,7 +778,7 @@ Partial Public Class clsDbEPA
 
         Finally
 
-            If Not myReader.IsClosed Then
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then
                 myReader.Close()
             End If
 
