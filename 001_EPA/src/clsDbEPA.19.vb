@@ -289,6 +289,9 @@ Partial Public Class clsDbEPA
             While dbRdr.Read
 
                 Dim udtFormstufe As New clsGlobal.stcFormStufe
+                sngBHDsumme = 0
+                sngFormzahlSumSAF = 0
+                sngGewichtSumme = 0
 
                 If Not dbRdr.IsDBNull(0) Then udtFormstufe.IdBa = dbRdr.GetValue(0)
 
@@ -359,11 +362,11 @@ Partial Public Class clsDbEPA
         End Try
 
         Try
-            ' Any error from the insert is swallowed, so the caller cannot tell whether the row
-            ' was written.
+            ' Any error from the insert is shown in a message box.
             dbAdc.Update(dtIniM0FormigkeitStufeExists)
         Catch ex As Exception
-
+            Dim strMessage As String = "Fehler Routine clsDbEPA.InsertIniM0FormigkeitStufe:" & ex.Message
+            MsgBox(strMessage)
         End Try
 
     End Sub
