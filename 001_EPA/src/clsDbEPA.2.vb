@@ -50,7 +50,7 @@ Partial Public Class clsDbEPA
               " GROUP BY NKSortenErloes.IDLos, " & _
                        "NKSortenErloes.IDBaumart, " & _
                        "NKSortenErloes.HksSorteID, " & _
-                       "NKSortenErloes.HKSKlasseName "
+                       "NKSortenErloes.HKSKlasseID "
 
       ' connection öffnen
       If clsGlobal.cnnDbWork.State = ConnectionState.Closed Then clsGlobal.cnnDbWork.Open()
