@@ -114,6 +114,8 @@ Partial Public Class clsDbEPA
                     End If
 
                     'MwSt einlesen
+                    sngMwSt_pz = 0
+                    sngSkonto_pz = 0
                     Call ReadMwStUndSkonto_pz(oRow, sngMwSt_pz, sngSkonto_pz)
 
                     neueZeile.Item("MwSt_pz") = sngMwSt_pz
@@ -265,7 +267,7 @@ Partial Public Class clsDbEPA
     ''' <summary>
     ''' Returns True when M4Los already holds a lot with the source row's harvest, species,
     ''' collective and lot number. A null key is passed as DBNull, and a comparison with NULL never
-    ''' matches, so such rows give False. On an error the message is shown and False is returned.
+    ''' matches, so such rows give False. On an error the message is shown and the error is passed on.
     ''' </summary>
     Public Shared Function FnLosNegSchonDa(ByVal cnnDb As OleDbConnection, _
                                             ByVal oRowQuelle As DataRow) As Boolean
@@ -332,6 +334,7 @@ Partial Public Class clsDbEPA
             Dim strMsg As String
             strMsg = "Fehler: clsDbEPA.FnLosNegSchonDa: " & exc.Message
             MsgBox(strMsg)
+            Throw
         End Try
 
         Return (blnLosNegSchonDa)
@@ -447,6 +450,13 @@ Partial Public Class clsDbEPA
                     If Not VB.IsDBNull(oRow("HksSorteID")) Then
                         neueZeile.Item("HKSSorteID") = oRow("HksSorteID")
                     End If
+
+                    shtIDBa = 0
+                    shtIDBaNbLb = 0
+                    shtIDBaGewicht = 0
+                    shtIDBaH2oGehaltFrisch = 0
+                    shtIDBaH2oGehaltLutro = 0
+                    shtHKSKlasse = 0
 
                     ' The species factors looked up here feed every unit conversion below.
                     If Not VB.IsDBNull(oRow("IDBa")) Then
