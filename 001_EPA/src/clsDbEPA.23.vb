@@ -236,7 +236,7 @@ Partial Public Class clsDbEPA
 
                     ' Total supply cost is return transport plus the three FIRSTvon values taken
                     ' from the series query.
-                    objNewRow.Item("BereitstellungGesamt") = objNewRow.Item("BereitstellungRueckTrag") + objRow.Item("FIRSTvonProduktivitaetRueckSeil") + objRow.Item("FIRSTvonBereitstellungHack") + objRow.Item("FIRSTvonBereitstellungTransport")
+                    objNewRow.Item("BereitstellungGesamt") = objNewRow.Item("BereitstellungRueckTrag") + objRow.Item("FIRSTvonBereitstellungRueckSeil") + objRow.Item("FIRSTvonBereitstellungHack") + objRow.Item("FIRSTvonBereitstellungTransport")
 
                     ' Result per price level is the price minus total supply cost, e.g. 60 - 45 =
                     ' 15. The result is negative when cost exceeds the price.
@@ -359,7 +359,7 @@ Partial Public Class clsDbEPA
                          "------------------------------"
             MsgBox(strErrMeld)
         Finally
-            If Not objReader.IsClosed Then objReader.Close()
+            If Not objReader Is Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
             If Not objReader Is Nothing Then objReader = Nothing
             If Not objParam Is Nothing Then objParam = Nothing
             If Not objCmd Is Nothing Then objCmd = Nothing
@@ -421,7 +421,7 @@ Partial Public Class clsDbEPA
                          "------------------------------"
             MsgBox(strErrMeld)
         Finally
-            If Not objReader.IsClosed Then objReader.Close()
+            If Not objReader Is Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
             If Not objReader Is Nothing Then objReader = Nothing
             If Not objParam Is Nothing Then objParam = Nothing
             If Not objCmd Is Nothing Then objCmd = Nothing
@@ -482,7 +482,7 @@ Partial Public Class clsDbEPA
                          "------------------------------"
             MsgBox(strErrMeld)
         Finally
-            If Not objReader.IsClosed Then objReader.Close()
+            If Not objReader Is Nothing AndAlso Not objReader.IsClosed Then objReader.Close()
             If Not objReader Is Nothing Then objReader = Nothing
             If Not objParam Is Nothing Then objParam = Nothing
             If Not objCmd Is Nothing Then objCmd = Nothing
