@@ -372,8 +372,8 @@ Partial Public Class clsDbEPA
         Dim pmt As New OleDb.OleDbParameter
         Try
             ' Rows are grouped by names and sort as well as by the keys. More than one group can
-            ' match the HAVING filter (e.g. two sortiments or two HKS sorts up to 4), and only the
-            ' first is read.
+            ' match the HAVING filter (e.g. two sortiments or two HKS sorts up to 4), and the sums
+            ' of all of them are added up.
             Dim SelStr As String = "SELECT " & _
                                         "M5ResLos.IDHieb, M5ResLos.IDKollektiv, M5ResLos.IDLosNr, M5ResLos.IDBa, M5ResLos.BaumartName, M5ResLos.SortimentName, M5ResLos.HKSSorteID, M5ResLos.HKSSorteName, Sum(M5ResLos.Vol_EfmoR) AS SummevonVol_EfmoR, Sum(M5ResLos.Vol_EfmmR) AS SummevonVol_EfmmR, Sum(M5ResLos.Anzahl) AS SummevonAnzahl " & _
                                    "FROM(M5ResLos) " & _
@@ -401,11 +401,27 @@ Partial Public Class clsDbEPA
 
             sqlReader = cmd.ExecuteReader()
             If sqlReader.HasRows Then
-                sqlReader.Read()
-                ' Sums are converted to Single on assignment.
-                If Not sqlReader.IsDBNull(8) Then SummeVol_EfmoR = sqlReader.GetValue(8)
-                If Not sqlReader.IsDBNull(9) Then SummeVol_EfmmR = sqlReader.GetValue(9)
-                If Not sqlReader.IsDBNull(10) Then SummeAnzahl = sqlReader.GetValue(10)
+                Dim blnVolO As Boolean = False
+                Dim blnVolM As Boolean = False
+                Dim blnAnz As Boolean = False
+                While sqlReader.Read()
+                    ' Sums are converted to Single on assignment.
+                    If Not sqlReader.IsDBNull(8) Then
+                        If Not blnVolO Then SummeVol_EfmoR = 0
+                        SummeVol_EfmoR += sqlReader.GetValue(8)
+                        blnVolO = True
+                    End If
+                    If Not sqlReader.IsDBNull(9) Then
+                        If Not blnVolM Then SummeVol_EfmmR = 0
+                        SummeVol_EfmmR += sqlReader.GetValue(9)
+                        blnVolM = True
+                    End If
+                    If Not sqlReader.IsDBNull(10) Then
+                        If Not blnAnz Then SummeAnzahl = 0
+                        SummeAnzahl += sqlReader.GetValue(10)
+                        blnAnz = True
+                    End If
+                End While
 
             End If
 
