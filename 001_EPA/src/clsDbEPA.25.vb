@@ -138,10 +138,11 @@ Partial Public Class clsDbEPA
             ds = Nothing
 
         Catch ex As Exception
-            ' The exception is not rethrown, so callers cannot tell that the insert failed. Update
-            ' runs without a transaction, so rows sent before a failing row stay inserted.
+            ' The exception is rethrown after the message, so callers can tell that the insert
+            ' failed. Update runs without a transaction, so rows sent before a failing row stay inserted.
             Dim strMessage As String = "Fehler clsDbEPA.InsertM5ResLosKlasse: " & ex.Message
             MsgBox(strMessage)
+            Throw
         Finally
         End Try
 
@@ -262,10 +263,11 @@ Partial Public Class clsDbEPA
             ds = Nothing
 
         Catch ex As Exception
-            ' As in the first variant, the error is only shown in a message box, and rows already
-            ' sent by Update remain.
+            ' As in the first variant, the error is shown in a message box and rethrown, and rows
+            ' already sent by Update remain.
             Dim strMessage As String = "Fehler clsDbEPA.InsertM5ResLosKlasseII: " & ex.Message
             MsgBox(strMessage)
+            Throw
         Finally
         End Try
 
