@@ -118,13 +118,14 @@ Partial Public Class clsDbEPA
                             If row.Item("AnzKoll") = 1 Then
                                 rowNew.Item("FStufeID") = row.Item("IdFStufe")
                             Else
-                                objFormqzKomponente = New Object
-                                If Not (objFormqzKomponente Is Nothing) Then
-                                    objFormqzKomponente = clsGlobal.GetFormQ03Komponente()
+                                objFormqzKomponente = clsGlobal.GetFormQ03Komponente()
+                                If Not (objFormqzKomponente Is Nothing) AndAlso intAnzStamm > 0 Then
                                     rowNew.Item("FStufeID") = objFormqzKomponente.GetFormstufe(row.Item("SumFormigkeitsZahl") / intAnzStamm)
                                 End If
                             End If
-                            rowNew.Item("FormigkeitsZahl") = row.Item("SumFormigkeitsZahl") / intAnzStamm
+                            If intAnzStamm > 0 Then
+                                rowNew.Item("FormigkeitsZahl") = row.Item("SumFormigkeitsZahl") / intAnzStamm
+                            End If
                             DS.Tables("ResBaHieb").Rows.Add(rowNew)
                         Case 3 ' AZopf in ResBaHieb schreiben.
                             ' Cases 3 to 5 edit Rows(0), so the row must already exist from an
@@ -231,8 +232,7 @@ Partial Public Class clsDbEPA
                 cmdObj.Connection = clsGlobal.cnnDbHieb
                 cmdObj.CommandText = strsql
                 rdrObj = cmdObj.ExecuteReader
-                rdrObj.Read()
-                If Not rdrObj.IsDBNull(0) Then
+                If rdrObj.Read() AndAlso Not rdrObj.IsDBNull(0) Then
                     sngErnteKosten = rdrObj.GetValue(0)
 
                 End If
@@ -246,6 +246,9 @@ Partial Public Class clsDbEPA
             ' Assigning the result in Finally makes the function return sngErnteKosten on the
             ' error path as well.
             GetErntekostenEHolz = sngErnteKosten
+            If Not (rdrObj Is Nothing) Then
+                rdrObj.Close()
+            End If
             If Not (prmObj Is Nothing) Then
                 prmObj = Nothing
             End If
