@@ -179,8 +179,8 @@ Partial Public Class clsDbEPA
                         ' Formstufe, wenn Formstufenberechnung angefordert wurde uns möglich war,
                         ' sonst NULL.
                         If clsGlobal.flagFStufeRechnen Then
-                            If objFormControl IsNot Nothing Then
-                                objFormControl = clsGlobal.GetFormQ03Komponente()
+                            objFormControl = clsGlobal.GetFormQ03Komponente()
+                            If objFormControl IsNot Nothing AndAlso SumGes_Stck > 0 Then
                                 intFormzahl = objFormControl.GetFormstufe(SumFormigkeitsZahl / SumGes_Stck)
                                 newRowM2("FStufeID") = intFormzahl
                             End If
@@ -189,7 +189,7 @@ Partial Public Class clsDbEPA
                         End If
 
                         ' Formigkeitszahl
-                        newRowM2("FormigkeitsZahl") = SumFormigkeitsZahl / SumGes_Stck
+                        If SumGes_Stck > 0 Then newRowM2("FormigkeitsZahl") = SumFormigkeitsZahl / SumGes_Stck
 
                         ' Hinzufügen des neuen Datensatzes in die Tabelle
                         ds.Tables("ResBaKollHieb").Rows.Add(newRowM2)
