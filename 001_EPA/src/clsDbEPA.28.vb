@@ -150,7 +150,7 @@ Partial Public Class clsDbEPA
         Dim hsaLosSorteKostenKl As New Hashtable
         Dim di As Integer
         Dim drSorterloes As DataRow
-        Dim shtIDBa, shtKollektiv, shtHKSSorteID, shtIDLosNr, shtKostenKlID, shtOptimierungsart As Short
+        Dim shtIDBa, shtHKSSorteID, shtIDLosNr, shtKostenKlID, shtOptimierungsart As Short
         Dim sngGesKosten, sngGesErloes As Single
         Try
             ' Optimierungsart 2 takes its rows from GetM6ResPzZopfByLos and all others from
@@ -197,6 +197,7 @@ Partial Public Class clsDbEPA
                     Dim drResKostenSorteKl As DataRow
 
                     drSorterloes = dtmResSorterloes.Rows(di)
+                    shtIDBa = 0 : shtHKSSorteID = 0 : shtIDLosNr = 0 : shtKostenKlID = 0 : sngGesErloes = 0
 
                     ' With Option Strict Off the field is converted to Short at run time. A value
                     ' above 32767 raises an OverflowException, which ends in the Catch before
@@ -215,7 +216,7 @@ Partial Public Class clsDbEPA
                     If IsDBNull(drSorterloes.Item("SummevonNettoErloes")) = False Then sngGesErloes = [Math].Round(drSorterloes.Item("SummevonNettoErloes"), 1)
 
                     ' Kosten holen
-                    sngGesKosten = ReadM6ResKostenSum(shtKollektiv, shtIDBa, shtHKSSorteID, shtIDLosNr, shtKostenKlID)
+                    sngGesKosten = ReadM6ResKostenSum(shtOptimierungsart, shtIDBa, shtHKSSorteID, shtIDLosNr, shtKostenKlID)
                     ' Rows with neither cost nor revenue are skipped. A negative cost can offset
                     ' positive revenue and drop the row too.
                     If (sngGesKosten + sngGesErloes) > 0 Then
@@ -242,7 +243,7 @@ Partial Public Class clsDbEPA
                         ' Sort 4 rows keep only their totals, so count, volumes and
                         ' per-cubic-metre figures stay empty.
                         If shtHKSSorteID = 4 Then
-                            hsaLosSorteKostenKl.Add(shtIDBa, shtIDBa)
+                            hsaLosSorteKostenKl(shtIDBa) = shtIDBa
                         Else
                             If IsDBNull(drSorterloes.Item("SummevonAnzahl")) = False Then drResKostenSorteKl("Anzahl") = drSorterloes.Item("SummevonAnzahl")
                             If IsDBNull(drSorterloes.Item("SummevonVol_EfmoR")) = False Then
