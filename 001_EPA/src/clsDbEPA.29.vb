@@ -245,6 +245,9 @@ Partial Public Class clsDbEPA
 			If Not (parIDHieb Is Nothing) Then
 				parIDHieb = Nothing
 			End If
+			If Not (drReader Is Nothing) Then
+				drReader.Close()
+			End If
 			If Not (cmdSelect Is Nothing) Then
 				cmdSelect = Nothing
 			End If
