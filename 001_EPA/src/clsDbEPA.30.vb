@@ -84,6 +84,7 @@ Partial Public Class clsDbEPA
         Catch ex As Exception
             Dim strError As String
             strError = "Fehler clsDbEPA.DeleteWorkStueckmasse: " & ex.Message
+            MsgBox(strError)
         Finally
         End Try
 
@@ -232,7 +233,7 @@ Partial Public Class clsDbEPA
                 ' The join matches on both IDTeilarbeit and IDHieb, so a sub-task is only paired
                 ' with cost rows of the same harvest.
                 strSelect = "SELECT Sum(ResKostzeit.Kosten) AS SummevonKosten FROM M6Teilarbeit INNER JOIN ResKostzeit ON (M6Teilarbeit.IDTeilarbeit = ResKostzeit.IDTeilarbeit) " & _
-                        "AND (M6Teilarbeit.IDHieb = ResKostzeit.IDHieb) WHERE (((ResKostzeit.IDHieb)= ? ) AND ((ResKostzeit.BaID)= ? ) AND ((M6Teilarbeit.TeilarbeitArtID)<110));"
+                        "AND (M6Teilarbeit.IDHieb = ResKostzeit.IDHieb) WHERE (((ResKostzeit.IDHieb)= ? ) AND ((ResKostzeit.BaID)= ? ) AND ((M6Teilarbeit.TeilarbeitArtID)<101));"
             Else
                 strSelect = "SELECT Sum(ResKostzeit.Kosten) AS SummevonKosten FROM M6Teilarbeit INNER JOIN ResKostzeit ON (M6Teilarbeit.IDTeilarbeit = ResKostzeit.IDTeilarbeit) " & _
                         "AND (M6Teilarbeit.IDHieb = ResKostzeit.IDHieb) WHERE (((ResKostzeit.IDHieb)= ? ) AND ((ResKostzeit.BaID)= ? ) AND ((M6Teilarbeit.TeilarbeitArtID)>100));"
@@ -273,6 +274,9 @@ Partial Public Class clsDbEPA
                          & " Fehler" & ex.StackTrace.ToString
             MsgBox(strError)
         Finally
+            If Not MyReader Is Nothing Then
+                MyReader.Close()
+            End If
             ' This runs in Finally, so the function returns a value even after an error, 0 when
             ' the failure came before the read. Math.Round rounds halves to the even number, e.g.
             ' 1234.5 gives 1234 and 1235.5 gives 1236.
@@ -413,6 +417,9 @@ Partial Public Class clsDbEPA
                          & " Fehler" & ex.StackTrace.ToString
             MsgBox(strError)
         Finally
+            If Not MyReader Is Nothing Then
+                MyReader.Close()
+            End If
         End Try
 
     End Sub
