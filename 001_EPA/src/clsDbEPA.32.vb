@@ -319,9 +319,8 @@ Partial Public Class clsDbEPA
 
         Try
 
-            ' Grouping by D7_cm returns one row per distinct D7 value, each holding the sum for
-            ' that value only. Only the first row read decides the flag. If that first group is
-            ' the NULL or 0 group, the result is False even when other rows hold D7 values.
+            ' The sum runs over all matching rows and comes back as a single row. It is NULL
+            ' when no matching row holds a D7 value, and the flag then stays False.
             strSQL = "SELECT Sum(D7_cm) AS SummeD7 " & _
                                  "FROM (M0SerienExternVoll) " & _
                                  "WHERE(((KennungBestand) = ? ) " & _
@@ -330,7 +329,7 @@ Partial Public Class clsDbEPA
                                  " And ((BHD_cm) > 0) " & _
                                  " And ((Hoehe_m) > 0) " & _
                                  " And ((Anzahl) > 0)) " & _
-                                 "GROUP BY D7_cm ;"
+                                 " ;"
 
             If clsGlobal.cnnDbWork.State = ConnectionState.Closed Then
                 clsGlobal.cnnDbWork.Open()
@@ -368,6 +367,7 @@ Partial Public Class clsDbEPA
             Dim strMessage As String = "Fehler Routine clsDbEPA.GetFlagD7ausExternVoll:" & ex.Message
             Call MsgBox(strMessage)
         Finally
+            If dr IsNot Nothing Then dr.Close()
             'return-Wert gleichsetzen
             GetFlagD7ausExternVoll = flag
         End Try
@@ -517,6 +517,7 @@ Partial Public Class clsDbEPA
             Dim strMessage As String = "Fehler Routine clsDbEPA.GetModellbaumAusExternVoll:" & ex.Message
             Call MsgBox(strMessage)
         Finally
+            If dr IsNot Nothing Then dr.Close()
             'return-Wert gleichsetzen
             GetModellbaumAusExternVoll = list
         End Try
@@ -683,8 +684,8 @@ Partial Public Class clsDbEPA
                 param.Value = BestandKennung
 
                 dr = cmd.ExecuteReader
-                ' i counts every row, including NULL ones. If the first row is NULL, the next
-                ' value is appended with a leading separator, e.g. NULL, 3, 5 gives ", 3, 5".
+                ' i counts only non-NULL values, so NULL rows add no separator, e.g. NULL, 3, 5
+                ' gives "3, 5".
                 If dr.HasRows Then
 
                     Do While dr.Read
@@ -698,9 +699,9 @@ Partial Public Class clsDbEPA
                                 ' rows give an empty string.
                                 sBaL = sBaL & ", " & dr.GetValue(0)
                             End If
+                            i = i + 1
                         End If
 
-                        i = i + 1
 
                     Loop
 
@@ -721,6 +722,7 @@ Partial Public Class clsDbEPA
                                         & vbNewLine & vbNewLine & "Stack:" & vbNewLine & "Fehler" & ex.StackTrace.ToString
             Call MsgBox(strMessage)
         Finally
+            If dr IsNot Nothing Then dr.Close()
             GetBAListeCSV = sBaL
         End Try
 
@@ -822,6 +824,7 @@ Partial Public Class clsDbEPA
                                         & vbNewLine & vbNewLine & "Stack:" & vbNewLine & "Fehler" & ex.StackTrace.ToString
             Call MsgBox(strMessage)
         Finally
+            If dr IsNot Nothing Then dr.Close()
             GetBAListeCSV_EPA = sBaL
         End Try
 
@@ -902,6 +905,7 @@ Partial Public Class clsDbEPA
                                         & vbNewLine & vbNewLine & "Stack:" & vbNewLine & "Fehler" & ex.StackTrace.ToString
             Call MsgBox(strMessage)
         Finally
+            If dr IsNot Nothing Then dr.Close()
             GetBAListeCsvEPA = sBaL
         End Try
 
