@@ -286,6 +286,7 @@ Partial Public Class clsDbEPA
             ' Assigned in Finally, so an error still returns the value held at that point,
             ' normally 0.
             GetErhebungsart = Erhebungsart
+            If reader1 IsNot Nothing AndAlso Not reader1.IsClosed Then reader1.Close()
         End Try
 
     End Function
