@@ -562,6 +562,7 @@ Partial Public Class clsDbEPA
                                     "Methode:" & vbTab & excp.TargetSite.ToString & vbNewLine & _
                                     vbNewLine & "Stack:" & vbNewLine & "Fehler" & excp.StackTrace.ToString
         Finally
+            If Not dtrDataReader Is Nothing AndAlso Not dtrDataReader.IsClosed Then dtrDataReader.Close()
             GetFormigkeitFehler = strFehlerAushiebInfo
         End Try
     End Function
@@ -631,6 +632,7 @@ Partial Public Class clsDbEPA
                                     vbNewLine & "Stack:" & vbNewLine & "Fehler" & excp.StackTrace.ToString
             MsgBox(strFehlerAushiebInfo)
         Finally
+            If Not dtrDataReader Is Nothing AndAlso Not dtrDataReader.IsClosed Then dtrDataReader.Close()
             ' The outputs are always overwritten in Finally. No row, NULL columns or an error all
             ' leave 0 in both, and the error text goes to strFehlerMeldung as well as to the
             ' message box.
@@ -688,6 +690,7 @@ Partial Public Class clsDbEPA
 
             MsgBox(strFehlerText)
         Finally
+            If Not dtrDataReader Is Nothing AndAlso Not dtrDataReader.IsClosed Then dtrDataReader.Close()
             IstBezugHektar = boolFlagHa
 
         End Try
@@ -758,6 +761,7 @@ Partial Public Class clsDbEPA
                              "Methode:" & vbTab & excp.TargetSite.ToString & vbNewLine &
                              vbNewLine & "Stack:" & vbNewLine & "Fehler" & excp.StackTrace.ToString
         Finally
+            If Not dtrDataReader Is Nothing AndAlso Not dtrDataReader.IsClosed Then dtrDataReader.Close()
             ' An empty Fehlertext means the query ran, even if no row matched and the outputs were
             ' left unchanged.
             Fehlertext = strFehlertext
