@@ -132,6 +132,9 @@ Partial Public Class clsDbEPA
             ' Fehlertext is always assigned. It is empty when exactly one row or no row matched
             ' and there was no error.
             Fehlertext = strFehler
+            If sqlReaderM0SerienExtern Is Nothing = False AndAlso sqlReaderM0SerienExtern.IsClosed = False Then
+                sqlReaderM0SerienExtern.Close()
+            End If
         End Try
     End Sub
 
@@ -462,6 +465,9 @@ Partial Public Class clsDbEPA
             If sqlCommand Is Nothing = False Then
                 sqlCommand = Nothing
             End If
+            If sqlReader Is Nothing = False AndAlso sqlReader.IsClosed = False Then
+                sqlReader.Close()
+            End If
             GetSortierungsArt = intSortierungsArt
         End Try
     End Function
@@ -508,6 +514,9 @@ Partial Public Class clsDbEPA
             End If
             If sqlCommand Is Nothing = False Then
                 sqlCommand = Nothing
+            End If
+            If sqlReader Is Nothing = False AndAlso sqlReader.IsClosed = False Then
+                sqlReader.Close()
             End If
             CheckHiebKennungGegenEHDefHiebskennung = blnList
         End Try
