@@ -52,13 +52,12 @@ Partial Public Class clsDbEPA
 
             If objDR.HasRows Then
 
-                lngHiebIdListe = 0
                 While (objDR.Read())
 
                     If Not objDR.IsDBNull(0) Then
                         lngHiebIdListe = objDR.GetInt32(0)
+                        mHiebIDListe.Add(lngHiebIdListe)
                     End If
-                    mHiebIDListe.Add(lngHiebIdListe)
 
                     ' The partner column is optional. A NULL there adds nothing, so a row without
                     ' a partner contributes a single entry.
@@ -136,7 +135,7 @@ Partial Public Class clsDbEPA
             MsgBox(strError)
         Finally
 
-            If Not objDR.IsClosed Then objDR.Close()
+            If objDR IsNot Nothing AndAlso Not objDR.IsClosed Then objDR.Close()
             If objDR IsNot Nothing Then objDR = Nothing
             If prmeterIDHieb IsNot Nothing Then prmeterIDHieb = Nothing
             If objCmdSelect IsNot Nothing Then objCmdSelect = Nothing
@@ -436,7 +435,7 @@ Partial Public Class clsDbEPA
             MsgBox(strError)
 
         Finally
-            If Not DrHiebID.IsClosed Then
+            If DrHiebID IsNot Nothing AndAlso Not DrHiebID.IsClosed Then
                 DrHiebID.Close()
             End If
             If Not DrHiebID Is Nothing Then
@@ -496,7 +495,7 @@ Partial Public Class clsDbEPA
             MsgBox(strError)
 
         Finally
-            If Not DrHiebID.IsClosed Then
+            If DrHiebID IsNot Nothing AndAlso Not DrHiebID.IsClosed Then
                 DrHiebID.Close()
             End If
             If Not DrHiebID Is Nothing Then
@@ -553,7 +552,7 @@ Partial Public Class clsDbEPA
             MsgBox(strError)
 
         Finally
-            If Not DrHiebID.IsClosed Then
+            If DrHiebID IsNot Nothing AndAlso Not DrHiebID.IsClosed Then
                 DrHiebID.Close()
             End If
             If Not DrHiebID Is Nothing Then
@@ -627,7 +626,7 @@ Partial Public Class clsDbEPA
                     If Not drModellHiebID.IsDBNull(0) Then
                         ' The sum is converted implicitly to Integer, so a fractional total is
                         ' rounded.
-                        intSumAushieb = drModellHiebID.GetValue(0)
+                        intSumAushieb += drModellHiebID.GetValue(0)
                     End If
                 End While
 
@@ -639,7 +638,7 @@ Partial Public Class clsDbEPA
             MsgBox(strError)
 
         Finally
-            If Not drModellHiebID.IsClosed Then
+            If drModellHiebID IsNot Nothing AndAlso Not drModellHiebID.IsClosed Then
                 drModellHiebID.Close()
             End If
             If Not drModellHiebID Is Nothing Then
