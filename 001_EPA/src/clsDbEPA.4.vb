@@ -116,7 +116,7 @@ Partial Public Class clsDbEPA
             MsgBox(error_message)
         Finally
 
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not prmParam Is Nothing Then prmParam = Nothing
             If Not cmdMDB Is Nothing Then cmdMDB = Nothing
@@ -161,7 +161,7 @@ Partial Public Class clsDbEPA
             MsgBox(error_message)
         Finally
 
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not prmParam Is Nothing Then prmParam = Nothing
             If Not cmdMDB Is Nothing Then cmdMDB = Nothing
@@ -211,7 +211,7 @@ Partial Public Class clsDbEPA
             MsgBox(error_message)
         Finally
 
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not prmParam Is Nothing Then prmParam = Nothing
             If Not cmdMDB Is Nothing Then cmdMDB = Nothing
@@ -263,7 +263,7 @@ Partial Public Class clsDbEPA
             MsgBox(error_message)
         Finally
 
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not prmParam Is Nothing Then prmParam = Nothing
 
@@ -307,7 +307,7 @@ Partial Public Class clsDbEPA
             MsgBox(error_message)
         Finally
 
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not prmParam Is Nothing Then prmParam = Nothing
 
@@ -347,7 +347,7 @@ Partial Public Class clsDbEPA
             MsgBox(error_message)
         Finally
 
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not prmParam Is Nothing Then prmParam = Nothing
 
@@ -395,7 +395,7 @@ Partial Public Class clsDbEPA
             MsgBox(error_message)
         Finally
 
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not prmParam Is Nothing Then prmParam = Nothing
             FnGetGueteName = strGuete
@@ -443,7 +443,7 @@ Partial Public Class clsDbEPA
             MsgBox(error_message)
         Finally
 
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not prmParam Is Nothing Then prmParam = Nothing
             If Not cmdMDB Is Nothing Then cmdMDB = Nothing
@@ -493,7 +493,7 @@ Partial Public Class clsDbEPA
             Dim error_message As String = "Fehler Routine clsDbEPA.ReadMinMaxStufeMGV:" & e.Message
             MsgBox(error_message)
         Finally
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not cmdMDB Is Nothing Then cmdMDB = Nothing
 
@@ -537,7 +537,7 @@ Partial Public Class clsDbEPA
             Dim error_message As String = "Fehler Routine clsDbEPA.GetMGVStueckmassVonBis:" & e.Message
             MsgBox(error_message)
         Finally
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not prmParam Is Nothing Then prmParam = Nothing
             If Not cmdMDB Is Nothing Then cmdMDB = Nothing
@@ -580,7 +580,7 @@ Partial Public Class clsDbEPA
             Dim error_message As String = "Fehler Routine clsDbEPA.GetWINDStufengrenzenVonBis:" & e.Message
             MsgBox(error_message)
         Finally
-            If Not rdrMDB.IsClosed Then rdrMDB.Close()
+            If Not rdrMDB Is Nothing AndAlso Not rdrMDB.IsClosed Then rdrMDB.Close()
             If Not rdrMDB Is Nothing Then rdrMDB = Nothing
             If Not prmParam Is Nothing Then prmParam = Nothing
             If Not cmdMDB Is Nothing Then cmdMDB = Nothing
