@@ -288,16 +288,18 @@ Partial Public Class clsDbEPA
 
                ' The factor between units 6 and 4 is fetched recursively before the pair is
                ' checked, so this call also runs for pairs that match none of the formulas below;
-               ' those pairs keep the default 1.0. The recursion ends only when
-               ' Def1UmrechnungEinheit holds a 6/4 row, in either direction, for this tree group
-               ' and weight. In the pair tests below And binds tighter than Or. Both directions of
-               ' a pair get the same factor, with no inversion as in the swapped lookup. Example:
+               ' those pairs keep the default 1.0. The lookup for the pair 6/4 itself makes no
+               ' further recursive call, so the recursion always ends. In the pair tests below
+               ' And binds tighter than Or. Both directions of a pair get the same factor, with
+               ' no inversion as in the swapped lookup. Example:
                ' sngFaktorFm 2 and water content 20 give 2 * 100 / 80 = 2.5. A water content of
                ' 100 divides by zero in Single arithmetic and yields infinity, not an exception.
                Dim sngFaktorFm As Single
 
                'Faktor Efm mR <-> Raummeter zum kg Gewicht Frisch
-               sngFaktorFm = FnGetUmrechFaktor(6, 4, shtIDBaGruppe, shtIDBaGewicht, WasserGehaltFrisch, WasserGehaltLutro)
+               If Not (shtIDEhMenge = 6 And shtIDzuEHMenge = 4) Then
+                  sngFaktorFm = FnGetUmrechFaktor(6, 4, shtIDBaGruppe, shtIDBaGewicht, WasserGehaltFrisch, WasserGehaltLutro)
+               End If
 
                ' Berechnung  Raummeter mR <-> Raummeter oR
                ' Efm mR <-> Efm oR lut -> wegen Dichte Verlustffekt nicht bercksichtigen
@@ -609,13 +611,13 @@ Partial Public Class clsDbEPA
       Dim shtIDBaut As Short
       Dim shtAnzahl As Short
 
-      ' COUNT(IdBa) always returns one row. The ReDim to that count gives indexes 0 to count, and
-      ' rows are stored at index IdBa, so every IdBa must lie between 0 and the number of non-null
-      ' IdBa values. Example: five rows with IdBa 1 to 5 give indexes 0 to 5, with index 0 left at
-      ' defaults. An IdBa outside that range raises IndexOutOfRangeException, shows the message
+      ' MAX(IdBa) always returns one row. The ReDim to that value gives indexes 0 to the highest
+      ' IdBa, and rows are stored at index IdBa, so gaps in the numbering stay at defaults.
+      ' Example: five rows with IdBa 1 to 5 give indexes 0 to 5, with index 0 left at
+      ' defaults. A negative IdBa raises IndexOutOfRangeException, shows the message
       ' and leaves later rows unread. ReDim without Preserve discards whatever the caller's array
       ' held.
-      strSQL = "SELECT COUNT(IdBa) AS Anzahl FROM DefM3KoeffAzopf ;"
+      strSQL = "SELECT MAX(IdBa) AS Anzahl FROM DefM3KoeffAzopf ;"
 
       Try
 
@@ -640,9 +642,9 @@ Partial Public Class clsDbEPA
 
             rdrM3KoeffAzopf.Read()
 
-            ' Anzahl der Baumarten
+            ' Höchste Baumart-ID
             If Not rdrM3KoeffAzopf.IsDBNull(0) Then
-               ' CType converts whatever numeric type COUNT returns, and it throws above 32767.
+               ' CType converts whatever numeric type MAX returns, and it throws above 32767.
                shtAnzahl = CType(rdrM3KoeffAzopf.GetValue(0), Short)
             End If
 
@@ -650,7 +652,7 @@ Partial Public Class clsDbEPA
             cmdM3KoeffAzopf = Nothing
          End If
 
-         ' Anzahl der Baumarten - wird als Array Dimension verwendet
+         ' Höchste Baumart-ID - wird als Array Dimension verwendet
          ReDim arrKoeffAzopf(shtAnzahl)
 
          'Jetzt werden alle Koeffizienten der Baumarten in die neue Stuktur
@@ -1259,8 +1261,8 @@ Partial Public Class clsDbEPA
          oM6ModellBaum.SortVol_mitNvD_EfmoR = oM6ModellBaum.SortVol_mitNvD_EfmoR * oM6ModellBaum.BaumAnzahl
 
          ' CType to Short throws OverflowException above 32767, for example 3 pieces times 12000
-         ' trees = 36000. The catch below then shows the message, the tree is not added, and the
-         ' caller goes on with the next tree.
+         ' trees = 36000. The catch below then shows the message and passes the exception on, so
+         ' the caller ends the run before anything is inserted.
          oM6ModellBaum.KSV_StueckzahlSTH = CType(oM6ModellBaum.KSV_StueckzahlSTH * oM6ModellBaum.BaumAnzahl, Short)
          oM6ModellBaum.KSV_StueckzahlKranAbgelaengt = CType(oM6ModellBaum.KSV_StueckzahlKranAbgelaengt * oM6ModellBaum.BaumAnzahl, Short)
          oM6ModellBaum.KSV_StueckzahlKranUnvermessen = CType(oM6ModellBaum.KSV_StueckzahlKranUnvermessen * oM6ModellBaum.BaumAnzahl, Short)
@@ -1283,6 +1285,7 @@ Partial Public Class clsDbEPA
       Catch ex As Exception
          Dim ErrMessage As String = "Fehler Routine clsDbEPA.M6BaumInListe:" & ex.Message()
          MsgBox(ErrMessage)
+         Throw
       End Try
 
    End Sub
