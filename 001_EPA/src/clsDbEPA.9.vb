@@ -281,7 +281,7 @@ Partial Public Class clsDbEPA
             End If
             ' SQL Statement für IL
             strsql = "SELECT IDHieb, IDBa, IDKollektiv, IDGuete, StammAnt_pz, IDHerkunft, IDGQual " & _
-                     " FROM M3GueteStamm" & _
+                     " FROM M3GueteIL" & _
                      " WHERE IDHieb = ?" & _
                      " AND IDBa = ?" & _
                      " AND IDKollektiv = ? " & _
