@@ -325,6 +325,7 @@ Partial Public Class clsDbEPA
             ' Setting the result in Finally means the caller gets Nothing both when no row matches
             ' and when an error was already shown, and cannot tell the two apart.
             GetDataSerie = DSerie
+            If rdrOleDB IsNot Nothing AndAlso Not rdrOleDB.IsClosed Then rdrOleDB.Close()
         End Try
 
     End Function
@@ -404,7 +405,7 @@ Partial Public Class clsDbEPA
             Dim strError As String = "Fehler Routine clsDbEPA.GetTarifKSVDuGrenzenLaubholz:" & ex.Message
             MsgBox(strError)
         Finally
-            If Not rdrOleDB.IsClosed Then rdrOleDB.Close()
+            If rdrOleDB IsNot Nothing AndAlso Not rdrOleDB.IsClosed Then rdrOleDB.Close()
             If rdrOleDB IsNot Nothing Then rdrOleDB = Nothing
             If prmOleDB IsNot Nothing Then prmOleDB = Nothing
             If cmdOleDB IsNot Nothing Then cmdOleDB = Nothing
@@ -445,7 +446,7 @@ Partial Public Class clsDbEPA
             Dim strError As String = "Fehler Routine clsDbEPA.GetTarifKSVDuGrenzenNadelholz:" & ex.Message
             MsgBox(strError)
         Finally
-            If Not rdrOleDB.IsClosed Then rdrOleDB.Close()
+            If rdrOleDB IsNot Nothing AndAlso Not rdrOleDB.IsClosed Then rdrOleDB.Close()
             If rdrOleDB IsNot Nothing Then rdrOleDB = Nothing
             If prmOleDB IsNot Nothing Then prmOleDB = Nothing
             If cmdOleDB IsNot Nothing Then cmdOleDB = Nothing
@@ -493,7 +494,7 @@ Partial Public Class clsDbEPA
             Dim strError As String = "Fehler Routine clsDbEPA.GetDef1TarifTabKSVZusatz:" & ex.Message
             MsgBox(strError)
         Finally
-            If Not rdrOleDB.IsClosed Then rdrOleDB.Close()
+            If rdrOleDB IsNot Nothing AndAlso Not rdrOleDB.IsClosed Then rdrOleDB.Close()
             If rdrOleDB IsNot Nothing Then rdrOleDB = Nothing
             If prmOleDB IsNot Nothing Then prmOleDB = Nothing
             If cmdOleDB IsNot Nothing Then cmdOleDB = Nothing
@@ -563,7 +564,7 @@ Partial Public Class clsDbEPA
             ' The Hashtable does not keep the ascending order of the query, so callers must look
             ' up by diameter rather than enumerate in order.
             GetDef1TarifTabKSV = htKSV
-            If Not rdrOleDB.IsClosed Then rdrOleDB.Close()
+            If rdrOleDB IsNot Nothing AndAlso Not rdrOleDB.IsClosed Then rdrOleDB.Close()
             If rdrOleDB IsNot Nothing Then rdrOleDB = Nothing
             If prmOleDB IsNot Nothing Then prmOleDB = Nothing
             If cmdOleDB IsNot Nothing Then cmdOleDB = Nothing
@@ -612,7 +613,7 @@ Partial Public Class clsDbEPA
             Dim strError As String = "Fehler Routine clsDbEPA.ReadDefM6EinheitZeit:" & ex.Message
             MsgBox(strError)
         Finally
-            If Not rdrOleDB.IsClosed Then rdrOleDB.Close()
+            If rdrOleDB IsNot Nothing AndAlso Not rdrOleDB.IsClosed Then rdrOleDB.Close()
             If rdrOleDB IsNot Nothing Then rdrOleDB = Nothing
             If cmdOleDB IsNot Nothing Then cmdOleDB = Nothing
         End Try
