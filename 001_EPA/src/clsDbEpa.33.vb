@@ -104,6 +104,8 @@ Partial Public Class clsDbEPA
             sMessage &= vbNewLine & vbNewLine & "Methode:" & vbTab & ex.TargetSite.ToString
             sMessage &= vbNewLine & vbNewLine & "Stack:" & vbNewLine & "Fehler" & ex.StackTrace.ToString
             MsgBox(sMessage)
+        Finally
+            If drReader IsNot Nothing AndAlso Not drReader.IsClosed Then drReader.Close()
         End Try
         ' Always returns a list, never Nothing, whether the query ran, found no rows or failed.
         Return theBaKollListe
@@ -219,6 +221,8 @@ Partial Public Class clsDbEPA
             sMessage &= vbNewLine & vbNewLine & "Methode:" & vbTab & ex.TargetSite.ToString
             sMessage &= vbNewLine & vbNewLine & "Stack:" & vbNewLine & "Fehler" & ex.StackTrace.ToString
             MsgBox(sMessage)
+        Finally
+            If drReader IsNot Nothing AndAlso Not drReader.IsClosed Then drReader.Close()
         End Try
         Return theBaKollListe
 
@@ -329,6 +333,8 @@ Partial Public Class clsDbEPA
             sMessage &= vbNewLine & vbNewLine & "Methode:" & vbTab & ex.TargetSite.ToString
             sMessage &= vbNewLine & vbNewLine & "Stack:" & vbNewLine & "Fehler" & ex.StackTrace.ToString
             MsgBox(sMessage)
+        Finally
+            If drReader IsNot Nothing AndAlso Not drReader.IsClosed Then drReader.Close()
         End Try
         Return theBaKollListe
 
@@ -422,6 +428,8 @@ Partial Public Class clsDbEPA
             sMessage &= vbNewLine & vbNewLine & "Methode:" & vbTab & ex.TargetSite.ToString
             sMessage &= vbNewLine & vbNewLine & "Stack:" & vbNewLine & "Fehler" & ex.StackTrace.ToString
             MsgBox(sMessage)
+        Finally
+            If drReader IsNot Nothing AndAlso Not drReader.IsClosed Then drReader.Close()
         End Try
         Return theBaKollListe
 
