@@ -797,8 +797,6 @@ INSERT INTO EHDefBehandlungseinheiten VALUES (3, 'BU', 'Buche', 'Behandlungseinh
 
 CREATE TABLE EHDefForstamt98 (IDFoA98 SMALLINT PRIMARY KEY, Bezeichnung TEXT);
 INSERT INTO EHDefForstamt98 VALUES (1, 'Forstamt 1');
--- The forest offices as the CSV import of the geodata reads them.
-CREATE VIEW EHDefForstamt AS SELECT IDFoA98, Bezeichnung FROM EHDefForstamt98;
 
 -- Age classes (years) and the treatment type of each age class and treatment unit.
 CREATE TABLE EHDefAltersindex (IDAltersindex SMALLINT PRIMARY KEY, untere_Grenze SMALLINT, obere_Grenze SMALLINT);

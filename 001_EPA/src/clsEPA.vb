@@ -91,11 +91,13 @@ Public Class clsEPA
                     End If
                     lngZeilennummer += 1
                     sZeile = parser.ReadFields()
+                    If sZeile Is Nothing Then Exit Do
+                    If sZeile.Length < 7 Then Throw New Microsoft.VisualBasic.FileIO.MalformedLineException
                     'jetzt kann die Extrahierung der Daten aus der textdatei erfolgen 
                     If flagCSV Then
                         ' Both readers index fields 0 to 6, so a row needs at least seven fields.
-                        ' A shorter row raises IndexOutOfRangeException, which the Catch below
-                        ' does not handle. It ends the whole import before anything is inserted.
+                        ' A shorter row is reported and skipped by the Catch below, like other
+                        ' bad lines.
                         arrdata = ReadRecordCSVdateiGeoDaten(sZeile, IDSerie)          'Einlesen der Daten im CSV Datenformat
                     Else
                         arrdata = ReadRecordTextdateiGeoDaten(sZeile, IDSerie)          'Einlesen der Daten im selbst definierten Satzformat
@@ -235,9 +237,9 @@ Public Class clsEPA
                 FehlerAltersindex = "Fehler Importdatensatz: AltersindexID nicht in EHDefAltersindex (AltersindexID =" & arrRueckgabe.AltersindexID & ", IDObjekt =" & arrRueckgabe.IDObjekt & ")"
                 arrRueckgabe.GetHEErrorListen.FehlerHinzufügen(FehlerAltersindex)
             End If
-            ' Here the forestry office is looked up in EHDefForstamt, while the text-format reader
-            ' looks it up in EHDefForstamt98.
-            If clsDbEPA.ProofID("SELECT * FROM EHDefForstamt WHERE IDFoA98 = " & .FoA98ID) = False Then
+            ' Here the forestry office is looked up in EHDefForstamt98, as in the text-format
+            ' reader.
+            If clsDbEPA.ProofID("SELECT * FROM EHDefForstamt98 WHERE IDFoA98 = " & .FoA98ID) = False Then
                 Fehler98sForstamt = "Fehler Importdatensatz: FoA98ID nicht in EHDefForstamt (IDAltersindex =" & arrRueckgabe.FoA98ID & ", IDObjekt =" & arrRueckgabe.IDObjekt & ")"
                 arrRueckgabe.GetHEErrorListen.FehlerHinzufügen(Fehler98sForstamt)
             End If
@@ -427,7 +429,7 @@ Public Class clsEPA
             strErrorMessage = "Fehler Routine clsEPA.FnGetBHTID:" & ex.Message
             MsgBox(strErrorMessage)
         Finally
-            If drTemp.IsClosed = False Then drTemp.Close()
+            If drTemp IsNot Nothing AndAlso drTemp.IsClosed = False Then drTemp.Close()
             drTemp = Nothing
             param_Parameter = Nothing
             cmdSelectCommand = Nothing
@@ -565,7 +567,7 @@ Public Class clsEPA
             strErrorMessage = "Fehler Routine clsEPA.FnGetHiebskennungID:" & ex.Message
             MsgBox(strErrorMessage)
         Finally
-            If drTemp.IsClosed = False Then drTemp.Close()
+            If drTemp IsNot Nothing AndAlso drTemp.IsClosed = False Then drTemp.Close()
             drTemp = Nothing
             param_Parameter = Nothing
             cmdSelectCommand = Nothing
@@ -662,7 +664,7 @@ Public Class clsEPA
             MsgBox(strErrorMessage)
             FnProofBestandzuGeoDaten = "nein"
         Finally
-            If drTemp.IsClosed = False Then drTemp.Close()
+            If drTemp IsNot Nothing AndAlso drTemp.IsClosed = False Then drTemp.Close()
             drTemp = Nothing
             param_Parameter = Nothing
             cmdSelectCommand = Nothing
@@ -832,7 +834,7 @@ Public Class clsEPA
                 & "EHPotentiale.ErfolgMpsNiedrig, " _
                 & "EHPotentiale.Zopfdurchmesser_cm, " _
                 & "EHPotentiale.mBHDBereich " _
-                & " FROM EHDefForstamt98 INNER JOIN (EHDefBehandlungseinheiten INNER JOIN (((EHGeodaten INNER JOIN EHPotentiale ON EHGeodaten.IDObjekt = EHPotentiale.IDObjekt) INNER JOIN EHDefHiebskennung ON EHGeodaten.HiebskennungID = EHDefHiebskennung.IDHiebskennung) INNER JOIN EHDefBehandlungstyp ON EHGeodaten.BHTID = EHDefBehandlungstyp.IDBHT) ON EHDefBehandlungseinheiten.IDBHE = EHGeodaten.BHEID) ON EHDefForstamt98.IDFoA98 = EHGeodaten.FoA98ID WHERE(((EHGeodaten.IDSerie) = ?) And ((EHPotentiale.IDHieb) = ?)) ORDER BY EHPotentiale.IDHieb, EHPotentiale.IDObjekt, EHDefHiebskennung.Hiebskennung"
+                & " FROM EHDefForstamt98 INNER JOIN (EHDefBehandlungseinheiten INNER JOIN (((EHGeodaten INNER JOIN EHPotentiale ON (EHGeodaten.IDSerie = EHPotentiale.IDSerie) AND (EHGeodaten.IDObjekt = EHPotentiale.IDObjekt)) INNER JOIN EHDefHiebskennung ON EHGeodaten.HiebskennungID = EHDefHiebskennung.IDHiebskennung) INNER JOIN EHDefBehandlungstyp ON EHGeodaten.BHTID = EHDefBehandlungstyp.IDBHT) ON EHDefBehandlungseinheiten.IDBHE = EHGeodaten.BHEID) ON EHDefForstamt98.IDFoA98 = EHGeodaten.FoA98ID WHERE(((EHGeodaten.IDSerie) = ?) And ((EHPotentiale.IDHieb) = ?)) ORDER BY EHPotentiale.IDHieb, EHPotentiale.IDObjekt, EHDefHiebskennung.Hiebskennung"
 
                 'DB-Connection checken
                 If clsGlobal.cnnDbHieb.State = ConnectionState.Closed Then clsGlobal.cnnDbHieb.Open()
@@ -1029,7 +1031,7 @@ Public Class clsEPA
             strErrorMessage = "Fehler Routine clsDbEPA.FnGetFlaecheGeoDaten:" & ex.Message
             MsgBox(strErrorMessage)
         Finally
-            If drTemp.IsClosed = False Then drTemp.Close()
+            If drTemp IsNot Nothing AndAlso drTemp.IsClosed = False Then drTemp.Close()
             drTemp = Nothing
             param_Parameter = Nothing
             cmdSelectCommand = Nothing
