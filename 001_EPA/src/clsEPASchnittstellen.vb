@@ -398,6 +398,7 @@ Public Class clsEPASchnittstellen
                     lineNumber += 1
                     'Get the current row and parse the fields
                     currentRow = parser.ReadFields()
+                    If currentRow Is Nothing Then Exit While
 
                     Select Case ErhebungsartID
                         Case 1  'Vollerhebung
@@ -710,13 +711,11 @@ Public Class clsEPASchnittstellen
                     Single.TryParse(currentRow(5), .AstfreieSchaftlaenge_m)
                 End If
 
-                ' FehlerSL is shared by all rows of one file. Once the missing-length hint has
-                ' been issued, CheckSchaftLaenge is no longer called for later rows, and that
-                ' includes its shaft-longer-than-height check.
-                If FehlerSL = False Then
-                    ' fehlt astfreie Schaftlange noch anderweitig auf Konsistenz prüfen 
-                    Call CheckSchaftLaenge(FehlerSL, satSerienDaten)
-                End If
+                ' FehlerSL is shared by all rows of one file. CheckSchaftLaenge issues the
+                ' missing-length hint only once, while its shaft-longer-than-height check runs
+                ' for every row.
+                ' fehlt astfreie Schaftlange noch anderweitig auf Konsistenz prüfen 
+                Call CheckSchaftLaenge(FehlerSL, satSerienDaten)
 
                 If String.IsNullOrEmpty(currentRow(6).Trim) = False Then
                     .Beschreibung = currentRow(6)
@@ -826,6 +825,7 @@ Public Class clsEPASchnittstellen
         Dim satSerienDaten As DatensatzVollerhebung = New DatensatzVollerhebung()
         Dim shtGueteWert As Short
 
+        Try
         With satSerienDaten
             If String.IsNullOrEmpty(currentRow(0).Trim) = False Then
                 .KennungBestand = currentRow(0)
@@ -869,14 +869,11 @@ Public Class clsEPASchnittstellen
                 .Beschreibung = currentRow(6)
             End If
 
-            If FehlerSL = False Then
-                ' fehlt astfreie Schaftlange noch anderweitig auf Konsistenz prüfen 
-                Call CheckSchaftLaenge(FehlerSL, satSerienDaten)
-            End If
+            ' fehlt astfreie Schaftlange noch anderweitig auf Konsistenz prüfen 
+            Call CheckSchaftLaenge(FehlerSL, satSerienDaten)
 
-            ' Rows with more than 8 fields must supply indices 7 to 15. This method has no Try, so
-            ' an IndexOutOfRangeException leaves it and also leaves the ParseTextFile loop, whose
-            ' Catch only handles MalformedLineException.
+            ' Rows with more than 8 fields must supply indices 7 to 15. A missing column throws
+            ' IndexOutOfRangeException, which the Catch below turns into a Nothing record.
             If currentRow.Length > 8 Then
                 shtGueteWert = 0
                 If String.IsNullOrEmpty(currentRow(7).Trim) = False Then
@@ -928,6 +925,11 @@ Public Class clsEPASchnittstellen
             End If
 
         End With
+
+        Catch ex As IndexOutOfRangeException
+            satSerienDaten = Nothing
+            Me.ErrorSchnittstelle.FehlerHinzufügen("Externe Schnittstelle verletzt Formatregeln. (Routine ReadRecordCSVdateiVoll)")
+        End Try
 
         Return satSerienDaten
 
@@ -987,11 +989,16 @@ Public Class clsEPASchnittstellen
             ' and the area in hectares with it.
             Select Case FlagEnergieholzPotential
                 Case False
-                    ' Convert.ToInt32 throws FormatException on non-integer text. The CSV reader
-                    ' uses TryParse here and gets 0 instead.
+                    ' Non-integer text is reported as an error, so the row is skipped. The CSV
+                    ' reader uses TryParse here and gets 0 instead.
                     If String.IsNullOrEmpty(currentRow(5).Trim) = False Then
                         'Prüfung an dieser Stelle und Übernahme: Hiebmodell-ID betreffend- 
-                        satSerienDaten.HiebIdModell = Convert.ToInt32(currentRow(5))
+                        If Not Integer.TryParse(currentRow(5), .HiebIdModell) Then
+                            satSerienDaten.GetHEErrorListen.FehlerHinzufügen( _
+                                "Fehler Importdatensatz: fehlerhafte Hiebmodell-ID. (KennungBestand=" _
+                                & satSerienDaten.KennungBestand & ", BaumartID=" _
+                                & satSerienDaten.BaumartCodeHolzernte & ")")
+                        End If
                     End If
                 Case bolStartfileLiegt001
                     If String.IsNullOrEmpty(currentRow(5).Trim) = False Then
@@ -1193,7 +1200,7 @@ Public Class clsEPASchnittstellen
         Try
             ' Any other extension leaves cnKJ as Nothing. cnKJ.Open then throws, and the outer
             ' Catch records the error.
-            If Dateiname.ToString.EndsWith(".mdb") Then
+            If Dateiname.ToString.ToLower.EndsWith(".mdb") Then
                 cnKJ = GetConnectionMDB(Dateiname)
             End If
             If Dateiname.ToString.ToLower.EndsWith(".udl") Then
@@ -1350,6 +1357,14 @@ Public Class clsEPASchnittstellen
 
                 End With
 
+                If satVoll.GetHEErrorListen.HinweisVorhanden Then
+                    Me.ErrorSchnittstelle.GetHinweisliste.AddRange(satVoll.GetHEErrorListen.GetHinweisliste)
+                End If
+                If satVoll.GetHEErrorListen.FehlerVorhanden Then
+                    Me.ErrorSchnittstelle.GetFehlerliste.AddRange(satVoll.GetHEErrorListen.GetFehlerliste)
+                    Continue For
+                End If
+
                 ' IDs start at 1 and follow the source row order.
                 i += 1
                 Dim r As DataRow = dstTmp.Tables("M0SerienExternVoll").NewRow
@@ -1402,8 +1417,8 @@ Public Class clsEPASchnittstellen
 
             Next
 
-            ' Every row is added whatever its checks found; the check messages remain in each
-            ' record's own list.
+            ' Rows whose checks found an error were skipped; the check messages were copied to
+            ' ErrorSchnittstelle.
             daSQL.Update(dstTmp, "M0SerienExternVoll")
 
             cmdb = Nothing
@@ -1417,6 +1432,9 @@ Public Class clsEPASchnittstellen
             Me.ErrorSchnittstelle.FehlerHinzufügen(Meldung)
 
         Finally
+            If cnKJ IsNot Nothing Then
+                cnKJ.Close()
+            End If
 
 
         End Try
@@ -1436,7 +1454,7 @@ Public Class clsEPASchnittstellen
         Dim strMeldung As String
         '**********************************************************************
         Try
-            If Dateiname.ToString.EndsWith(".mdb") Then
+            If Dateiname.ToString.ToLower.EndsWith(".mdb") Then
                 cnKJ = GetConnectionMDB(Dateiname)
             End If
             If Dateiname.ToString.ToLower.EndsWith(".udl") Then
@@ -1510,7 +1528,7 @@ Public Class clsEPASchnittstellen
                 If tblrecords.Columns.Count > 8 AndAlso Not TypeOf dRow(7) Is DBNull Then
                     satSchaetz.KollektivID = Convert.ToInt16(dRow(7))
                 End If
-                If tblrecords.Columns.Count > 9 AndAlso Not TypeOf dRow(8) Is DBNull Then
+                If tblrecords.Columns.Count > 8 AndAlso Not TypeOf dRow(8) Is DBNull Then
                     satSchaetz.KollektivBeschreibung = Convert.ToString(dRow(8))
                 End If
 
@@ -1538,6 +1556,11 @@ Public Class clsEPASchnittstellen
                     strMeldung = "Fehler Importdatensatz: mittlerer Höhe muß größer als 1 m sein. ( DatensatzNr=" & i _
                                  & ", KennungBestand=" & satSchaetz.KennungBestand _
                                  & ", BaumartID=" & satSchaetz.BaumartCodeHolzernte & ")"
+                    satSchaetz.GetHEErrorListen.FehlerHinzufügen(strMeldung)
+                End If
+                If satSchaetz.GetHEErrorListen.FehlerVorhanden Then
+                    Me.ErrorSchnittstelle.GetFehlerliste.AddRange(satSchaetz.GetHEErrorListen.GetFehlerliste)
+                    Continue For
                 End If
 
                 i += 1
@@ -1556,7 +1579,7 @@ Public Class clsEPASchnittstellen
                 If tblrecords.Columns.Count > 8 AndAlso Not TypeOf dRow(7) Is DBNull Then
                     r("KollektivID") = satSchaetz.KollektivID
                 End If
-                If tblrecords.Columns.Count > 9 AndAlso Not TypeOf dRow(8) Is DBNull Then
+                If tblrecords.Columns.Count > 8 AndAlso Not TypeOf dRow(8) Is DBNull Then
                     r("KollektivBeschreibung") = satSchaetz.KollektivBeschreibung
                 End If
 
@@ -1587,6 +1610,9 @@ Public Class clsEPASchnittstellen
             Me.ErrorSchnittstelle.FehlerHinzufügen(strMessage)
 
         Finally
+            If cnKJ IsNot Nothing Then
+                cnKJ.Close()
+            End If
 
         End Try
 
