@@ -24,8 +24,9 @@ Public Class clsEST : Implements IfvaEST
     ''' </summary>
     Private Klasse(60) As Short
     ''' <summary>
-    ''' Crew times indexed by (TabellenNr, IDBaumartEST, class), with upper bounds 37, 5 and 40. The
-    ''' fall lookups pass Klasse(MittenDu) as the third index. Each instance holds 38 × 6 × 41 =
+    ''' Crew times indexed by (TabellenNr, IDBaumartEST, class), with upper bounds 37, 5 and 40. For
+    ''' tables below 16 the fall lookups pass Klasse(MittenDu) as the third index, and from table 16
+    ''' on MittenDu itself. Each instance holds 38 × 6 × 41 =
     ''' 9348 cells in this array, and the same number in MS.
     ''' </summary>
     Private Arb(37, 5, 40) As Single
@@ -761,8 +762,8 @@ Public Class clsEST : Implements IfvaEST
 
         'Ei jGroKuns Bu RpllB, Mittenp8-41 1, Klasse 1-14
         Arb(16, 1, 8) = 221 : MS(16, 1, 8) = 88
-        ' Tables 16 to 21 are filled from class 8 upward, and classes 0 to 7 stay 0. Through
-        ' Klasse, class 8 starts at MittenDu 20, so smaller diameters read 0 in these tables.
+        ' Tables 16 to 21 are filled from index 8 upward, and indexes 0 to 7 stay 0. From table
+        ' 16 on the lookups use MittenDu itself as the index, so smaller diameters read 0 here.
         Arb(16, 1, 9) = 161 : MS(16, 1, 9) = 62
         Arb(16, 1, 10) = 119 : MS(16, 1, 10) = 47
         Arb(16, 1, 11) = 97 : MS(16, 1, 11) = 38
@@ -804,8 +805,7 @@ Public Class clsEST : Implements IfvaEST
         'Ei jGroKuns Bu RpllB, Mittenp8-41 3, Klasse 10-14 s.!!
         Arb(16, 3, 8) = 0 : MS(16, 3, 8) = 0
         ' Classes 8 and 9 of column 3 are written as 0 in tables 16 to 21, as are those of column
-        ' 2 in tables 19 to 21. Values start at class 10, which begins at MittenDu 30 through
-        ' Klasse.
+        ' 2 in tables 19 to 21. Values start at index 10, which is MittenDu 10 in these tables.
         Arb(16, 3, 9) = 0 : MS(16, 3, 9) = 0
         Arb(16, 3, 10) = 57 : MS(16, 3, 10) = 22
         Arb(16, 3, 11) = 45 : MS(16, 3, 11) = 19
@@ -2029,9 +2029,10 @@ Public Class clsEST : Implements IfvaEST
 
 #Region "Einzelzeit Methoden (public)"
     ''' <summary>
-    ''' Crew felling time. TabellenNr and IDBaumartEST index Arb directly, and MittenDu is turned
-    ''' into a class by Klasse first. The result is -1 when TabellenNr exceeds 37, IDBaumartEST
-    ''' exceeds 5, MittenDu exceeds 60, or any argument is negative.
+    ''' Crew felling time. TabellenNr and IDBaumartEST index Arb directly. For TabellenNr below 16,
+    ''' MittenDu is turned into a class by Klasse first; from 16 on it is the index itself. The
+    ''' result is -1 when TabellenNr exceeds 37, IDBaumartEST exceeds 5, MittenDu exceeds 60 (40
+    ''' from table 16 on), or any argument is negative.
     ''' </summary>
     Public Function GetArbeiterZeit_Faellen(ByVal TabellenNr As Short, ByVal IDBaumartEST As Short, ByVal MittenDu As Short) As Single Implements IfvaEST.GetArbeiterZeit_Faellen
         ' The bare Catch turns any exception from the index expression into -1, not only an index
@@ -2041,6 +2042,7 @@ Public Class clsEST : Implements IfvaEST
             ' above 60) is caught here and gives -1. MittenDu 0 to 7 stays inside the bounds but
             ' maps to class 0, whose cells are never written, so the result is 0, not -1. Example:
             ' (2, 1, 23) gives Klasse(23) = 8 and returns Arb(2, 1, 8) = 36.
+            If TabellenNr >= 16 Then Return Arb(TabellenNr, IDBaumartEST, MittenDu)
             Return Arb(TabellenNr, IDBaumartEST, Klasse(MittenDu))
         Catch
             ' -1 marks only an index outside an array's bounds. It cannot come from the tables
@@ -2056,6 +2058,7 @@ Public Class clsEST : Implements IfvaEST
     ''' </summary>
     Public Function GetMSZeit_Faellen(ByVal TabellenNr As Short, ByVal IDBaumartEST As Short, ByVal MittenDu As Short) As Single Implements IfvaEST.GetMSZeit_Faellen
         Try
+            If TabellenNr >= 16 Then Return MS(TabellenNr, IDBaumartEST, MittenDu)
             Return MS(TabellenNr, IDBaumartEST, Klasse(MittenDu))
         Catch
             Return -1

@@ -28,10 +28,10 @@ Public Class clsEST
     Private Klasse(60) As Int16
 
     ''' <summary>
-    ''' Arb is indexed as (table number 0 to 37, block within the table 0 to 5, diameter class 0 to
-    ''' 40). Only the cells written in DatablockEST hold values. Everything else stays 0, including
-    ''' every index 0 and the whole of tables 0, 1, 3, 5, 7, 9, 15, 25, 34 and 35. A lookup there
-    ''' returns 0, not -1.
+    ''' Arb is indexed as (table number 0 to 37, block within the table 0 to 5, diameter class, or
+    ''' from table 16 on the diameter, 0 to 40). Only the cells written in DatablockEST hold
+    ''' values. Everything else stays 0, including every index 0 and the whole of tables 0, 1, 3,
+    ''' 5, 7, 9, 15, 25, 34 and 35. A lookup there returns 0, not -1.
     ''' </summary>
     Private Arb(37, 5, 40) As Int16
     ''' <summary>
@@ -111,12 +111,13 @@ Public Class clsEST
         Dim AZ As Int16
 
         Try
-            ' The diameter is first turned into a class through Klasse, and only that class is
-            ' used as the third index of Arb. Klasse spans indices 0 to 60, so a MittenDu below 0
-            ' or above 60 throws at this point and the call returns -1. A MittenDu of 0 to 7 reads
-            ' Klasse as 0, and class 0 of Arb is never written, so the call returns 0 rather than
-            ' -1. Example: TabellenNr 2, IDBaumartEST 1, MittenDu 22 gives Klasse(22) = 8 and
-            ' Arb(2, 1, 8) = 36.
+            ' Below table 16 the diameter is first turned into a class through Klasse, and only
+            ' that class is used as the third index of Arb. Klasse spans indices 0 to 60, so a
+            ' MittenDu below 0 or above 60 throws at this point and the call returns -1. A MittenDu
+            ' of 0 to 7 reads Klasse as 0, and class 0 of Arb is never written, so the call returns
+            ' 0 rather than -1. Example: TabellenNr 2, IDBaumartEST 1, MittenDu 22 gives Klasse(22)
+            ' = 8 and Arb(2, 1, 8) = 36. From table 16 on MittenDu itself is the index (up to 40).
+            If TabellenNr >= 16 Then Return Arb(TabellenNr, IDBaumartEST, MittenDu)
             AZ = Arb(TabellenNr, IDBaumartEST, Klasse(MittenDu))
 
         Catch
@@ -130,7 +131,7 @@ Public Class clsEST
     End Function
     ''' <summary>
     ''' Returns the MS value by the same path as GetArbeiterZeit_Faellen, including the Klasse step
-    ''' and the -1 / 0 rules.
+    ''' below table 16 and the -1 / 0 rules.
     ''' </summary>
     Function GetMSZeit_Faellen(ByVal TabellenNr As Int16, ByVal IDBaumartEST As Int16, ByVal MittenDu As Int16) As Int16 Implements IfvaEST.GetMSZeit_Faellen
         Dim MSZ As Int16
@@ -138,6 +139,7 @@ Public Class clsEST
         Try
             ' Example: TabellenNr 2, IDBaumartEST 1, MittenDu 22 gives class 8 and MS(2, 1, 8) =
             ' 14. With TabellenNr 8 the same call returns 0, because table 8 has no MS values.
+            If TabellenNr >= 16 Then Return MS(TabellenNr, IDBaumartEST, MittenDu)
             MSZ = MS(TabellenNr, IDBaumartEST, Klasse(MittenDu))
 
         Catch
@@ -447,7 +449,8 @@ Public Class clsEST
         'Fichte, Küstentanne, Lärche, Weymouthskiefer mit mäßiger Bodenbearbeitung
         Arb(2, 1, 1) = 258 : MS(2, 1, 1) = 92
         ' Within a table the second index is the block named in the heading comment, and the third
-        ' is the class from Klasse. Each line writes the same cell in Arb and MS.
+        ' is the class from Klasse, or from table 16 on the diameter itself. Each line writes the
+        ' same cell in Arb and MS.
         Arb(2, 1, 2) = 190 : MS(2, 1, 2) = 65
         Arb(2, 1, 3) = 141 : MS(2, 1, 3) = 50
         Arb(2, 1, 4) = 102 : MS(2, 1, 4) = 38
@@ -968,7 +971,7 @@ Public Class clsEST
 
         '**** Esskastanie mit mäßiger Bodenbearbeitung *
         Arb(16, 1, 8) = 221 : MS(16, 1, 8) = 88
-        ' Tables 16 to 21 start at class 8, so classes 1 to 7 (diameters 8 to 19) read 0.
+        ' Tables 16 to 21 start at index 8; from table 16 on the index is the diameter itself.
         Arb(16, 1, 9) = 161 : MS(16, 1, 9) = 62
         Arb(16, 1, 10) = 119 : MS(16, 1, 10) = 47
         Arb(16, 1, 11) = 97 : MS(16, 1, 11) = 38
@@ -1009,8 +1012,8 @@ Public Class clsEST
 
         '**** Esskastanie mit Auspflockung *
         Arb(16, 3, 8) = 0 : MS(16, 3, 8) = 0
-        ' In this block classes 8 and 9 are explicit 0 and values begin at class 10. Most later
-        ' blocks of tables 16 to 21 do the same, so diameters 20 to 29 read 0 there.
+        ' In this block diameters 8 and 9 are explicit 0 and values begin at 10. Most later
+        ' blocks of tables 16 to 21 do the same.
         Arb(16, 3, 9) = 0 : MS(16, 3, 9) = 0
         Arb(16, 3, 10) = 57 : MS(16, 3, 10) = 22
         Arb(16, 3, 11) = 45 : MS(16, 3, 11) = 19
@@ -1331,8 +1334,8 @@ Public Class clsEST
 
         ' --- Bergahorn, Spitzahorn (Pappelahorn) oder Bruchweide mit mäßiger Bodenbearbeitung ---
         Arb(22, 1, 10) = 135 : MS(22, 1, 10) = 50
-        ' Tables 22 to 24, 26 to 33, 36 and 37 start at class 10, so classes 1 to 9 (diameters 8
-        ' to 29) read 0 in them.
+        ' Tables 22 to 24, 26 to 33, 36 and 37 start at diameter 10, so diameters 8 and 9 read 0
+        ' in them.
         Arb(22, 1, 11) = 115 : MS(22, 1, 11) = 48
         Arb(22, 1, 12) = 96 : MS(22, 1, 12) = 46
         Arb(22, 1, 13) = 83 : MS(22, 1, 13) = 44
@@ -1550,8 +1553,7 @@ Public Class clsEST
 
         ' --- Nadelholz einreihig mit mäßiger Bodenbearbeitung ---
         Arb(26, 1, 10) = 112 : MS(26, 1, 10) = 53
-        ' Example for this table: MittenDu 35 gives Klasse 11 and Arb(26, 1, 11) = 97, MS(26, 1,
-        ' 11) = 48.
+        ' Example for this table: MittenDu 11 gives Arb(26, 1, 11) = 97, MS(26, 1, 11) = 48.
         Arb(26, 1, 11) = 97 : MS(26, 1, 11) = 48
         Arb(26, 1, 12) = 88 : MS(26, 1, 12) = 44
         Arb(26, 1, 13) = 81 : MS(26, 1, 13) = 41
@@ -2396,7 +2398,7 @@ Public Class clsEST
         '((( --- Flaechendurchforstung --- mehrreihig mäßige Bodenbearbeitung,   )))))))))
         '((( --- Flaechendurchforstung --- einreihig genutzt --- du = 10 - 69    )))))))))
         Arb(37, 3, 10) = 76 : MS(37, 3, 10) = 27
-        ' Table 37 stops at class 25, while table 36 goes on to class 40.
+        ' Table 37 stops at diameter 25, while table 36 goes on to 40.
         Arb(37, 3, 11) = 64 : MS(37, 3, 11) = 24
         Arb(37, 3, 12) = 55 : MS(37, 3, 12) = 21
         Arb(37, 3, 13) = 49 : MS(37, 3, 13) = 19
