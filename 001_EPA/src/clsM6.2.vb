@@ -761,6 +761,8 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         ' Example: 600 EUR labour, with 30 Efm in this assortment and tmpVolumen
                         ' 120 Efm, gives 150 EUR. Unlike in SeilMiete, the share is not rounded.
                         result.Kosten_EUR = KostenLohn * result.TAVolumen_EfmoR / tmpVolumen
+                    Else
+                        result.Kosten_EUR = 0
                     End If
                     clsDbEPA.InsertM6ResKosten(result)
                 End If
@@ -770,6 +772,8 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                     result.KostenartID = enuKostenart.Sach
                     If tmpVolumen <> 0 Then
                         result.Kosten_EUR = KostenSach * result.TAVolumen_EfmoR / tmpVolumen
+                    Else
+                        result.Kosten_EUR = 0
                     End If
                     clsDbEPA.InsertM6ResKosten(result)
                 End If
