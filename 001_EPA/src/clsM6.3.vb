@@ -470,6 +470,7 @@ Partial Public Class clsM6
             dtstoer1 = strTeilarbeitName & vbCrLf & oResKosten.BaumartName & " Stückvolumen " &
                       sngVolumen_efm.ToString & " Efm außerhalb des Tarifs" & vbCrLf
             dtstoer1 = dtstoer1 & dtstoer
+            dtstoer = String.Empty
             If MitBenutzerDialog Then
               Select Case MessageBox.Show(dtstoer1, titel, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 Case DialogResult.Yes
@@ -736,6 +737,7 @@ Partial Public Class clsM6
             dtstoer1 = strTeilarbeitName & vbCrLf & oResKosten.BaumartName & " Stückvolumen " &
                         sngVolumen_efm.ToString & " Efm außerhalb des Tarifs" & vbCrLf
             dtstoer1 = dtstoer1 & dtstoer
+            dtstoer = String.Empty
             If MitBenutzerDialog Then
               Select Case MessageBox.Show(dtstoer1, titel, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 Case DialogResult.Yes
