@@ -32,11 +32,11 @@ Partial Public Class clsM6
                     If sngBHDLimit < 1 Then
                         sngBHDLimit = 999
                     End If
-                    sSQLDimensionen = " BaumBHD <= " & Convert.ToString(sngBHDLimit)
+                    sSQLDimensionen = " BaumBHD <= " & Convert.ToString(sngBHDLimit, System.Globalization.CultureInfo.InvariantCulture)
                 Case 2
-                    sSQLDimensionen = " BaumBHD >= " & Convert.ToString(oTeilarbeit.BegrenzungWert)
+                    sSQLDimensionen = " BaumBHD >= " & Convert.ToString(oTeilarbeit.BegrenzungWert, System.Globalization.CultureInfo.InvariantCulture)
                 Case 3
-                    sSQLDimensionen = " (HKSKlasse <= " & Convert.ToString(oTeilarbeit.BegrenzungWert) & " OR HKSKlasse = NULL )"
+                    sSQLDimensionen = " (HKSKlasse <= " & Convert.ToString(oTeilarbeit.BegrenzungWert) & " OR HKSKlasse IS NULL )"
             End Select
 
             ' More than 32767 lots make CShort throw an OverflowException, which ends in the
@@ -104,8 +104,7 @@ Partial Public Class clsM6
             BerechneStuecksaetze(oTeilarbeit, oKosten)
 
         Catch ex As Exception
-            ' Errors never reach the caller. The message box is the only signal, and the caller
-            ' continues as if the calculation had finished.
+            ' The error is shown in a message box and then passed on to the caller.
             Dim Fehler As String = "" & Now.ToLongTimeString & " - Fehler !" & _
                                   vbNewLine & " Meldung: " & ex.Message & _
                                   vbNewLine & " Quelle:	" & ex.Source & _
@@ -113,6 +112,7 @@ Partial Public Class clsM6
                                   vbNewLine & " Stack:" & vbNewLine & " Fehler" & ex.StackTrace.ToString & "" & _
                                   vbNewLine & "------------------------------"
             MsgBox(Fehler)
+            Throw
         Finally
         End Try
     End Sub
@@ -661,6 +661,7 @@ Partial Public Class clsM6
                                  vbNewLine & " Stack:" & vbNewLine & " Fehler" & ex.StackTrace.ToString & "" & _
                                  vbNewLine & "------------------------------"
             MsgBox(Fehler)
+            Throw
         Finally
         End Try
     End Sub
