@@ -338,7 +338,7 @@ Partial Public Class clsM6
             'Ab hier greifen diese zwei Zuschläge, etwas ähnliches! Minuten- und Mittelmassenzuschlag
             oResult.MittlMDu_cmoR = 0
             ' Zuschlag is a percentage that KostenBerechnung adds to 100.
-            oResult.Zuschlag = 1
+            oResult.Zuschlag = 0
 
             'gibt es ein los in m6stueckmasse, nicht weil vielleicht ein los in M4 gekuppelt ist
             ' mit Schreckstamm und Baumart
