@@ -186,8 +186,8 @@ Partial Public Class clsM6
                         dteSumVolmR_K_Est = dteSumVolmR_K * dteFaktor
                         .VolumenVerwertet_EfmmR = Int(dteSumVolmR_K * dteFaktor * 100 + 0.5) * 0.01
                         If .Stueckzahl > 0 Then
-                            .VolumenBaum_EfmoR = Int(dteSumVolmR_Verw_EF_Est / .Stueckzahl * 100 + 0.05) * 0.01
-                            .VolumenBaum_EfmmR = Int(dteSumVolmR_K_Est / .Stueckzahl * 100 + 0.05) * 0.01
+                            .VolumenBaum_EfmoR = Int(dteSumVolmR_Verw_EF_Est / .Stueckzahl * 100 + 0.5) * 0.01
+                            .VolumenBaum_EfmmR = Int(dteSumVolmR_K_Est / .Stueckzahl * 100 + 0.5) * 0.01
                             .BHD_cmmR = Int(.BHD_cmmR / .Stueckzahl + 0.5)
                         End If
                         .IDTeilarbeit = oTeilarbeit.ID
@@ -337,7 +337,7 @@ Partial Public Class clsM6
                         .VolumenVerwertet_EfmoR = Int(dteSumLosVolmR_EF_Est * 100 + 0.5) * 0.01
                         .VolumenVerwertet_EfmmR = Int(dteSumLosVolmR_K_Est * 100 + 0.5) * 0.01
                         .Stueckzahl = Int(intSumStueckLose * dteFaktor + 0.5)
-                        If intSumStueckLose > 0 Then .VolumenSorten_EfmoR = Int(dteSumLosVolmR_EF_Est / intSumStueckLose * 100 + 0.5) * 0.01
+                        If intSumStueckLose > 0 Then .VolumenSorten_EfmoR = Int(dteSumLosVolmR_EF_Est / (intSumStueckLose * dteFaktor) * 100 + 0.5) * 0.01
                     End With
                     Call clsDbEPA.InsertRecordStueckmasse(oStueckmasse)
                 Else
@@ -360,7 +360,7 @@ Partial Public Class clsM6
                 Dim strAnzBaum As String
                 strAnzBaum = " IDHieb = " + intHiebID.ToString + " "
                 strBedingungSchlagOhneFeldNbLb = GetSQLFilterBaumart_ohneFeldNbLb(oTeilarbeit, "ResSorterloes")
-                If strTmpBegrenzung <> String.Empty Then strAnzBaum = strAnzBaum + " AND " + strBedingungSchlagOhneFeldNbLb
+                If strBedingungSchlagOhneFeldNbLb <> String.Empty Then strAnzBaum = strAnzBaum + " AND " + strBedingungSchlagOhneFeldNbLb
                 Dim sngEnergieholzVolDicht_Summe, sngEnergieholzVolSchuett_Summe As Single
                 sngEnergieholzVolSchuett_Summe = 0
                 sngEnergieholzVolDicht_Summe = 0
