@@ -140,7 +140,7 @@ Partial Public Class clsM6
                     ' Paid hours are the working hours scaled to a 100 percent Zeitgrad.
                     ' DstHandVorliefern is the exception: its hours were already scaled above and
                     ' are taken as they are.
-                    sngZeitLohn = sngZeit_h * 100 / oKosten.Zeitgrad_pz
+                    If oKosten.Zeitgrad_pz > 0 Then sngZeitLohn = sngZeit_h * 100 / oKosten.Zeitgrad_pz
                     If oTeilarbeit.TeilarbeitArtID = EnumTeilarbeitArt.DstHandVorliefern Then
                         sngZeitLohn = sngZeit_h
                     End If
@@ -687,9 +687,9 @@ Partial Public Class clsM6
                         ' limit of 35.6 becomes 35.99. Limits below 1, including 0, become 999.
                         Dim intBegrenzungsWert As Single = Int(oTeilarbeit.BegrenzungWert) + 0.99
                         If intBegrenzungsWert < 1 Then intBegrenzungsWert = 999
-                        strFilterBegrenzung = " M2_Bhd_cmmR <= " & Convert.ToString(intBegrenzungsWert)
+                        strFilterBegrenzung = " M2_Bhd_cmmR <= " & Convert.ToString(intBegrenzungsWert, System.Globalization.CultureInfo.InvariantCulture)
                     Case 2
-                        strFilterBegrenzung = " M2_Bhd_cmmR >= " & Convert.ToString(oTeilarbeit.BegrenzungWert)
+                        strFilterBegrenzung = " M2_Bhd_cmmR >= " & Convert.ToString(oTeilarbeit.BegrenzungWert, System.Globalization.CultureInfo.InvariantCulture)
                     Case 3
                         ' Rows without a grade class also pass the grade limit.
                         strFilterBegrenzung = " (HKSKlasse <= " & Convert.ToString(oTeilarbeit.BegrenzungWert) & " OR HKSKlasse IS NULL )"
@@ -753,7 +753,7 @@ Partial Public Class clsM6
                     Case -3 : strFilterBaumartID_NbLb = String.Empty
                 End Select
             End If
-            If oTeilarbeit.ID = 80 Then strFilterBaumartID_NbLb = " " & TabellenName & ".NbLb = -1"
+            If oTeilarbeit.ID = 80 Then strFilterBaumartID_NbLb = "AND " & TabellenName & ".NbLb = 1"
         Catch ex As Exception
             Dim strMessage As String = Now.ToLongTimeString & " - Fehler !" & vbCrLf & " Meldung: " & ex.Message & vbCrLf & _
                    " Quelle:" & Chr(9) & ex.Source & vbCrLf & " Methode:" & Chr(9) & ex.TargetSite.ToString() & vbCrLf & " Stack:" & vbCrLf & " Fehler" & ex.StackTrace.ToString() & vbCrLf & "------------------------------"
