@@ -1040,6 +1040,7 @@ Public Class clsSerieEPA
                 objHoeheKurve = clsGlobal.GetHoehenkurvenKomponente()
                 shtBaumartHoehenstufe = clsDbEPA.FnGetBaumartHoehenstufe(myBaKoll.Ba)
                 shtBaumartHoehenkurve = objHoeheKurve.GetHoehenStufe(shtBaumartHoehenstufe, CSng(shtMoAzopfKoeff_x), CSng(myBaKoll.MittHoehe))
+                myBaKoll.HoehenStufeID = shtBaumartHoehenkurve
             End If
 
 
