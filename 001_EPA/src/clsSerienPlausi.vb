@@ -237,7 +237,7 @@ Public Class clsSerienPlausi
 
                             sqlCommand = New OleDb.OleDbCommand(sSQL, DBConnection3)
                             reader4 = sqlCommand.ExecuteReader
-                            strKey = " (IDHieb= " & inthieb & ", Baumart= " & sBa & ", Kollektiv= " & intKoll & ", BHD= " & intbhd & " ) "
+                            strKey = " (IDHieb= " & inthieb & ", Baumart= " & reader.GetValue(2) & ", Kollektiv= " & intKoll & ", BHD= " & intbhd & " ) "
 
                             If reader4.HasRows = True Then
                                 ' sumGAnt starts again for every BHD class. The stem shares of
@@ -421,7 +421,7 @@ Public Class clsSerienPlausi
 
                     ' The key is built again without the BHD part, because the industrial wood
                     ' grades apply to the whole collective.
-                    strKey = " (IDHieb= " & inthieb & ", Baumart= " & sBa & ", Kollektiv= " & intKoll & ") "
+                    strKey = " (IDHieb= " & inthieb & ", Baumart= " & reader.GetValue(2) & ", Kollektiv= " & intKoll & ") "
                     'Schleife ueber alle Kollektive zur Baumart
                     'Checking the I-guten
                     sSQL = "SELECT IDHieb, IDBa, IDKollektiv, IDGuete, STammAnt_pz" _
@@ -477,7 +477,11 @@ Public Class clsSerienPlausi
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            chkfleg = False
         Finally
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then
+                reader.Close()
+            End If
             ' Only the inner connections are closed. DBConnection1 stays open after the call.
             If DBConnection2.State = ConnectionState.Open Then
                 DBConnection2.Close()
@@ -487,8 +491,7 @@ Public Class clsSerienPlausi
             End If
         End Try
 
-        ' The result is whatever was set before any exception. The Catch shows the message but
-        ' does not change chkfleg.
+        ' The Catch shows the message and sets chkfleg to False.
         Return chkfleg
 
     End Function
@@ -581,7 +584,7 @@ Public Class clsSerienPlausi
                                         End If
                                     Else
                                         If reader3.GetValue(6) < Int(readerLos.GetValue(25) * 10 + 0.5) Or _
-                                                (readerLos.GetValue(26) > 0 And reader.GetValue(6) > Int(readerLos.GetValue(26) * 10 + 0.5)) Then
+                                                (readerLos.GetValue(26) > 0 And reader3.GetValue(6) > Int(readerLos.GetValue(26) * 10 + 0.5)) Then
                                             sBa = sBa & "HINWEIS: Mittendurchmesser von " _
                                             & readerLos.GetValue(25) & " bis " & readerLos.GetValue(26) & " cm " & vbCrLf
                                             FehlerQuelle = "M5-Holzpreise Optimierung: Mittendurchmesser von " _
@@ -691,8 +694,8 @@ Public Class clsSerienPlausi
                     ' A rounding step of 0 is replaced by 0.01 so that the division below
                     ' cannot divide by zero.
                     If intLaengeRund = 0 Then intLaengeRund = 0.01
-                    intAnzahl = Int(readerLos.GetValue(15) - readerLos.GetValue(14) / intLaengeRund + 1 / 2)
-                    If intLaengeRund < 25 And intAnzahl > 10 Then
+                    intAnzahl = Int((readerLos.GetValue(15) - readerLos.GetValue(14)) / intLaengeRund + 1 / 2)
+                    If intLaengeRund * 100 < 25 And intAnzahl > 10 Then
                         sBa = sBa & "HINWEIS: Optimierung" _
                               & " - Längenrundung < 25 cm " & CStr(intAnzahl) & " mögliche Längen" _
                               & vbCrLf
@@ -715,7 +718,7 @@ Public Class clsSerienPlausi
 
         Catch ex As Exception
             MsgBox(ex.Message)
-            ' Unlike CheckGueten and CheckPreise, an exception here makes the result False.
+            ' As in CheckGueten and CheckPreise, an exception here makes the result False.
             chkfleg = False
         Finally
             If DBConnection2.State = ConnectionState.Open Then
@@ -880,7 +883,7 @@ Public Class clsSerienPlausi
                 Do While reader.Read
                     sBa = ""
                     strKey = " (IDHieb= " & intHiebID & ", Baumart= " & reader.GetValue(14) & ", Kollektiv= " & reader.GetValue(2) _
-                            & ", LosNr= " & intLos & ", Guete= " & reader.GetValue(15) & ")"
+                            & ", LosNr= " & reader.GetValue(3) & ", Guete= " & reader.GetValue(15) & ")"
 
                     'jeweils Güte=-1 -> über alles gemeinsam getarnt
                     If intBa = reader.GetValue(1) And intKoll = reader.GetValue(2) And intLos = reader.GetValue(3) Then
@@ -895,7 +898,7 @@ Public Class clsSerienPlausi
                         End If
                         ' Every grade of one lot should have the same discount. A NULL
                         ' discount is remembered as 0.
-                        If reader.GetValue(12) <> fltSkonto Then
+                        If If(reader.IsDBNull(12), 0, reader.GetValue(12)) <> fltSkonto Then
                             sBa = sBa & "HINWEIS : Keine einheitlichen Skonto-% für die verschiedenen Güten " & vbCrLf
                             FehlerQuelle = strMethodenName & ": Keine einheitlichen Skonto-% für die verschiedenen Güten "
                             ErrorListen.HinweisHinzufügen(FehlerQuelle & strKey)
@@ -1008,6 +1011,7 @@ Public Class clsSerienPlausi
             reader.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+            performFormelCheck = False
         Finally
             If DBConnection2.State = ConnectionState.Open Then
                 DBConnection2.Close()
@@ -1017,8 +1021,7 @@ Public Class clsSerienPlausi
             End If
         End Try
 
-        ' The Catch shows the message but does not change the result, so it reflects only the
-        ' checks finished before the exception.
+        ' The Catch shows the message and sets the result to False.
         Return performFormelCheck
 
     End Function
@@ -1267,9 +1270,9 @@ Public Class clsSerienPlausi
                                  & intBHD_Min_MindestMittenDurch.ToString & " . "
                                 ErrorListen.HinweisHinzufügen(strMethodenName & FehlerQuelle & strKey)
                             End If
-                            ' IDBa 2 is not allowed together with Entrindet. The same code 2
+                            ' NbLb 2 is not allowed together with Entrindet. The same code 2
                             ' in NbLb is used for the hardwood hint after the loop.
-                            If reader3.GetValue(1) = 2 And reader3.GetValue(29) = True Then
+                            If reader3.GetValue(39) = 2 And reader3.GetValue(29) = True Then
                                 sBa = sBa & "FEHLER: Entrindung für Laubholz" & vbCrLf
                                 chkfleg = False
                                 AktFehler = " Entrindung für Laubholz. "
