@@ -114,7 +114,8 @@ Public Class clsTarifSeil
     End Enum
 
     ''' <summary>
-    ''' Reads the KSV table, the four extra times and the KSV D1 limits through clsDbEPA.
+    ''' Reads the KSV table, the four extra times and the KSV D1 limits through clsDbEPA, then
+    ''' fills the MGV, WIND and WV tables.
     ''' </summary>
     Sub New()
         'KSV-Zusatzkosten
@@ -130,6 +131,9 @@ Public Class clsTarifSeil
         'KSV-Grenzen für Laubholz und Nadelholz ermitteln 
         clsDbEPA.GetTarifKSVDuGrenzenLaubholz(intKSVLbh_MinD1, intKSVLbh_MaxD1)
         clsDbEPA.GetTarifKSVDuGrenzenNadelholz(intKSVNdH_MinD1, intKSVNdH_MaxD1)
+
+        'Tabellen MGV, WIND und WV füllen
+        DatablockTarifSeil()
     End Sub
 
 
