@@ -339,6 +339,7 @@ Partial Public Class formSerien
                         row("BereitstellungRueckSeil") = 0
                         row("BereitstellungHack") = 0
                         row("BereitstellungTransport") = 0
+                        row("BereitstellungGesamt") = 0
                         row("ErfolgMpsHoch") = 0
                         row("ErfolgMpsMittel") = 0
                         row("ErfolgMpsNiedrig") = 0
