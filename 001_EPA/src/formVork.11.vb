@@ -15,7 +15,7 @@ Partial Public Class formVork
         ' two values.
         Dim ErhebArt As Integer = 0
         Dim iBaID As Integer = 0
-        Dim i As Integer = 0
+        Dim i As Double = 0
         Dim iHiebID As Integer = 0
         bAusH = False
         bAstfrei = False
@@ -37,24 +37,23 @@ Partial Public Class formVork
             If reader.HasRows Then
                 reader.Read()
                 ErhebArt = CType(reader.GetValue(0), Integer)
-                ' The harvest area is held as a whole number, so 0.4 ha becomes 0 here and counts
-                ' as no area in the per-hectare check further down.
-                i = CType(reader.GetValue(4), Integer)
-                If IsNothing(i) Then i = 0
+                ' The harvest area keeps its fraction here; an empty field counts as no area in
+                ' the per-hectare check further down.
+                If reader.GetValue(4) Is System.DBNull.Value Then i = 0 Else i = CType(reader.GetValue(4), Double)
                 If ErhebArt = 2 Then ' d.h. Stichprobe !
                     If IsNothing(reader.GetValue(1)) Or reader.GetValue(1) = 0 Then
-                        writestr = "FEHLER: Probefläche-Angaben unvollständig " & vbNewLine & "keine Angaben in AnzahlProbe; StichprobeForm; Groesse" & vbNewLine
+                        writestr &= "FEHLER: Probefläche-Angaben unvollständig " & vbNewLine & "keine Angaben in AnzahlProbe; StichprobeForm; Groesse" & vbNewLine
                         bVorh = False
                     ElseIf IsNothing(reader.GetValue(2)) Or reader.GetValue(2) = 0 Then
-                        writestr = "FEHLER: Probefläche-Angaben unvollständig " & vbNewLine & "keine Angaben in AnzahlProbe; StichprobeForm; Groesse" & vbNewLine
+                        writestr &= "FEHLER: Probefläche-Angaben unvollständig " & vbNewLine & "keine Angaben in AnzahlProbe; StichprobeForm; Groesse" & vbNewLine
                         bVorh = False
                     ElseIf IsNothing(reader.GetValue(3)) Or reader.GetValue(3) = 0 Then
-                        writestr = "FEHLER: Probefläche-Angaben unvollständig " & vbNewLine & "keine Angaben in AnzahlProbe; StichprobeForm; Groesse" & vbNewLine
+                        writestr &= "FEHLER: Probefläche-Angaben unvollständig " & vbNewLine & "keine Angaben in AnzahlProbe; StichprobeForm; Groesse" & vbNewLine
                         bVorh = False
                     End If
                     ' A missing harvest area in a sample survey is only a note and leaves bVorh
                     ' unchanged.
-                    If IsNothing(reader.GetValue(4)) Or reader.GetValue(4) = 0 Then
+                    If reader.GetValue(4) Is System.DBNull.Value OrElse reader.GetValue(4) = 0 Then
                         writestr &= "HINWEIS: Keine Angabe Hiebsfläche bei Stichprobe !" & vbNewLine
                     End If
                 End If
@@ -186,13 +185,13 @@ Partial Public Class formVork
                                     End If
                                 End If
                             End If
-                            If IsNothing(readerinner.GetValue(8)) Then ' FStufeID (Formigkeitsstufe)
+                            If readerinner.GetValue(8) Is System.DBNull.Value Then ' FStufeID (Formigkeitsstufe)
                                 strba &= "FEHLER: Keine Formigkeitsstufen-Angabe !" & vbNewLine
                                 bVorh = False
                             End If
                             '---------------Schaftlänge-------------------------------------------
                             If bAusH = True Then
-                                If IsNothing(readerinner.GetValue(11)) Or readerinner.GetValue(11) = 0 Then
+                                If readerinner.GetValue(11) Is System.DBNull.Value OrElse readerinner.GetValue(11) = 0 Then
                                     bAstfrei = True
                                     If ErhebArt = 3 And readerinner.GetValue(1) = 2 Then
                                         strba &= "FEHLER: mittl. astfreie Schaftlänge = 0 !" & vbNewLine
@@ -206,12 +205,12 @@ Partial Public Class formVork
                                     ' Column 16 says the stem length is given in percent, with an
                                     ' upper limit of 100. Otherwise it is in metres, with a limit
                                     ' of 20.
-                                    If readerinner.GetValue(16) = True And readerinner.GetValue(11) > 100 Then 'a Proz
+                                    If Not bAstfrei AndAlso (readerinner.GetValue(16) = True And readerinner.GetValue(11) > 100) Then 'a Proz
 
                                         strba &= "FEHLER: astfreie Schaftlänge > 100 Prozent!" & vbNewLine 'a Proz
                                         bVorh = False
                                     End If
-                                    If readerinner.GetValue(16) = False And readerinner.GetValue(11) > 20 Then 'a SLaenge
+                                    If Not bAstfrei AndAlso (readerinner.GetValue(16) = False And readerinner.GetValue(11) > 20) Then 'a SLaenge
                                         strba &= "FEHLER: astfreie Schaftlänge > 20 Meter!" & vbNewLine 'a SLaenge
                                         bVorh = False
                                     End If
@@ -365,15 +364,13 @@ Partial Public Class formVork
                                         bVorh = False    ' FEHLER
                                     End If
                                 End If
-                                ' This block sits inside the Vorkalkulation branch, so under any
-                                ' other form caption a collective's messages are never added to
-                                ' writestr, although the checks above may already have set bVorh
-                                ' to False.
-                                If Not strba = "" Then
-                                    ' Column 2 of reader is the species name, taken from the
-                                    ' language column in strSprache.
-                                    writestr &= vbNewLine & "Baumart : " & reader.GetValue(2) & vbNewLine & "Kollektiv : " & readerinner.GetValue(0) & vbNewLine & strba
-                                End If
+                            End If
+                            ' A collective's messages are added to writestr under any form
+                            ' caption.
+                            If Not strba = "" Then
+                                ' Column 2 of reader is the species name, taken from the
+                                ' language column in strSprache.
+                                writestr &= vbNewLine & "Baumart : " & reader.GetValue(2) & vbNewLine & "Kollektiv : " & readerinner.GetValue(0) & vbNewLine & strba
                             End If
                         End While
                     End If
@@ -387,10 +384,11 @@ Partial Public Class formVork
             End If
             reader.Close()
         Catch ex As Exception
-            ' After an exception the message is shown, and the function returns whatever bVorh
-            ' held at that moment.
+            ' After an exception the message is shown, and the data counts as not usable.
             MsgBox(ex.Message)
+            bVorh = False
         Finally
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
             ' Only DBConnection2 and DBConnection3 are closed here; DBConnection1 stays open.
             If DBConnection2.State = ConnectionState.Open Then DBConnection2.Close()
             If DBConnection3.State = ConnectionState.Open Then DBConnection3.Close()
