@@ -99,8 +99,9 @@ Partial Public Class formVork
                 End If
             End If
         Catch ex As Exception
-            ' An exception is only shown. The result keeps the value it had at that point.
+            ' An exception is shown and the result is set to False.
             MsgBox(ex.Message)
+            resproof = False
         Finally
             ' The connection is closed on exit even if it was already open when the function
             ' started.
@@ -116,12 +117,13 @@ Partial Public Class formVork
             lblBHDvon.Text = 0
             lblBHDbis.Text = 0
         Else
-            If IsNothing(ucbBHDBer.ActiveRow.Cells("BHDVon").Value) Then
+            If IsNothing(ucbBHDBer.ActiveRow) Then Exit Sub
+            If IsNothing(ucbBHDBer.ActiveRow.Cells("BHDVon").Value) OrElse ucbBHDBer.ActiveRow.Cells("BHDVon").Value Is DBNull.Value Then
                 lblBHDvon.Text = 0
             Else
                 lblBHDvon.Text = ucbBHDBer.ActiveRow.Cells("BHDVon").Value
             End If
-            If IsNothing(ucbBHDBer.ActiveRow.Cells("BHDBis").Value) Then
+            If IsNothing(ucbBHDBer.ActiveRow.Cells("BHDBis").Value) OrElse ucbBHDBer.ActiveRow.Cells("BHDBis").Value Is DBNull.Value Then
                 lblBHDbis.Text = 0
             Else
                 lblBHDbis.Text = ucbBHDBer.ActiveRow.Cells("BHDBis").Value
@@ -154,7 +156,7 @@ Partial Public Class formVork
                         writestr &= "FEHLER: Keine Angabe BHD-Bereich ! " & vbNewLine
                         proofBHDsingle = False
                     End If
-                    If ucbBHDBer.Value Is DBNull.Value Or ucbBHDBer.Value = 0 Then
+                    If ucbBHDBer.Value Is DBNull.Value OrElse ucbBHDBer.Value = 0 Then
                         writestr &= "FEHLER: Keine Angabe Kurve ! " & vbNewLine
                         proofBHDsingle = False
                     End If
@@ -265,6 +267,7 @@ Partial Public Class formVork
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            proofBHDsingle = False
         Finally
         End Try
     End Function
