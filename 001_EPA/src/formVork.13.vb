@@ -114,6 +114,9 @@ Partial Public Class formVork
 		Catch ex As Exception
 			MsgBox(ex.Message)
 		Finally
+			If clsDbEPA.reader IsNot Nothing AndAlso Not clsDbEPA.reader.IsClosed Then
+				clsDbEPA.reader.Close()
+			End If
 		End Try
 	End Sub
 	''' <summary>
@@ -155,18 +158,18 @@ Partial Public Class formVork
 	End Sub
 	''' <summary>
 	''' Sums StammAnt_pz over all grid rows and sets cbadcell only when the total exceeds 100; the
-	''' grid handlers below treat a non-null cbadcell as the rejection flag. CInt rounds the running
-	''' total after each row, so 50.4 + 50.4 becomes 50, then 100.4 and 100, and passes.
+	''' grid handlers below treat a non-null cbadcell as the rejection flag. The check uses the
+	''' unrounded total, so 50.4 + 50.4 gives 100.8 and is rejected.
 	''' </summary>
 	Private Sub proofIL()
+		Dim dblsum As Double = 0
 		cbadcell = Nothing
-		intsum = 0
 		i = 0
 		Do While i < ugrGutIL.Rows.Count
-			intsum = CInt(intsum + CDbl(ugrGutIL.Rows(i).Cells("StammAnt_pz").Text))
+			dblsum = dblsum + CDbl(ugrGutIL.Rows(i).Cells("StammAnt_pz").Text)
 			i = i + 1
 		Loop
-		If intsum > 100 Then
+		If dblsum > 100 Then
 			cbadcell = ugrGutIL.ActiveRow.Cells("StammAnt_pz")
 			strmessage = "Die Summe der IL-Prozente ist größer als 100 % !"
 			msgbres = MsgBox(strmessage, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Achtung")
@@ -363,17 +366,17 @@ Partial Public Class formVork
 			' Diameter bounds still at 0 come from the smallest and largest recorded diameters
 			' when ucbErh is 1, and from lblBHDvon and lblBHDbis otherwise.
 			If ucbErh.Value = 1 Then
-				If lblBHDvG.Text = 0 Then
+				If Val(lblBHDvG.Text) = 0 Then
 					lblBHDvG.Text = seekfirstBHD()
 				End If
-				If lblBHDbG.Text = 0 Then
+				If Val(lblBHDbG.Text) = 0 Then
 					lblBHDbG.Text = seeklastBHD()
 				End If
 			Else
-				If lblBHDvG.Text = 0 Then
+				If Val(lblBHDvG.Text) = 0 Then
 					lblBHDvG.Text = lblBHDvon.Text
 				End If
-				If lblBHDbG.Text = 0 Then
+				If Val(lblBHDbG.Text) = 0 Then
 					lblBHDbG.Text = lblBHDbis.Text
 				End If
 			End If

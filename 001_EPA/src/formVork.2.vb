@@ -33,7 +33,6 @@ Partial Public Class formVork
     Dim intBHD As Integer = 999
     Dim intGueteKoll As Integer = 0
     Dim intkollsum As Integer = 0
-    Dim intsum As Integer = 0
     ''' <summary>
     ''' Upper bound 10 gives eleven slots, indices 0 through 10.
     ''' </summary>
