@@ -41,11 +41,16 @@ Partial Public Class formVork
             End If
 
             ' The save functions take their keys from these fields, not from the controls, so they
-            ' must be read first. intBA needs an active row in ucbGutBA.
+            ' must be read first. intBA needs an active row in ucbGutBA. The diameter class comes
+            ' from the editor while a new one is entered, else from the label, as in btndelBHD_Click.
             inthieb = Me.ucbHiebID.Value
             intBA = Me.ucbGutBA.ActiveRow.Cells("IdBa").Value
             intKoll = Me.uneKollG.Value
-            intBHD = Me.uneBHD.Value
+            If uneBHD.Enabled = True Then
+                intBHD = Me.uneBHD.Value
+            Else
+                intBHD = Val(lblGBHDshow.Text)
+            End If
 
             'Aushiebsdaten speichern
             If Me.savegutAushieb() = False Then
@@ -78,8 +83,10 @@ Partial Public Class formVork
             ' the top-level row stored in intgutrow and then moves to the last row of that band.
             If blnnewBHD = True Then
                 blnnewBHD = False
-                ugrGute.ActiveRow = ugrGute.Rows(intgutrow)
-                ugrGute.PerformAction(UltraGridAction.LastRowInBand)
+                If intgutrow < ugrGute.Rows.Count Then
+                    ugrGute.ActiveRow = ugrGute.Rows(intgutrow)
+                    ugrGute.PerformAction(UltraGridAction.LastRowInBand)
+                End If
             End If
             blnedit = False
         End Try
@@ -176,13 +183,14 @@ Partial Public Class formVork
             If blnnewGut = True Then
                 dsvork.Tables("M3GueteBHD").Rows.Add(dr)
                 blnnewGut = False
-            Else
-                dsvork.Tables("M3GueteBHD").AcceptChanges()
             End If
             If DBConnection1.State = ConnectionState.Closed Then
                 DBConnection1.Open()
             End If
+            ' The quality combo's binding leaves the row in edit, which Update would skip.
+            dr.EndEdit()
             daM3GueteBHD.Update(dsvork, "M3GueteBHD")
+            dsvork.Tables("M3GueteBHD").AcceptChanges()
         Catch ex As Exception
             MsgBox(ex.Message)
             ' Any changes still pending in M3GueteBHD are rolled back, so the next save does not
@@ -240,6 +248,7 @@ Partial Public Class formVork
                         MsgBox("Bitte geben Sie eine Güteklasse ein!")
                         ucbgut11.Focus()
                         saveteilkoll = False
+                        dsvork.Tables("M3GueteStamm").RejectChanges()
                         Exit Try
                     Else
                         dr("GueteID1") = ucbgut11.Value
@@ -318,6 +327,7 @@ Partial Public Class formVork
                         dr("GueteID1") = DBNull.Value
                         ucbgut21.Focus()
                         saveteilkoll = False
+                        dsvork.Tables("M3GueteStamm").RejectChanges()
                         Exit Try
                     Else
                         dr("GueteID1") = ucbgut21.Value
