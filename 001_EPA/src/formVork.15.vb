@@ -53,7 +53,7 @@ Partial Public Class formVork
             ' After a failed update, this brings the rows marked deleted back in memory so the
             ' grid matches the database again.
             dsvork.Tables("M3GueteBHD").RejectChanges()
-            dsvork.Tables("M2GueteStamm").RejectChanges()
+            dsvork.Tables("M3GueteStamm").RejectChanges()
         Finally
             ' This runs on every path, including both Exit Sub branches, so the form is always
             ' cleared and refilled from the database after a delete attempt.
@@ -155,6 +155,7 @@ Partial Public Class formVork
                             msgbres = MsgBox(strmessage, MsgBoxStyle.YesNo, "Achtung")
                             If msgbres = MsgBoxResult.No Then
                                 seekBAQualIL = False
+                                dsvork.Tables("M3GueteIL").RejectChanges()
                                 Exit Function
                             End If
                         End If
@@ -196,7 +197,7 @@ Partial Public Class formVork
             seekBAQualBHD = False
             If dsvork.Tables.Contains("Vor3GueteBHD") Then
                 dsvork.Tables("Vor3GueteBHD").Clear()
-                daGutQualBA.Dispose()
+                daucbGutBHD.Dispose()
             End If
             If DBConnection1.State = ConnectionState.Closed Then DBConnection1.Open()
             strsql = " SELECT IDHerkunft, IDBa, IDGQual, IDBHD " & _
@@ -332,6 +333,7 @@ Partial Public Class formVork
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
         End Try
     End Sub
 
