@@ -85,7 +85,7 @@ Partial Public Class formVork
 
                     'checking if Kronennutzung is < 0 or > 100 % --> Error
                     If xHolzAnteil Then
-                        If clsDbEPA.reader.GetValue(14) IsNot Nothing AndAlso _
+                        If Not clsDbEPA.reader.IsDBNull(14) AndAlso _
                             (clsDbEPA.reader.GetValue(14) < 0 Or clsDbEPA.reader.GetValue(14) > 100) Then
                             strba = strba & "FEHLER : Kronen-Nutzungsgrad < 0 oder > 100 % " & vbNewLine
                             blnStart = False
@@ -350,13 +350,14 @@ Partial Public Class formVork
             clsDbEPA.reader.Close()
 
         Catch ex As Exception
-            ' On any exception the message is shown and the function returns blnStart as it stood
-            ' at that moment. It is not set to False here, so a failure before the first FEHLER
-            ' returns True.
+            ' On any exception the message is shown and the function returns False, because the
+            ' check did not complete.
             MsgBox(ex.Message)
+            blnStart = False
         Finally
-            ' Only the nested connections are closed here. DBConnection1 and its reader are left
-            ' as they are on the exception path.
+            ' The nested connections and the outer reader are closed here. DBConnection1 itself
+            ' is left as it is on the exception path.
+            If clsDbEPA.reader IsNot Nothing AndAlso Not clsDbEPA.reader.IsClosed Then clsDbEPA.reader.Close()
             If clsDbEPA.DBConnection2.State = ConnectionState.Open Then clsDbEPA.DBConnection2.Close()
             If clsDbEPA.DBConnection3.State = ConnectionState.Open Then clsDbEPA.DBConnection3.Close()
         End Try
