@@ -19,12 +19,12 @@ Partial Public Class formVork
         blnKrone = ucbGutBA.ActiveRow.Cells("Krone").Value
         blnOK = True
         writestr = "Fehlerliste: Einzelbearbeitung-Baumart: " + vbCrLf + "   " + ucbGutBA.Text + vbCrLf
-        writestr = "Fehlerliste: AushaltungsKriterien und Güte-Ansprache " + vbCrLf + vbCrLf
+        writestr = writestr + "Fehlerliste: AushaltungsKriterien und Güte-Ansprache " + vbCrLf + vbCrLf
         Try
             'Aushaltungs-Kriterien:
             'Sortentrennung BHD:
             If (IsNothing(ucbeBHDv.Value) Or ucbeBHDv.Value = 0) Then
-                writestr = writestr & "FEHLER : Aufarbeitungszopf = " & reader.GetValue(10) & vbCrLf
+                writestr = writestr & "FEHLER : Aufarbeitungszopf = " & ucbeBHDv.Value & vbCrLf
                 blnOK = False
             End If
             If ucbeBHDv.Value > ucbeBHDb.Value Then
@@ -89,69 +89,69 @@ Partial Public Class formVork
                 blnOK = False
             End If
             'Güte-Ansprache
-            If IsNothing(ucbgut11.Text) And ucbelang11.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut11.Text) And ucbelang11.Value > 0 Then
                 writestr = writestr + "FEHLER : Länge ohne Güte im GüteKollektiv 1 Abschnitt 1" + vbCrLf
                 blnOK = False
             End If
             ' A length in section 1 requires a grade in section 2, and a length in section 2
             ' requires a grade in section 3. The same pattern repeats for collectives 2 to 4.
-            If IsNothing(ucbgut12.Text) And ucbelang11.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut12.Text) And ucbelang11.Value > 0 Then
                 writestr = writestr + "FEHLER : Fehlende Folge-Güte-Angabe im GüteKollektiv 1 Abschnitt 2" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut12.Text) And ucbelang12.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut12.Text) And ucbelang12.Value > 0 Then
                 writestr = writestr + "FEHLER : Länge ohne Güte im GüteKollektiv 1 Abschnitt 2" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut13.Text) And ucbelang12.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut13.Text) And ucbelang12.Value > 0 Then
                 writestr = writestr + "FEHLER : Fehlende Folge-Güte-Angabe im GüteKollektiv 1 Abschnitt 3" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut21.Text) And ucbelang21.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut21.Text) And ucbelang21.Value > 0 Then
                 writestr = writestr + "FEHLER : Länge ohne Güte im GüteKollektiv 2 Abschnitt 1" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut22.Text) And ucbelang21.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut22.Text) And ucbelang21.Value > 0 Then
                 writestr = writestr + "FEHLER : Fehlende Folge-Güte-Angabe im GüteKollektiv 2 Abschnitt 2" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut22.Text) And ucbelang22.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut22.Text) And ucbelang22.Value > 0 Then
                 writestr = writestr + "FEHLER : Länge ohne Güte im GüteKollektiv 2 Abschnitt 2" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut23.Text) And ucbelang22.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut23.Text) And ucbelang22.Value > 0 Then
                 writestr = writestr + "FEHLER : Fehlende Folge-Güte-Angabe im GüteKollektiv 2 Abschnitt 3" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut31.Text) And ucbelang31.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut31.Text) And ucbelang31.Value > 0 Then
                 writestr = writestr + "FEHLER : Länge ohne Güte im GüteKollektiv 3 Abschnitt 1" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut32.Text) And ucbelang31.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut32.Text) And ucbelang31.Value > 0 Then
                 writestr = writestr + "FEHLER : Fehlende Folge-Güte-Angabe im GüteKollektiv 3 Abschnitt 2" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut32.Text) And ucbelang32.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut32.Text) And ucbelang32.Value > 0 Then
                 writestr = writestr + "FEHLER : Länge ohne Güte im GüteKollektiv 3 Abschnitt 2" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut33.Text) And ucbelang32.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut33.Text) And ucbelang32.Value > 0 Then
                 writestr = writestr + "FEHLER : Fehlende Folge-Güte-Angabe im GüteKollektiv 3 Abschnitt 3" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut41.Text) And ucbelang41.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut41.Text) And ucbelang41.Value > 0 Then
                 writestr = writestr + "FEHLER : Länge ohne Güte im GüteKollektiv 4 Abschnitt 1" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut42.Text) And ucbelang41.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut42.Text) And ucbelang41.Value > 0 Then
                 writestr = writestr + "FEHLER : Fehlende Folge-Güte-Angabe im GüteKollektiv 4 Abschnitt 2" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut42.Text) And ucbelang42.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut42.Text) And ucbelang42.Value > 0 Then
                 writestr = writestr + "FEHLER : Länge ohne Güte im GüteKollektiv 4 Abschnitt 2" + vbCrLf
                 blnOK = False
             End If
-            If IsNothing(ucbgut43.Text) And ucbelang42.Value > 0 Then
+            If String.IsNullOrEmpty(ucbgut43.Text) And ucbelang42.Value > 0 Then
                 writestr = writestr + "FEHLER : Fehlende Folge-Güte-Angabe im GüteKollektiv 4 Abschnitt 3" + vbCrLf
                 blnOK = False
             End If
@@ -170,7 +170,7 @@ Partial Public Class formVork
             sqlCommand.Parameters.AddWithValue("@IDHieb", ucbHiebID.Value)
             sqlCommand.Parameters.AddWithValue("@IDBa", ucbGutBA.ActiveRow.Cells("IDBa").Value)
             sqlCommand.Parameters.AddWithValue("@IDKollektiv", uneKollG.Value)
-            Dim ilReader As OleDbDataReader = sqlCommand.ExecuteReader
+            Using ilReader As OleDbDataReader = sqlCommand.ExecuteReader
             If ilReader.HasRows Then
                 ILSumme = 0
                 Do While ilReader.Read
@@ -188,8 +188,10 @@ Partial Public Class formVork
                 blnOK = False
             End If ' reader.hasrows
             ilReader.Close()
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnOK = False
         Finally
         End Try
         Return blnOK
