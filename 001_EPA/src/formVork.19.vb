@@ -37,6 +37,7 @@ Partial Public Class formVork
             If Me.ugrLose.ActiveRow.Cells("IDLosNr").Value Is DBNull.Value Then
                 Me.ucbeLos.Value = 0
                 Me.lbllosNr.Text = 0
+                Me.lblKollNr.Text = Me.ugrLose.ActiveRow.Cells("IDKollektiv").Text
             Else
                 Me.ucbeLos.Value = Me.ugrLose.ActiveRow.Cells("IDLosNr").Value
                 Me.lblKollNr.Text = Me.ugrLose.ActiveRow.Cells("IDKollektiv").Text
@@ -196,6 +197,7 @@ Partial Public Class formVork
             'True=MR
             If Me.ugrLose.ActiveRow.Cells("DmDzmRind").Value Is DBNull.Value Then
                 Me.cbRind.Checked = False
+                Me.grpDurchm.Text = "Durchmesser (cm o.R.)"
             Else
                 Me.cbRind.Checked = Me.ugrLose.ActiveRow.Cells("DmDzmRind").Value
                 If Me.cbRind.Checked = True Then
