@@ -300,8 +300,8 @@ Partial Public Class formVork
                     ucbeLos.Hide()
                     lbllosNr.Show()
                     ' The last grid row is treated as the lot just saved. It is activated, moved
-                    ' to its sorted place and expanded. With a single row, no row is activated.
-                    If ugrLose.Rows.Count > 1 Then
+                    ' to its sorted place and expanded. With no rows, no row is activated.
+                    If ugrLose.Rows.Count > 0 Then
                         rowakt = ugrLose.Rows(ugrLose.Rows.Count - 1)
                         ugrLose.ActiveRow = rowakt
                         ugrLose.ActiveRow.RefreshSortPosition()
