@@ -294,9 +294,9 @@ Partial Public Class formVork
 
         Catch ex As Exception
 
-            ' The exception is only shown. The function still returns lotval as it stood when the
-            ' error occurred.
+            ' The exception is shown and the lot is treated as invalid.
             MsgBox(ex.Message)
+            lotval = False
 
         Finally
 
@@ -385,6 +385,9 @@ Partial Public Class formVork
 
         Catch ex As Exception
 
+            If clsDbEPA.reader IsNot Nothing AndAlso Not clsDbEPA.reader.IsClosed Then
+                clsDbEPA.reader.Close()
+            End If
             MsgBox(ex.Message)
             delwzused = False
 
