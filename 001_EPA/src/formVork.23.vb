@@ -100,7 +100,7 @@ Partial Public Class formVork
                     key(1) = clsDbEPA.reader.GetValue(1)
                     key(2) = clsDbEPA.reader.GetValue(2)
                     key(3) = clsDbEPA.reader.GetValue(3)
-                    key(4) = clsDbEPA.reader.GetValue(4)
+                    key(4) = If(clsDbEPA.reader.IsDBNull(4), CObj(0), clsDbEPA.reader.GetValue(4))
                     vorgang = dsvork.Tables("ErgM5HolzPreise").Rows.Find(key)
                     ' Only missing rows are created. An existing lot price row keeps its stored
                     ' values.
@@ -181,7 +181,7 @@ Partial Public Class formVork
                                         key2(2) = clsDbEPA.reader.GetValue(2)
                                         key2(3) = clsDbEPA.reader.GetValue(3)
                                         key2(4) = clsDbEPA.reader.GetValue(4)
-                                        key2(5) = "*"
+                                        key2(5) = dazab.GetValue(1)
                                         vazeile = dsvork.Tables("ZuAbschlag").Rows.Find(key2)
                                         If vazeile Is Nothing Then
                                             vazeile = dsvork.Tables("ZuAbschlag").NewRow
@@ -210,6 +210,8 @@ Partial Public Class formVork
                                 ' The early exit still reaches Finally, which closes
                                 ' UserDBConnection1.
                                 daerh.Close()
+                                If clsDbEPA.DBConnection2.State = ConnectionState.Open Then clsDbEPA.DBConnection2.Close()
+                                If clsDbEPA.DBConnection3.State = ConnectionState.Open Then clsDbEPA.DBConnection3.Close()
                                 Exit Function
                             End If
                             daerh.Close()

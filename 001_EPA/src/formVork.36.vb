@@ -73,7 +73,7 @@ Partial Public Class formVork
                                 findehmenge(reader.GetValue(0), reader.GetValue(1), reader.GetValue(2), reader.GetValue(3))
 
                             End If
-                            index = New Object() {reader.GetValue(0), reader.GetValue(1), reader.GetValue(2), reader.GetValue(3), reader.GetValue(4)}
+                            index = New Object() {reader.GetValue(0), reader.GetValue(1), reader.GetValue(2), reader.GetValue(3), IntGuete}
                             ' Find needs the key values in the order of the primary key columns of
                             ' ErgM5Holzpreise; a key of a different length or order throws.
                             row = dsvork.Tables("ErgM5HolzPreise").Rows.Find(index)
