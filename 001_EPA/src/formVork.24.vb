@@ -20,8 +20,8 @@ Partial Public Class formVork
 
             If dsvork.Tables.Contains("M5KLPreise") Then dsvork.Tables("M5KLPreise").Clear()
             If dsvork.Tables.Contains("M5ZuAbschlag") Then dsvork.Tables("M5ZuAbschlag").Clear()
-            If dsvork.Tables.Contains("M5Holzpreise") Then dsvork.Tables("M5Holzpreise").Clear()
             If dsvork.Tables.Contains("M5LosWert") Then dsvork.Tables("M5LosWert").Clear()
+            If dsvork.Tables.Contains("M5Holzpreise") Then dsvork.Tables("M5Holzpreise").Clear()
 
             ' The connection is opened only when closed, and this method leaves it open for the
             ' adapters built below.
@@ -384,12 +384,12 @@ skip:
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnproof = False
         Finally
 
         End Try
 
-        ' An exception is caught and shown, and the value of blnproof reached at that point is
-        ' returned.
+        ' An exception is caught and shown, and False is returned.
         Return blnproof
     End Function
 End Class
