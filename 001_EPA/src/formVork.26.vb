@@ -391,6 +391,13 @@ Partial Public Class formVork
     ''' and sets the flag for AfterRowsDeleted. For a child row only its parent is remembered.
     ''' </summary>
     Private Sub ugrPreise_BeforeRowsDeleted(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.BeforeRowsDeletedEventArgs) Handles ugrPreise.BeforeRowsDeleted
+        If e.DisplayPromptMsg Then
+            e.DisplayPromptMsg = False
+            If MsgBox("Sollen die markierten Zeilen gelöscht werden?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then
+                e.Cancel = True
+                Exit Sub
+            End If
+        End If
         If ugrPreise.ActiveRow.HasParent = False Then
             ' Ausprägungsreihe wird gelöscht => löscht Preisreihe endgültig
             If clsDbEPA.DBConnection1.State = ConnectionState.Closed Then clsDbEPA.DBConnection1.Open()
@@ -401,13 +408,17 @@ Partial Public Class formVork
                     " AND IDKollektiv = ?" & _
                     " AND IDLosNr = ?" & _
                     " AND IDGuete = ?)"
-            clsDbEPA.sqlCommand = New OleDbCommand(Lib_global.strsql, clsDbEPA.DBConnection1)
-            clsDbEPA.sqlCommand.Parameters.AddWithValue("@IDHieb", ugrPreise.ActiveRow.Cells("IDHieb").Value)
-            clsDbEPA.sqlCommand.Parameters.AddWithValue("@IDBa", ugrPreise.ActiveRow.Cells("IDBa").Value)
-            clsDbEPA.sqlCommand.Parameters.AddWithValue("@IDKollektiv", ugrPreise.ActiveRow.Cells("IDKollektiv").Value)
-            clsDbEPA.sqlCommand.Parameters.AddWithValue("@IDLosNr", ugrPreise.ActiveRow.Cells("IDLosNr").Value)
-            clsDbEPA.sqlCommand.Parameters.AddWithValue("@IDGuete", ugrPreise.ActiveRow.Cells("IDGuete").Value)
-            clsDbEPA.sqlCommand.ExecuteNonQuery()
+            For Each delrow As Infragistics.Win.UltraWinGrid.UltraGridRow In e.Rows
+                If delrow.HasParent = False Then
+                    clsDbEPA.sqlCommand = New OleDbCommand(Lib_global.strsql, clsDbEPA.DBConnection1)
+                    clsDbEPA.sqlCommand.Parameters.AddWithValue("@IDHieb", delrow.Cells("IDHieb").Value)
+                    clsDbEPA.sqlCommand.Parameters.AddWithValue("@IDBa", delrow.Cells("IDBa").Value)
+                    clsDbEPA.sqlCommand.Parameters.AddWithValue("@IDKollektiv", delrow.Cells("IDKollektiv").Value)
+                    clsDbEPA.sqlCommand.Parameters.AddWithValue("@IDLosNr", delrow.Cells("IDLosNr").Value)
+                    clsDbEPA.sqlCommand.Parameters.AddWithValue("@IDGuete", delrow.Cells("IDGuete").Value)
+                    clsDbEPA.sqlCommand.ExecuteNonQuery()
+                End If
+            Next
             blnugrpreiseparent = True
         Else
             ugrpreiseparent = ugrPreise.ActiveRow.ParentRow

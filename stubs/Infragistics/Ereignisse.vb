@@ -44,6 +44,7 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         Public ReadOnly Property Rows As UltraGridRow()
+        Public Property DisplayPromptMsg As Boolean = True
     End Class
 
     Public Class AfterSelectChangeEventArgs
