@@ -344,11 +344,17 @@ Partial Public Class formVork
             ' child rows are saved through the two adapters.
             If ugrPreise.ActiveRow.HasParent = False Then
                 ' IDGuete wurde eingetragen / geändert
-                updnormPreise2(ugrPreise.ActiveRow.Cells("IDHieb").Value, _
+                ' The row found by its edited key passes its original key, which the stored row
+                ' still has; once saved, the edited key becomes the original one.
+                Dim rowPreis As DataRow = dsvork.Tables("M5Holzpreise").Rows.Find(New Object() { _
+                            ugrPreise.ActiveRow.Cells("IDHieb").Value, _
                             ugrPreise.ActiveRow.Cells("IDBa").Value, _
                             ugrPreise.ActiveRow.Cells("IDKollektiv").Value, _
                             ugrPreise.ActiveRow.Cells("IDLosNr").Value, _
-                            ugrPreise.ActiveRow.Cells("IDGuete").Value)
+                            ugrPreise.ActiveRow.Cells("IDGuete").Value})
+                If updnormPreise2(rowPreis("IDHieb", DataRowVersion.Original), rowPreis("IDBa", DataRowVersion.Original), _
+                            rowPreis("IDKollektiv", DataRowVersion.Original), rowPreis("IDLosNr", DataRowVersion.Original), _
+                            rowPreis("IDGuete", DataRowVersion.Original)) Then rowPreis.AcceptChanges()
             Else
                 If clsDbEPA.DBConnection1.State = ConnectionState.Closed Then
                     clsDbEPA.DBConnection1.Open()

@@ -14,8 +14,8 @@ Partial Public Class formVork
 #End Region
 
     ''' <summary>
-    ''' Writes the active grid row back to M5Holzpreise; all values, including the key, are taken
-    ''' from the grid cells.
+    ''' Writes the active grid row back to M5Holzpreise; the new values, including the key, are
+    ''' taken from the grid cells, and the row is found by the key passed in.
     ''' </summary>
     Private Function updnormPreise2(ByVal inthieb As Integer, ByVal intba As Integer, ByVal intkoll As Integer, ByVal intlos As Integer, _
     ByVal intguete As Integer) As Boolean
@@ -71,14 +71,15 @@ Partial Public Class formVork
             ' Buyer and assortment send the cell's displayed text rather than its value.
             clsDbEPA.sqlCommand.Parameters.AddWithValue("@Kaeufer", ugrPreise.ActiveRow.Cells("Kaeufer").Text)
             clsDbEPA.sqlCommand.Parameters.AddWithValue("@Sortiment", ugrPreise.ActiveRow.Cells("Sortiment").Text)
-            ' The WHERE keys come from the same cells as the SET keys, so the key columns are
-            ' written back with their own values and the row is found by its current key.
-            clsDbEPA.sqlCommand.Parameters.AddWithValue("@wIDHieb", ugrPreise.ActiveRow.Cells("IDHieb").Value)
-            clsDbEPA.sqlCommand.Parameters.AddWithValue("@wIDBa", ugrPreise.ActiveRow.Cells("IDBa").Value)
-            clsDbEPA.sqlCommand.Parameters.AddWithValue("@wIDKollektiv", ugrPreise.ActiveRow.Cells("IDKollektiv").Value)
-            clsDbEPA.sqlCommand.Parameters.AddWithValue("@wIDLosNr", ugrPreise.ActiveRow.Cells("IDLosNr").Value)
-            clsDbEPA.sqlCommand.Parameters.AddWithValue("@wIDGuete", ugrPreise.ActiveRow.Cells("IDGuete").Value)
+            ' The WHERE keys come from the arguments, so the row is found by its original key
+            ' even when a key cell was edited.
+            clsDbEPA.sqlCommand.Parameters.AddWithValue("@wIDHieb", inthieb)
+            clsDbEPA.sqlCommand.Parameters.AddWithValue("@wIDBa", intba)
+            clsDbEPA.sqlCommand.Parameters.AddWithValue("@wIDKollektiv", intkoll)
+            clsDbEPA.sqlCommand.Parameters.AddWithValue("@wIDLosNr", intlos)
+            clsDbEPA.sqlCommand.Parameters.AddWithValue("@wIDGuete", intguete)
             clsDbEPA.sqlCommand.ExecuteNonQuery()
+            updnormPreise2 = True
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
@@ -335,6 +336,9 @@ Partial Public Class formVork
 
         Catch ex As Exception
             copyVorgPreise = False
+            If clsDbEPA.reader IsNot Nothing AndAlso Not clsDbEPA.reader.IsClosed Then
+                clsDbEPA.reader.Close()
+            End If
             MsgBox(ex.Message)
         Finally
         End Try
