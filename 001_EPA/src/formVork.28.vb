@@ -102,7 +102,7 @@ Partial Public Class formVork
                                 strba = strba & "HINWEIS : Preise für einzelne Güten und über ALLE Güten hinweg vergeben " & vbNewLine & "Programm verwendet die Preise für Einzel-Güten."
                             End If
                         End If
-                        If reader.GetValue(12) <> fSkonto Then
+                        If IIf(reader.IsDBNull(12), 0, reader.GetValue(12)) <> fSkonto Then
                             strba = strba & "HINWEIS : Keine einheitlichen Skonto-% für die verschiedenen Güten " & vbNewLine
                         End If
                     End If
@@ -199,10 +199,13 @@ Partial Public Class formVork
             End If
             reader.Close()
         Catch ex As Exception
-            ' An exception ends the check early. The function still returns blProof as set up to
-            ' that point.
+            ' An exception ends the check early. The function then returns False.
+            blProof = False
             MsgBox(ex.Message)
         Finally
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then
+                reader.Close()
+            End If
             ' DBConnection1 is not closed here, unlike the other two connections.
             If DBConnection2.State = ConnectionState.Open Then
                 DBConnection2.Close()
