@@ -109,6 +109,7 @@ Partial Public Class formVork
             copyMittBHD = False
             MsgBox(ex.Message)
         Finally
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then reader.Close()
             If clsDbEPA.UserDBConnection1.State = ConnectionState.Open Then
                 clsDbEPA.UserDBConnection1.Close()
             End If
@@ -252,7 +253,7 @@ Partial Public Class formVork
     Private Sub ucbDefSort_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbDefSort.ValueChanged
         ' Value 1 or no value hides the option. It is also reset to 0 so a hidden option never
         ' carries a value.
-        If ucbDefSort.Value = 1 Or ucbDefSort.Value Is DBNull.Value Then
+        If ucbDefSort.Value Is DBNull.Value OrElse ucbDefSort.Value = 1 Then
             ucbDefOpt.Value = 0
             ucbDefOpt.Hide()
             lblOpt.Hide()
