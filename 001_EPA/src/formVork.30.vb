@@ -20,7 +20,7 @@ Partial Public Class formVork
     Private Function proofOpti() As Boolean
 
         proofOpti = True
-        Dim intsum, i As Integer
+        Dim intsum As Double, i As Integer
         Dim lnge, dmengemax, dmengemin As Double
         writestr = "Fehlerliste: Optimierung " & vbCrLf
         Try
@@ -80,7 +80,7 @@ Partial Public Class formVork
                             If reader2.HasRows Then
                                 While reader2.Read
                                     'Länge Rest testen!
-                                    If reader2.GetValue(4) < Int(reader1.GetValue(14) * 100 + 0.5) Or (reader1.GetValue(15) > 0 And reader2.GetValue(4) < Int((reader1.GetValue(15)) * 100 + 0.5)) Then
+                                    If reader2.GetValue(4) < Int(reader1.GetValue(14) * 100 + 0.5) Or (reader1.GetValue(15) > 0 And reader2.GetValue(4) > Int((reader1.GetValue(15)) * 100 + 0.5)) Then
                                         strba = strba & "FEHLER: Länge ... m " & vbCrLf : proofOpti = False
                                     End If
                                     'Test Wert
@@ -95,7 +95,7 @@ Partial Public Class formVork
                                         End If
                                     Else
                                         ' Mittendurchmesser von - bis
-                                        If reader2.GetValue(6) < Int(reader1.GetValue(25) * 10 + 0.5) Or (reader1.GetValue(26) > 0 And reader.GetValue(6) > Int((reader1.GetValue(26)) * 10 + 0.5)) Then
+                                        If reader2.GetValue(6) < Int(reader1.GetValue(25) * 10 + 0.5) Or (reader1.GetValue(26) > 0 And reader2.GetValue(6) > Int((reader1.GetValue(26)) * 10 + 0.5)) Then
                                             strba = strba & "HINWEIS: Mittendurchmesser von " & reader1.GetValue(25) & " bis " & reader1.GetValue(26) & " cm " & vbCrLf
                                         End If
                                     End If
@@ -125,8 +125,8 @@ Partial Public Class formVork
                                     intsum = 0
                                     ' With FlagDPreis set, the flat price Dpreis alone counts.
                                     ' Otherwise the class prices for this grade are summed. intsum
-                                    ' is an Integer, so a price of 0.4 is stored as 0 and reported
-                                    ' as missing.
+                                    ' is a Double, so a price of 0.4 is kept as 0.4 and not
+                                    ' reported as missing.
                                     If reader2.GetValue(8) = True Then
                                         intsum = reader2.GetValue(9)
                                     Else
@@ -170,11 +170,11 @@ Partial Public Class formVork
                     lnge = ucbRund.Text
                     ' A rounding of 0 is replaced by 0.01 so the division below cannot fail.
                     If lnge = 0 Then lnge = 0.01
-                    ' Example: LaengeMax_m 16, LaengeMin_m 4 and a rounding of 20 give Int(16 -
-                    ' 0.2 + 0.5) = 16, so the hint below is shown.
-                    dmengemin = Int(reader1.GetValue(15) - (reader1.GetValue(14) / lnge) + 0.5)
+                    ' Example: LaengeMax_m 16, LaengeMin_m 4 and a rounding of 0.2 m give Int((16 -
+                    ' 4) / 0.2 + 0.5) = 60, so the hint below is shown.
+                    dmengemin = Int((reader1.GetValue(15) - reader1.GetValue(14)) / lnge + 0.5)
 
-                    If lnge < 25 And dmengemin > 10 Then strba = strba & "HINWEIS: Optimierung - Längenrundung < 25 cm " & dmengemin & " mögliche Längen" & vbCrLf
+                    If lnge * 100 < 25 And dmengemin > 10 Then strba = strba & "HINWEIS: Optimierung - Längenrundung < 25 cm " & dmengemin & " mögliche Längen" & vbCrLf
 
                     ' A lot is listed in the report only if it produced at least one message.
                     If strba <> "" Then
@@ -194,6 +194,7 @@ Partial Public Class formVork
             MsgBox(ex.Message)
             Return False
         Finally
+            If DBConnection1.State = ConnectionState.Open Then DBConnection1.Close()
             If DBConnection2.State = ConnectionState.Open Then DBConnection2.Close()
             If DBConnection3.State = ConnectionState.Open Then DBConnection3.Close()
         End Try
