@@ -31,14 +31,17 @@ Partial Public Class formVork 'Declarations
                 If DBConnection1.State = ConnectionState.Closed Then DBConnection1.Open()
                 If DBConnection2.State = ConnectionState.Closed Then DBConnection2.Open()
                 Dim rsn As OleDbDataReader
+                Dim trans As OleDbTransaction = DBConnection2.BeginTransaction()
                 'Löschen der bisher vorhandenen Güten
                 strsql = strDelete & " FROM M3GueteBHD " & " WHERE (IDHieb = ?)"
-                sqlCommand = New OleDbCommand(strsql, DBConnection1)
+                sqlCommand = New OleDbCommand(strsql, DBConnection2)
+                sqlCommand.Transaction = trans
                 sqlCommand.Parameters.AddWithValue("@IDHieb", ucbHiebID.Value)
                 sqlCommand.ExecuteNonQuery()
 
                 strsql = strDelete & " FROM M3GueteIL " & " WHERE (IDHieb = ?)"
-                sqlCommand = New OleDbCommand(strsql, DBConnection1)
+                sqlCommand = New OleDbCommand(strsql, DBConnection2)
+                sqlCommand.Transaction = trans
                 sqlCommand.Parameters.AddWithValue("@IDHieb", ucbHiebID.Value)
                 sqlCommand.ExecuteNonQuery()
 
@@ -55,6 +58,9 @@ Partial Public Class formVork 'Declarations
                         inthieb = reader.GetValue(0)
                         intBA = reader.GetValue(1)
                         intKoll = reader.GetValue(2)
+                        intBa1 = 0
+                        intHiebKoll = 0
+                        intKrNutzPr = 0
 
                         ' Nächster Schritt Ermittlung der Minimaldurchmesser und Maximaldurchmesser
                         Lib_global.strsql = "SELECT IDHieb, IDBa, IDKollektiv, Min(BHD_cmmR) AS Erster " _
@@ -63,13 +69,13 @@ Partial Public Class formVork 'Declarations
                                             & " HAVING((IDHieb= " & inthieb & ") AND (IDBa= " & intBA & ") AND (IDKollektiv = " & intKoll & ")) " _
                                             & "ORDER BY IDHieb, IDBa, IDKollektiv, Min(BHD_cmmR) "
                         sqlCommand = New OleDbCommand(Lib_global.strsql, DBConnection2)
+                        sqlCommand.Transaction = trans
                         rsn = sqlCommand.ExecuteReader
                         If rsn.HasRows Then
                             rsn.Read()
                             ' The HAVING clause fixes all three IDs, so there is at most one group
                             ' and one Read is enough. If the species or collective has no M2BHD
-                            ' rows, intBa1 keeps its value from the previous loop pass, or 0 on
-                            ' the first pass.
+                            ' rows, intBa1 stays 0.
                             intBa1 = rsn.GetValue(3)
 
                         End If
@@ -81,24 +87,23 @@ Partial Public Class formVork 'Declarations
                                             & " HAVING((IDHieb= " & inthieb & ") AND (IDBa= " & intBA & ") AND (IDKollektiv = " & intKoll & ")) " _
                                             & "ORDER BY IDHieb, IDBa, IDKollektiv, Max(BHD_cmmR) "
                         sqlCommand = New OleDbCommand(Lib_global.strsql, DBConnection2)
+                        sqlCommand.Transaction = trans
                         rsn = sqlCommand.ExecuteReader
                         If rsn.HasRows Then
                             rsn.Read()
-                            ' As with the minimum, a missing group leaves intHiebKoll unchanged
-                            ' from the previous pass.
+                            ' As with the minimum, a missing group leaves intHiebKoll at 0.
                             intHiebKoll = rsn.GetValue(3)
                         End If
                         rsn.Close()
 
                         Lib_global.strsql = "SELECT Def1BaZuordnung.IDBa, Def1BaZuordnung.Krone  FROM Def1BaZuordnung WHERE (((Def1BaZuordnung.IDBa)= " & intBA & "))"
                         sqlCommand = New OleDbCommand(Lib_global.strsql, DBConnection2)
+                        sqlCommand.Transaction = trans
                         rsn = sqlCommand.ExecuteReader
                         If rsn.HasRows Then
                             rsn.Read()
                             ' A species marked with Krone gets 100 percent crown use, otherwise 0.
-                            ' intKrNutzPr is a form field, so a species missing from
-                            ' Def1BaZuordnung inherits the value from the previous pass or from an
-                            ' earlier click.
+                            ' A species missing from Def1BaZuordnung also gets 0.
                             If rsn.GetValue(1) = True Then
                                 intKrNutzPr = 100
                             Else
@@ -126,6 +131,7 @@ Partial Public Class formVork 'Declarations
                                             & "WHERE (IDHieb = " & inthieb & " AND IDBa = " & intBA & " AND IDKollektiv = " & intKoll & ")"
 
                         sqlCommand = New OleDbCommand(Lib_global.strsql, DBConnection2)
+                        sqlCommand.Transaction = trans
                         sqlCommand.ExecuteNonQuery()
 
                         ' Default rows from Vor3GueteIL are copied for this species. They are
@@ -139,6 +145,7 @@ Partial Public Class formVork 'Declarations
                                        & " WHERE (((Vor3GueteIL.IDBa)= " & intBA & ") AND ((Vor3GueteIL.IDHerkunft)= " & intherkunft & ") AND ((Vor3GueteIL.IDGQual)=" & intGstand & "))"
 
                         sqlCommand = New OleDbCommand(Lib_global.strsql, DBConnection2)
+                        sqlCommand.Transaction = trans
                         sqlCommand.ExecuteNonQuery()
 
                         Lib_global.strsql = "INSERT INTO M3GueteBHD ( IDHieb, IDBa, IDKollektiv, IDBHD, IDHerkunft, IDGQual )" _
@@ -148,6 +155,7 @@ Partial Public Class formVork 'Declarations
                                         & " WHERE (((Vor3GueteBHD.IDBa)=" & intBA & ") AND ((Vor3GueteBHD.IDHerkunft)=" & intherkunft & ") AND ((Vor3GueteBHD.IDGQual)=" & intGstand & "))"
 
                         sqlCommand = New OleDbCommand(Lib_global.strsql, DBConnection2)
+                        sqlCommand.Transaction = trans
                         sqlCommand.ExecuteNonQuery()
 
                         Lib_global.strsql = "INSERT INTO M3GueteStamm ( IDHieb, IDBa, IDKollektiv, IDBHD, IDGueteKoll, " _
@@ -159,12 +167,14 @@ Partial Public Class formVork 'Declarations
                                             & " WHERE (((Vor3GueteStamm.IDHerkunft) = " & intherkunft & ") AND ((Vor3GueteStamm.IDBa)=" & intBA & ") AND ((Vor3GueteStamm.IDGQual)=" & intGstand & "))"
 
                         sqlCommand = New OleDbCommand(Lib_global.strsql, DBConnection2)
+                        sqlCommand.Transaction = trans
                         sqlCommand.ExecuteNonQuery()
 
                     Loop
                 End If
                 ' die DB wieder schließen
                 reader.Close()
+                trans.Commit()
             End If
             ' This runs for both Ok and Cancel, so a cancelled prompt also ends with both
             ' connections closed.
