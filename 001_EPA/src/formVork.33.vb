@@ -56,9 +56,6 @@ Partial Public Class formVork
             ' keeps the source row's flag.
             If Me.Text = "Modelldefinition" Then
                 Lib_global.strsql = Lib_global.strsql & clsDbEPA.intTrue
-                ' The checkbox is set here, before the transaction commits; a later rollback does
-                ' not reset it.
-                cbModell.Checked = clsDbEPA.intTrue
             Else : Lib_global.strsql = Lib_global.strsql & "M1HiebID.Modell"
             End If
 
@@ -270,7 +267,12 @@ Partial Public Class formVork
             MsgBox(ex.Message)
             DBTrans.Rollback()
         Finally
+            DBCommand.Dispose()
+            DBTrans.Dispose()
         End Try
+
+        ' The checkbox is set only once the copy has been committed.
+        If copyhieb AndAlso Me.Text = "Modelldefinition" Then cbModell.Checked = clsDbEPA.intTrue
 
     End Function
 End Class
