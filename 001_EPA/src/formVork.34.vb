@@ -135,7 +135,7 @@ Partial Public Class formVork
                                                                        reader.GetValue(1), _
                                                                        reader.GetValue(2), _
                                                                        reader.GetValue(3), _
-                                                                       reader.GetValue(4)}
+                                                                       gueteDbId}
                             drM5HolzPreise = dsvork.Tables("ErgM5HolzPreise").Rows.Find(HolzPreisePrimaryKeyValues)
 
                             If drM5HolzPreise Is Nothing Then
