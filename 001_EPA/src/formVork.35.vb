@@ -21,7 +21,7 @@ Partial Public Class formVork
                 ucbHieb.Value = IIf(IsDBNull(ucbAllg.ActiveRow.Cells("Hieb").Value), 1, ucbAllg.ActiveRow.Cells("Hieb").Value)
                 ucbHiebID.Value = IIf(IsDBNull(ucbAllg.ActiveRow.Cells("IDHieb").Value), 0, ucbAllg.ActiveRow.Cells("IDHieb").Value)
                 ucbVariante.Value = IIf(IsDBNull(ucbAllg.ActiveRow.Cells("Variante").Value), 1, ucbAllg.ActiveRow.Cells("Variante").Value)
-                rtbVarInfo.Text = IIf(IsDBNull(ucbAllg.ActiveRow.Cells("VarInfo").Text), "Standard", ucbAllg.ActiveRow.Cells("VarInfo").Text)
+                rtbVarInfo.Text = IIf(IsDBNull(ucbAllg.ActiveRow.Cells("VarInfo").Value), "Standard", ucbAllg.ActiveRow.Cells("VarInfo").Text)
                 txtBKL.Text = IIf(IsDBNull(ucbAllg.ActiveRow.Cells("Betriebsklasse").Text), "", ucbAllg.ActiveRow.Cells("Betriebsklasse").Text)
                 txtDistrikt.Text = IIf(IsDBNull(ucbAllg.ActiveRow.Cells("Distr").Text), "", ucbAllg.ActiveRow.Cells("Distr").Text)
                 txtAbt.Text = IIf(IsDBNull(ucbAllg.ActiveRow.Cells("Abt").Text), "", ucbAllg.ActiveRow.Cells("Abt").Text)
@@ -67,7 +67,9 @@ Partial Public Class formVork
                 If ucbVariante.ActiveRow IsNot Nothing Then
                     ' The partner list leaves out the plan's own cut and is limited to the
                     ' variant's DuBereich.
-                    ucbPartnerModell.DisplayLayout.Bands(0).ColumnFilters("ID").FilterConditions.Add(FilterComparisionOperator.NotEquals, ucbHiebID.ActiveRow.Cells("IDHieb").Value)
+                    If ucbHiebID.ActiveRow IsNot Nothing Then
+                        ucbPartnerModell.DisplayLayout.Bands(0).ColumnFilters("ID").FilterConditions.Add(FilterComparisionOperator.NotEquals, ucbHiebID.ActiveRow.Cells("IDHieb").Value)
+                    End If
 
                     ucbPartnerModell.DisplayLayout.Bands(0).ColumnFilters("DuBereichID").FilterConditions.Add(FilterComparisionOperator.Equals, ucbVariante.ActiveRow.Cells("IDDuBereich").Value)
                 End If
