@@ -33,9 +33,6 @@ Partial Class formVork
         If DBConnection1.State = 0 Then DBConnection1.Open()
         If DBConnection2.State = 0 Then DBConnection2.Open()
         If DBConnection3.State = 0 Then DBConnection3.Open()
-        ' The transaction covers only the inserts made through incommand. On an exception, the
-        ' rollback in the Catch block undoes all of them together.
-        bTf = DBConnection1.BeginTransaction
         Dim incommand As OleDbCommand = DBConnection1.CreateCommand
         Try
             strsql = "SELECT IDHieb, IDBA, IDKollektiv FROM M2BaKollInfo " _
@@ -68,6 +65,7 @@ Partial Class formVork
                     End If 'has row
                     drd.Close()
                 Loop 'reader.read
+                reader.Close()
                 ' Only a total of zero aborts. A single matching collective is enough to copy.
                 If zaehler = 0 Then 'keine passende BA im Modellhieb
                     MsgBox("Keine passenden Baumarten im gewählten Modellhieb vorhanden " + vbCrLf + "                -> es werden keine Daten kopiert! ")
@@ -110,6 +108,9 @@ Partial Class formVork
             sqlCommand = New OleDbCommand(strsql, DBConnection2)
             reader = sqlCommand.ExecuteReader()
             If reader.HasRows Then 'für das HB sind Kollektive vorhanden
+                ' The transaction covers only the inserts made through incommand, after the checks
+                ' and the delete above. On an exception, the rollback in Finally undoes all of them.
+                bTf = DBConnection1.BeginTransaction
                 ' The connection has a pending local transaction, so OleDb refuses to run a
                 ' command on it unless that command's Transaction is set to bTf.
                 incommand.Transaction = bTf
@@ -144,6 +145,7 @@ Partial Class formVork
 
                 ' Each target collective pulls only the model rows with its own IDBa and
                 ' IDKollektiv, so model species missing from the target are never copied.
+                Dim baZuschlag As New System.Collections.Generic.List(Of Integer)
                 While reader.Read
                     intBA = reader.GetValue(1)
                     intKoll = reader.GetValue(2)
@@ -237,13 +239,14 @@ Partial Class formVork
 
                     'importiere Zuschläge Bäume Seile direkt
                     '______________________________________________
+                    If Not baZuschlag.Contains(intBA) Then
                     strsql = "INSERT INTO M6ZuschlagBaumESTuKSV ( IDHieb, IDTeilarbeit, IDBa, Entrindet, Hoehenstufe, SummeZuschlagB )" _
                     & " SELECT " & inthieb & ", M6ZuschlagBaumESTuKSV.IDTeilarbeit, M6ZuschlagBaumESTuKSV.IDBa, M6ZuschlagBaumESTuKSV.Entrindet, M6ZuschlagBaumESTuKSV.Hoehenstufe, M6ZuschlagBaumESTuKSV.SummeZuschlagB" _
                     & " FROM M6ZuschlagBaumESTuKSV" _
                     & " WHERE ((M6ZuschlagBaumESTuKSV.IDHieb = " & inthiebModell & ") AND (M6ZuschlagBaumESTuKSV.IDBa= " & intBA & "))"
                     ' This table is filtered by harvest and species only, not by collective. If
-                    ' the target has two collectives of the same species, the same rows are
-                    ' inserted once for each of them.
+                    ' the target has two collectives of the same species, the rows are
+                    ' inserted only for the first of them.
                     incommand.CommandText = strsql
                     incommand.ExecuteNonQuery()
 
@@ -255,12 +258,15 @@ Partial Class formVork
                     & " WHERE ((M6ZuschlagBaumWV.IDHieb = " & inthiebModell & ") AND (M6ZuschlagBaumWV.IDBa = " & intBA & "))"
                     incommand.CommandText = strsql
                     incommand.ExecuteNonQuery()
+                    baZuschlag.Add(intBA)
+                    End If
 
                 End While 'Reader
                 reader.Close()
                 ' Commit comes only after every collective has been copied, and the views reload
                 ' after it so that they read the committed rows.
                 bTf.Commit()
+                bTf = Nothing
 
                 'Anzeige neu laden und im Load die Daten sichern
                 '__________________________________________________
@@ -282,11 +288,12 @@ Partial Class formVork
             ' The message is shown before the rollback, and the method then ends without reloading
             ' the views.
             MsgBox(ex.Message)
-            bTf.Rollback()
         Finally
             ' An exception can be thrown while the reader is still open, so it is closed here
             ' before its connection.
             If Not reader.IsClosed Then reader.Close()
+            ' A transaction left uncommitted by an error is undone here.
+            If bTf IsNot Nothing Then bTf.Rollback()
             ' State 1 is Open. Only the reader connections are closed here.
             If DBConnection2.State = 1 Then DBConnection2.Close()
             If DBConnection3.State = 1 Then DBConnection3.Close()
