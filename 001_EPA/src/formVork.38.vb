@@ -282,6 +282,9 @@ Partial Public Class formVork
                 insertModellGueteAlle = False
             End Try
         Finally
+            If clsDbEPA.reader IsNot Nothing AndAlso Not clsDbEPA.reader.IsClosed Then
+                clsDbEPA.reader.Close()
+            End If
         End Try
 
     End Function
@@ -378,6 +381,9 @@ Partial Public Class formVork
                 insertModellGuetevonbis = False
             End Try
         Finally
+            If clsDbEPA.reader IsNot Nothing AndAlso Not clsDbEPA.reader.IsClosed Then
+                clsDbEPA.reader.Close()
+            End If
         End Try
 
     End Function
@@ -393,6 +399,7 @@ Partial Public Class formVork
     Private Sub ucbVariante_AfterCloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbVariante.AfterCloseUp
         Dim strTextZV As String
         Try
+            If ucbVariante.ActiveRow Is Nothing Then Exit Sub
 
             strTextZV = vbNewLine & ucbVariante.ActiveRow.Cells("NameVariante").Text & vbNewLine & _
                 "vonDu_cm  " & _
@@ -424,8 +431,10 @@ Partial Public Class formVork
     End Sub
 
     Private Sub ucbVariante_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbVariante.ValueChanged
-        ' Keeps the chosen variant's ID. A row must be active when the value changes.
-        intMPVariante = ucbVariante.ActiveRow.Cells("ID").Value
+        ' Keeps the chosen variant's ID. Without an active row the previous ID stays.
+        If ucbVariante.ActiveRow IsNot Nothing Then
+            intMPVariante = ucbVariante.ActiveRow.Cells("ID").Value
+        End If
     End Sub
 
     Private Sub uceHieb_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles uceHieb.ValueChanged
