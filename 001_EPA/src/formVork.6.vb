@@ -52,7 +52,7 @@ Partial Public Class formVork
             ' with each keystroke.
             ucbHieb.DisplayLayout.Bands(0).ColumnFilters("Jahr").FilterConditions.Clear()
             ucbHiebID.DisplayLayout.Bands(0).ColumnFilters("Jahr").FilterConditions.Clear()
-            If txtJahr.Text Is Nothing = False Then
+            If String.IsNullOrEmpty(txtJahr.Text) = False Then
                 ucbHieb.DisplayLayout.Bands(0).ColumnFilters("Jahr").FilterConditions.Add(FilterComparisionOperator.Equals, txtJahr.Text)
                 ucbHiebID.DisplayLayout.Bands(0).ColumnFilters("Jahr").FilterConditions.Add(FilterComparisionOperator.Equals, txtJahr.Text)
             End If
@@ -178,7 +178,7 @@ Partial Public Class formVork
             Cursor.Current = Cursors.WaitCursor
             ' Checks run in the order year, office, authority; the first missing value stops the
             ' click.
-            If txtJahr.Text Is Nothing = True Then
+            If String.IsNullOrEmpty(txtJahr.Text) = True Then
                 MsgBox("Bitte geben Sie ein Forstwirtschaftsjahr ein!")
                 Exit Sub
             ElseIf ucbAdr.Value Is Nothing = True Then
