@@ -74,6 +74,7 @@ Partial Public Class formVork
                     If reader.HasRows Then
                         MsgBox("Es gibt bereits einen Standard-Modellhieb für diesen Durchmesser-Bereich!") : reader.Close() : Exit Sub
                     End If
+                    reader.Close()
                 End If
             End If
 
