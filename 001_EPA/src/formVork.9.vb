@@ -385,6 +385,7 @@ Partial Public Class formVork
          MsgBox(ex.Message)
 
       Finally
+         If Not IsNothing(clsDbEPA.reader) Then clsDbEPA.reader.Close()
       End Try
 
    End Sub
