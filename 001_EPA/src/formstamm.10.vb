@@ -380,12 +380,16 @@ Partial Public Class formstamm
                 uneStSachkost.Value = ugrTA.ActiveRow.Cells("StckSachkosten").Value
 
             End If
-            ' These four lines have no DBNull check. An empty MwSt cell cannot be converted to
-            ' Boolean, so the method ends here through the Catch. nudDauer and the time-tariff
-            ' fields below then stay unchanged.
+            ' MwSt is a Yes/No column and never empty. An empty MwSt_pz cell gives 0 in uneMWST.
             cbMwSt.Checked = ugrTA.ActiveRow.Cells("MwSt").Value
             cbUMwSt.Checked = ugrTA.ActiveRow.Cells("MwSt").Value
-            uneMWST.Value = ugrTA.ActiveRow.Cells("MwSt_pz").Value
+            If ugrTA.ActiveRow.Cells("MwSt_pz").Value Is System.DBNull.Value Then
+                uneMWST.Value = 0
+
+            Else
+                uneMWST.Value = ugrTA.ActiveRow.Cells("MwSt_pz").Value
+
+            End If
             ' The percent combo takes the cell's formatted Text, while uneMWST gets the raw Value.
             ' The grid's display format therefore decides what the combo receives.
             ucbStMwSt.Text = ugrTA.ActiveRow.Cells("MwSt_pz").Text
