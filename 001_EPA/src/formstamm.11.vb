@@ -56,12 +56,12 @@ Partial Public Class formstamm
                 Else
                     RowTA("BegrenzungsartID") = ucbBegr.Value
                 End If
-                If IsNothing(ucbHKSB.Value) Then
+                If IsNothing(ucbHKSB.Value) AndAlso ucbBegr.Value = 3 Then
                     RowTA("Begrenzung") = 0
                 Else
                     ' The limit value comes from ucbHKSB only when limit type 3 is chosen,
-                    ' otherwise from nudBHD. When ucbHKSB is empty, the value is 0 whatever the
-                    ' type.
+                    ' otherwise from nudBHD. When type 3 is chosen and ucbHKSB is empty, the
+                    ' value is 0.
                     If ucbBegr.Value = 3 Then
                         RowTA("Begrenzung") = ucbHKSB.Value
                     Else
@@ -266,9 +266,9 @@ Partial Public Class formstamm
                     btnExceltbpgArbeit.Enabled = True
 
                     ' The last grid row is made active, on the assumption that the new row lands
-                    ' at the end before the sort is refreshed. With only one row, no row is
+                    ' at the end before the sort is refreshed. With no rows, no row is
                     ' activated.
-                    If ugrTA.Rows.Count > 1 Then
+                    If ugrTA.Rows.Count > 0 Then
                         rowakt = ugrTA.Rows(ugrTA.Rows.Count - 1)
                         ugrTA.ActiveRow = rowakt
                         ugrTA.ActiveRow.RefreshSortPosition()
@@ -441,7 +441,7 @@ Partial Public Class formstamm
             If IsDBNull(ucbStTarif.ActiveRow.Cells("MwSt_pz").Value) Then
                 ucbStMwSt.Text = "0"
             Else
-                ucbStMwSt.Text = ucbStTarif.ActiveRow.Cells("MwSt_pz").ToString
+                ucbStMwSt.Text = ucbStTarif.ActiveRow.Cells("MwSt_pz").Value.ToString
             End If
         End If
 
