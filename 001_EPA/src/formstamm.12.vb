@@ -97,16 +97,18 @@ Partial Public Class formstamm
     End Sub
 
     Private Sub ucbTarif_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ucbTarif.ValueChanged
-        ' The five fields are reset to disabled first, so that only the branch below decides which
+        ' The fields are reset to disabled first, so that only the branch below decides which
         ' ones are open.
         If grpSeilZu.Visible = True Then
             nud30.Enabled = False
+            lblESTWZGeldfakt.Enabled = False
+            uneESTWZGFakt.Enabled = False
             nudArb.Enabled = False
             nudArbp.Enabled = False
             nudMSm.Enabled = False
             nudMSp.Enabled = False
             ' For sub-task 30, tariff 10 enables the 30 field and the money-factor pair, tariffs
-            ' above 40 the "p" pair, and tariff 0 leaves all five fields disabled. Every other
+            ' above 40 the "p" pair, and tariff 0 leaves all of them disabled. Every other
             ' tariff, or any other sub-task, enables nudArb and nudMSm.
             If ucbTA.Value = 30 And ucbTarif.Value = 10 Then
                 nud30.Enabled = True
@@ -130,6 +132,8 @@ Partial Public Class formstamm
                 lblSeilKorr.Visible = True
                 nudSeilKorr.Visible = True
             Case 20 To 25
+                lblEntf.Visible = False
+                nudEntf.Visible = False
                 lblSeilKorr.Visible = True
                 nudSeilKorr.Visible = True
             Case Else
