@@ -576,7 +576,7 @@ Partial Public Class formstamm
             dcbEHZuAbschlag = New OleDbCommandBuilder(daEHZuAbschlag)
             daEHZuAbschlag.Fill(dsStamm, "Def1ZuAbschlagEH")
             uddEHZuAb.DataSource = dsStamm.Tables("Def1ZuAbschlagEH")
-            uddEHZuAb.ValueMember = "Def1ZuAbschlagEH.IDZuAb"
+            uddEHZuAb.ValueMember = "IDZuAb"
             uddEHZuAb.DisplayMember = "Abschlagstyp"
 
             '===========Hole die HKSKlassen aus tabelle Def1Klassen============
