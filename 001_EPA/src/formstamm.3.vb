@@ -16,6 +16,8 @@ Partial Public Class formstamm
     Handles tbctrlstamm.SelectedIndexChanged
         Try
             Cursor.Current = Cursors.WaitCursor
+            ' While editing, the answer No is kept for the return to tbpg1 below.
+            If blnedit = False And blneditsort = False Then msgbres = MsgBoxResult.Ok
             ' The prompt appears only while editing and only when a tab other than tbpg1 is
             ' selected.
             If blnedit = True Or blneditsort = True Then
@@ -329,6 +331,7 @@ Partial Public Class formstamm
         Catch ex As Exception
             MsgBox(ex.Message)
             dsStamm.Tables("Vor3GueteBHD").RejectChanges()
+            blnnewGutBHD = False
             saveGutBHD = False
         End Try
 
