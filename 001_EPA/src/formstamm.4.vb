@@ -275,6 +275,7 @@ Partial Public Class formstamm
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            dsStamm.Tables("Vor3GueteStamm").RejectChanges()
             dsStamm.Tables("Vor3GueteBHD").RejectChanges()
         Finally
             ' Runs on success and on failure, so the entry fields are always cleared after a
