@@ -325,6 +325,7 @@ Partial Public Class formstamm
     ''' Loads the picked assortment into all input controls and the summary labels.
     ''' </summary>
     Private Sub ucbSorti_AfterCloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbSorti.AfterCloseUp
+        If IsNothing(ucbSorti.ActiveRow) Then Exit Sub
         Try
             rtbError.Text = ""
             rtbError.Hide()
@@ -372,6 +373,7 @@ Partial Public Class formstamm
                 ' Baumfallende/KranBaum exclusion and the diameter-group toggle also run while
                 ' loading.
                 cbKlamm.Checked = RowSorti.Item("Klammerstamm")
+                cbK.Checked = False
                 cbB.Checked = RowSorti.Item("Baumfallende")
                 cbK.Checked = RowSorti.Item("KranBaum")
                 cbW.Checked = RowSorti.Item("KranWipfel")
@@ -417,7 +419,11 @@ Partial Public Class formstamm
                 Else
                     txtBemerk.Text = RowSorti.Item("Bemerkung")
                 End If
-                intfirstgut = ucbSorti.ActiveRow.Cells("GueteVonID").Value
+                If IsDBNull(ucbSorti.ActiveRow.Cells("GueteVonID").Value) Then
+                    intfirstgut = 0
+                Else
+                    intfirstgut = ucbSorti.ActiveRow.Cells("GueteVonID").Value
+                End If
                 ' An empty GueteBisID gives intlastgut 0, the same as the save path does for an
                 ' empty upper grade.
                 If IsDBNull(ucbSorti.ActiveRow.Cells("GueteBisID").Value) Then
