@@ -14,7 +14,7 @@ Partial Public Class formstamm
                 txtSorti.Focus()
                 Exit Sub
             End If
-            If IsNothing(ucbBASort.Value) Then
+            If IsNothing(ucbBASort.Value) OrElse ucbBASort.Value.Equals(0) Then
                 MsgBox("Bitte wählen Sie eine Baumart aus!")
                 ucbBASort.Focus()
                 Exit Sub

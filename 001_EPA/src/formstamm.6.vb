@@ -52,6 +52,7 @@ Partial Public Class formstamm
     End Sub
 
     Private Sub ucbBASort_AfterCloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbBASort.AfterCloseUp
+        If IsNothing(ucbBASort.ActiveRow) Then Exit Sub
 
         lblNbLb.Text = ucbBASort.ActiveRow.Cells("NbLb").Value
 
@@ -79,9 +80,12 @@ Partial Public Class formstamm
         ' visible.
         ucbeueberm.Value = ucbHKSSort.ActiveRow.Cells("ZugabeWert").Value
         lblEH.Text = ucbHKSSort.ActiveRow.Cells("ZugabeEinheit").Text
+        ' Called directly, as the event is raised only when the text changes.
+        lblEH_TextChanged(lblEH, EventArgs.Empty)
     End Sub
 
     Private Sub ucbLaeZu_AfterCloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbLaeZu.AfterCloseUp
+        If IsNothing(ucbLaeZu.ActiveRow) Then Exit Sub
 
         ucbLaeZu.Value = ucbLaeZu.ActiveRow.Cells("Wert").Value
         lblEH.Text = ucbLaeZu.ActiveRow.Cells("Einheit").Value
@@ -90,10 +94,10 @@ Partial Public Class formstamm
 
     End Sub
     Private Sub ucbLaeZu_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ucbLaeZu.Leave
-
+        If IsNothing(ucbLaeZu.ActiveRow) Then Exit Sub
         ucbLaeZu.Value = ucbLaeZu.ActiveRow.Cells("Wert").Value
         ' A missing unit falls back to "%", which is the same default clearsorti sets.
-        If IsNothing(ucbLaeZu.ActiveRow.Cells("Einheit").Value) Then
+        If IsNothing(ucbLaeZu.ActiveRow.Cells("Einheit").Value) OrElse IsDBNull(ucbLaeZu.ActiveRow.Cells("Einheit").Value) Then
             lblEH.Text = "%"
         Else
             lblEH.Text = ucbLaeZu.ActiveRow.Cells("Einheit").Value
@@ -113,8 +117,8 @@ Partial Public Class formstamm
                 If msgbres = MsgBoxResult.Yes Then
                     btnnewtbpgbassort.Enabled = True
                     blneditsort = False
-                    ucbSorti.Focus()
                     ucbSorti.Enabled = True
+                    ucbSorti.Focus()
                     If blnnewSorti Then
                         tbctrlsorti.Enabled = False
                         blnnewSorti = False
