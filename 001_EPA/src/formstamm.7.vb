@@ -178,11 +178,11 @@ Partial Public Class formstamm
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            lb_POSkein0 = False
         Finally
         End Try
         ' True only if no FEHLER line was added. HINWEIS lines go into writestr but leave the
-        ' result True. If an exception is raised, it is only shown, and the result covers only the
-        ' checks finished before it.
+        ' result True. If an exception is raised, it is shown and the result is False.
         Return lb_POSkein0
     End Function
 
