@@ -80,13 +80,16 @@ Partial Public Class formstamm
         Try
             ' Cells(0) is compared with the default office ID. The message is shown in German and
             ' the delete is refused.
-            If e.Rows(0).Cells(0).Value = intpbIDFHerkunft Then
-                strmessage = "Sie versuchen das aktuelle Initialisierungs-Forstamt zu löschen. " & vbCrLf & "                      Das ist nicht möglich!      "
-                MsgBox(strmessage, MsgBoxStyle.Critical, "Achtung")
-                ' Cancelling stops the whole deletion, so AfterRowsDeleted never runs and nothing
-                ' is sent to the database.
-                e.Cancel = True
-            End If
+            For Each row As UltraGridRow In e.Rows
+                If row.Cells(0).Value = intpbIDFHerkunft Then
+                    strmessage = "Sie versuchen das aktuelle Initialisierungs-Forstamt zu löschen. " & vbCrLf & "                      Das ist nicht möglich!      "
+                    MsgBox(strmessage, MsgBoxStyle.Critical, "Achtung")
+                    ' Cancelling stops the whole deletion, so AfterRowsDeleted never runs and nothing
+                    ' is sent to the database.
+                    e.Cancel = True
+                    Exit For
+                End If
+            Next
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -172,7 +175,7 @@ Partial Public Class formstamm
             If ucbLohnform.Value = 2 Then
                 grpDuV.Show()
             Else
-                If ucbTA.ActiveRow.Cells("Motormanuell").Value = False Then
+                If Not ucbTA.ActiveRow Is Nothing AndAlso ucbTA.ActiveRow.Cells("Motormanuell").Value = False Then
                     grpRotte.Show()
                 End If
             End If
