@@ -259,7 +259,7 @@ Module modM2
 
     ''' <summary>
     ''' SL is a percentage of each tree's own height. The group SL becomes the count-weighted mean
-    ''' of the trees filled here only. Trees that already had a length are not included.
+    ''' of the trees filled here. Trees that already had a length are included only when none is filled.
     ''' </summary>
     Private Sub SchaftLaengeMitEinzelHoehen(ByRef myBaKoll As clsGlobal.stcBaKollektiv, ByRef arlModell As ArrayList)
         Dim i As Integer, nBaum As Integer
@@ -280,7 +280,11 @@ Module modM2
                 End If
             Next
 
-            myBaKoll.SL = Int(Sng_SL / nBaum * 10 + 0.5) * 0.1
+            If nBaum > 0 Then
+                myBaKoll.SL = Int(Sng_SL / nBaum * 10 + 0.5) * 0.1
+            Else
+                myBaKoll.SL = FnSchaftLaenge_m(arlModell)
+            End If
             myBaKoll.SLEinheitId = 1
 
         Catch ex As Exception
@@ -569,7 +573,6 @@ Module modM2
 
             For i = 0 To arlModell.Count - 1
                 myModellBaum = CType(arlModell.Item(i), clsGlobal.ModellBaum)
-                arlModell.RemoveAt(i)
 
                 myModellBaum.Ba = myBaKoll.Ba
 
@@ -581,6 +584,7 @@ Module modM2
                     myModellBaum.VolBaumEfmmR = objInterface.GetEnergieholzVolumen(nEinheitID, Sng_Bhd, myModellBaum.Hoehe, myModellBaum.VolVfm)
                 End If
 
+                arlModell.RemoveAt(i)
                 arlModell.Insert(i, myModellBaum)
             Next
 
@@ -609,7 +613,6 @@ Module modM2
 
             For i = 0 To arlModell.Count - 1
                 myModellBaum = CType(arlModell.Item(i), clsGlobal.ModellBaum)
-                arlModell.RemoveAt(i)
 
                 ' Mode 1 adds half a unit to the diameter. Mode 2 uses it as recorded. Any other
                 ' mode reuses Sng_Bhd from the previous tree, or 0 for the first tree.
@@ -634,6 +637,7 @@ Module modM2
                 'Formigkeitszahl
                 clsGlobal.libSchaft.Formigkeitszahl(clsGlobal.ghtBAFormigkeit(nBa), nFormigkeitsTyp, myModellBaum.Formigkeitszahl)
 
+                arlModell.RemoveAt(i)
                 arlModell.Insert(i, myModellBaum)
             Next
 
@@ -744,13 +748,13 @@ Module modM2
 
                 For i = 0 To arlModell.Count - 1
                     myModellBaum = CType(arlModell.Item(i), clsGlobal.ModellBaum)
-                    arlModell.RemoveAt(i)
 
                     ' Convert.ToInt32 rounds half to even: 24.5 → 24 and 25.5 → 26.
                     nBhd = System.Convert.ToInt32(myModellBaum.Bhd)
 
                     myModellBaum.Hoehe = objInterface.GetHoehe_m(nBhd)
 
+                    arlModell.RemoveAt(i)
                     arlModell.Insert(i, myModellBaum)
                 Next
                 arlModell.TrimToSize()
