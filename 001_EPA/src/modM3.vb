@@ -422,7 +422,7 @@ Module modM3
             ' Bhd outside that range continues the line beyond the limits.
             If intAnz > 1 And myBaKoll.M3_AzopfMax > myBaKoll.M3_AzopfMin And myBaKoll.M3_BHDMax > myBaKoll.M3_BHDMin Then
                 sngFaktor = CSng((CShort(myBaKoll.M3_AzopfMax - myBaKoll.M3_AzopfMin)) / (CShort(myBaKoll.M3_BHDMax - myBaKoll.M3_BHDMin)))
-				sngSUAzopf = myBaKoll.M3_MittlAzopf
+				sngSUAzopf = 0
 				
                 For i = 0 To intAnz - 1
 					
@@ -691,7 +691,7 @@ Module modM3
                                 Exit For
                             End If
                         Next iUmlauf
-					ElseIf j = arlGueteIL.Count - 1 Then
+					ElseIf j = arlGueteIL.Count Then
 						myModBa = CType(arlModell.Item(k), ModellBaum)
 						arlModell.RemoveAt(k)
                         If intIlindexMax = j Then
@@ -1614,7 +1614,7 @@ Module modM3
                             myModBa.Laenge_1 = sngInt
                             myModBa.Laenge_2 = 0
                         Else
-                            myModBa.Laenge_2 = 0
+                            myModBa.Laenge_1 = 0
                             myModBa.Laenge_2 = 0
                         End If
                     End If
