@@ -9,6 +9,14 @@ Public Class ESTTests
     End Sub
 
     <Fact>
+    Public Sub Faellen_FromTable16_ReadsTableByDiameter()
+        Dim est As IfvaEST = New clsEST()
+        ' table 22, MittenDu 30: Arb(22, 1, 30) = 30 and MS(22, 1, 30) = 14 (not those of diameter 10)
+        Assert.Equal(30S, est.GetArbeiterZeit_Faellen(22, 1, 30))
+        Assert.Equal(14S, est.GetMSZeit_Faellen(22, 1, 30))
+    End Sub
+
+    <Fact>
     Public Sub Lookup_OutsideTheTable_GivesMinusOne()
         Dim est As IfvaEST = New clsEST()
         Assert.Equal(-1S, est.GetArbeiterZeit_Faellen(2, 1, 99))

@@ -40,14 +40,14 @@ Public Class FormSerienTests
     End Function
 
     ''' <summary>New series with the two files (title row, semicolon), saved: the files are imported.</summary>
-    Private Shared Function NeueSerie(ByVal frm As formSerien, ByVal strBestand As String) As Integer
+    Private Shared Function NeueSerie(ByVal frm As formSerien, ByVal strBestand As String, Optional ByVal strGeo As String = GeoDatei) As Integer
         Dim strOrdner As String = Path.GetDirectoryName(clsDbEPA.strDBPath32)
         frm.pbtNeu.PerformClick()
         frm.tbBeschreibung.Text = "Testserie"
         frm.ckbTitel.Checked = True
         frm.uneMPHoch.Value = 60
         File.WriteAllText(Path.Combine(strOrdner, "bestand.txt"), strBestand)
-        File.WriteAllText(Path.Combine(strOrdner, "geo.txt"), GeoDatei)
+        File.WriteAllText(Path.Combine(strOrdner, "geo.txt"), strGeo)
         frm.tbExterneDatei.Text = Path.Combine(strOrdner, "bestand.txt")
         frm.tbGeoExtern.Text = Path.Combine(strOrdner, "geo.txt")
         frm.pbtSave.PerformClick()
@@ -112,6 +112,69 @@ Public Class FormSerienTests
             Assert.Equal(0, Zeilen("SELECT * FROM M0SerienExternSchaetzung WHERE IDSerie = ?", intSerie).Rows.Count)
             Assert.Equal(0, Zeilen("SELECT * FROM EHGeodaten WHERE IDSerie = ?", intSerie).Rows.Count)
             Assert.False(frm.cbReadBestand.Checked)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A full survey as text or CSV file: a Buche without stem length (the hint on it comes once), a Fichte whose
+    ''' stem is longer than the tree, and a row that stops within the grade columns (left out, the rest imported).
+    ''' </summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub Import_Vollerhebung_HinweiseJeZeileUndUnvollstaendigeZeileUebergangen(ByVal flagCSV As Boolean)
+        TestDb.Frisch()
+        Dim strDatei As String = Path.Combine(Path.GetDirectoryName(clsDbEPA.strDBPath32), "voll.txt")
+        File.WriteAllText(strDatei, "12;6;30;25;4;0;Buche" & vbLf & "12;1;35;20;3;25;Fichte" & vbLf & "12;1;35;27;3;12;Fichte;0;0;2" & vbLf)
+        Dim oImport As New clsEPASchnittstellen(clsGlobal.cnnDbHieb, 1)
+        oImport.ImportTextdatei(strDatei, 2, 1, 1, False, False, flagCSV, 1)
+        Assert.Equal(2, ChainHieb.Zeilen("SELECT * FROM M0SerienExternVoll").Count)
+        Assert.Contains("Schaftlänge größer als Höhe", String.Join("|", oImport.GetHEErrorListen.GetHinweisliste.ToArray()))
+        Assert.Single(oImport.GetHEErrorListen.GetFehlerliste)
+    End Sub
+
+    ''' <summary>A full survey file with its title line only: nothing read, no error.</summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub Import_VollerhebungNurTitel_OhneFehler(ByVal flagCSV As Boolean)
+        TestDb.Frisch()
+        Dim strDatei As String = Path.Combine(Path.GetDirectoryName(clsDbEPA.strDBPath32), "voll.txt")
+        File.WriteAllText(strDatei, "Bestand;Baumart;BHD;Hoehe;Anzahl;Schaftlaenge;Name" & vbLf)
+        Dim oImport As New clsEPASchnittstellen(clsGlobal.cnnDbHieb, 1)
+        oImport.ImportTextdatei(strDatei, 2, 1, 1, False, True, flagCSV, 1)
+        Assert.Empty(oImport.GetHEErrorListen.GetFehlerliste)
+    End Sub
+
+    ''' <summary>An estimate without the energy-wood option, one row with a model harvest that is no number: only it is left out.</summary>
+    <Fact>
+    Public Sub Import_SchaetzungOhneEnergieholz_ZeileMitFalscherModellhiebIDUebergangen()
+        TestDb.Frisch()
+        Dim strDatei As String = Path.Combine(Path.GetDirectoryName(clsDbEPA.strDBPath32), "schaetzung.txt")
+        File.WriteAllText(strDatei, "12;1;25;22;40;9001;Fichte" & vbLf & "12;6;28;24;10;M9001;Buche" & vbLf)
+        Dim oImport As New clsEPASchnittstellen(clsGlobal.cnnDbHieb, 1, False)
+        Assert.Equal(1, ChainHieb.OhneMsgBox(Sub() oImport.ImportTextdatei(strDatei, 2, 3, 1, False, False, False, 1), "fehlerhafte Hiebmodell-ID"))
+        Assert.Equal(9001, CInt(ChainHieb.Wert("SELECT ModellHiebID FROM M0SerienExternSchaetzung WHERE IDSerie = 1")))
+        Assert.Equal(1, ChainHieb.Zeilen("SELECT * FROM M0SerienExternSchaetzung").Count)
+    End Sub
+
+    <Fact>
+    Public Sub Import_GeodateiNurTitel_WirdWiederGeloescht()
+        Using frm As formSerien = Oeffnen()
+            Dim intSerie As Integer
+            ChainHieb.OhneMsgBox(Sub() intSerie = NeueSerie(frm, BestandDatei, GeoDatei.Split(CChar(vbLf))(0) & vbLf))
+            Assert.Contains("keine Geo-Daten eingelesen", frm.tbFehlerListe.Text)
+            Assert.Equal(0, Zeilen("SELECT * FROM M0SerienExternSchaetzung WHERE IDSerie = ?", intSerie).Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Import_GeozeileZuKurz_WirdUebergangen()
+        Using frm As formSerien = Oeffnen()
+            Dim intSerie As Integer
+            Assert.Equal(1, ChainHieb.OhneMsgBox(Sub() intSerie = NeueSerie(frm, BestandDatei, GeoDatei & "1003;4" & vbLf), "ist ungültig"))
+            Assert.Equal(2, Zeilen("SELECT * FROM EHGeodaten WHERE IDSerie = ?", intSerie).Rows.Count)
+            Assert.True(frm.cbReadBestand.Checked)
         End Using
     End Sub
 

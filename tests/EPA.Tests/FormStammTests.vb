@@ -111,6 +111,20 @@ Public Class FormStammTests
     End Sub
 
     <Fact>
+    Public Sub Forstaemter_DefaultOfficeAmongSelectedRowsKeepsAll()
+        Dim frm As formstamm = Oeffnen(0, "INSERT INTO Def1Forstamt (IDHerkunft, IDStaat, IDBL, IDForstamt, ForstamtName) VALUES (2, 1, 1, 2, 'Forstamt 2')")
+        Try
+            ' the default office selected first, office 2 after it: Delete is refused for both
+            frm.ugrForst.Rows(0).Selected = True
+            frm.ugrForst.Rows(1).Selected = True
+            Assert.Equal(1, ChainHieb.OhneMsgBox(Sub() FormVorkTests.Taste(frm.ugrForst, Keys.Delete), "Initialisierungs-Forstamt"))
+            Assert.Equal(2, Anzahl("SELECT COUNT(*) FROM Def1Forstamt WHERE IDHerkunft IN (1, 2)"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Holzpreise_DeletedPriceTakesItsClassPricesAndSurcharges()
         ' the last price gets a class price and a surcharge
         Dim frm As formstamm = Oeffnen(3, "INSERT INTO Vor5KLPreise VALUES (4, 1, 50)", "INSERT INTO Vor5ZuAbschlag VALUES (4, 3, -5)")
@@ -154,6 +168,26 @@ Public Class FormStammTests
             frm.ucbeLMax.Value = 18
             ChainHieb.OhneMsgBox(Sub() Rufe(frm, "btnsavetbpgbassort_Click"))
             Assert.Equal(1, Anzahl("SELECT COUNT(*) FROM Vor4Sortimente WHERE IDSortiment = 1 AND LaengeMax_m = 18 AND NaechstAbschnittGute IS NULL"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Sortimente_MainGroupListClosedWithoutRow_CmGroupChosenTwice()
+        Dim frm As formstamm = Oeffnen(2)
+        Try
+            Rufe(frm, "btnnewtbpgbassort_Click")
+            frm.ucbBASort.Value = 1
+            Rufe(frm, "ucbBASort_AfterCloseUp")
+            ' the main group's list closed with no row chosen
+            Rufe(frm, "ucbHKSSort_AfterCloseUp")
+            ' IL kurz, whose surcharge is in cm, chosen twice: no minimum in cm
+            For i As Integer = 1 To 2
+                frm.ucbHKSSort.Value = 3
+                Rufe(frm, "ucbHKSSort_AfterCloseUp")
+                Assert.False(frm.uneLZugMincm.Visible)
+            Next
         Finally
             frm.Close()
         End Try
@@ -301,6 +335,22 @@ Public Class FormStammTests
             Assert.Equal(19.5F, CSng(TestDb.Befehl(clsDbEPA.DBConnection1, "SELECT ZeitESTLohn_EURh FROM Vor6Teilarbeit WHERE IDVerfahren = 1 AND IDTeilarbeit = 1").ExecuteScalar()))
             Rufe(frm, "fillTA")
             Assert.Equal(19.5F, CSng(frm.ucbLohn.Text))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Arbeitsverfahren_DiameterLimitStored()
+        Dim frm As formstamm = Oeffnen(4)
+        Try
+            ' the class combo emptied under limit type 3, then limit "BHD bis" 30 cm
+            frm.ucbBegr.Value = 3
+            frm.ucbHKSB.Value = Nothing
+            frm.ucbBegr.Value = 1
+            frm.nudBHD.Value = 30
+            Rufe(frm, "btnSavetbpgArbeit_Click")
+            Assert.Equal(30, Anzahl("SELECT Begrenzung FROM Vor6Teilarbeit WHERE IDVerfahren = 1 AND IDTeilarbeit = 1 AND BegrenzungsartID = 1"))
         Finally
             frm.Close()
         End Try

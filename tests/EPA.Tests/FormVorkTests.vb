@@ -384,6 +384,19 @@ Public Class FormVorkTests
         Return intHieb
     End Function
 
+    ''' <summary>The model harvest opened anew in a new form, on the grades tab.</summary>
+    Private Shared Function Wiedergeoeffnet(ByVal intHieb As Integer) As formVork
+        Dim frmVork As New formVork
+        frmVork.Text = "Modelldefinition"
+        frmVork.Show()
+        frmVork.txtJahr.Text = CStr(ChainHieb.Wert("SELECT Jahr FROM M1HiebID WHERE IDHieb = " & intHieb))
+        frmVork.ucbHiebID.Value = intHieb
+        Rufe(frmVork, "ucbHiebID_AfterCloseUp", frmVork.ucbHiebID, EventArgs.Empty)
+        frmVork.btnworkVork.PerformClick()
+        frmVork.tbctrlVork.SelectedIndex = 2
+        Return frmVork
+    End Function
+
     <Fact>
     Public Sub Guete_KollektivGeklicktZeigtSeineAnteile()
         ChainHieb.OhneMsgBox(Sub()
@@ -416,14 +429,7 @@ Public Class FormVorkTests
             End Using
             ' the harvest opened anew: the first collective's grades edited, Transportlänge 12 typed beside the
             ' preset Zopf 7, saved; the collective shows both when chosen again
-            Using frmVork As New formVork
-                frmVork.Text = "Modelldefinition"
-                frmVork.Show()
-                frmVork.txtJahr.Text = CStr(ChainHieb.Wert("SELECT Jahr FROM M1HiebID WHERE IDHieb = " & intHieb))
-                frmVork.ucbHiebID.Value = intHieb
-                Rufe(frmVork, "ucbHiebID_AfterCloseUp", frmVork.ucbHiebID, EventArgs.Empty)
-                frmVork.btnworkVork.PerformClick()
-                frmVork.tbctrlVork.SelectedIndex = 2
+            Using frmVork As formVork = Wiedergeoeffnet(intHieb)
                 frmVork.btnworktbpgVorkGut.PerformClick()
                 frmVork.ucbeTransl.Focus()
                 frmVork.ucbeTransl.Text = "12"
@@ -470,6 +476,48 @@ Public Class FormVorkTests
                 Tippen(frmVork.ugrGutIL, 1, "StammAnt_pz", "20")
                 frmVork.ugrGutIL.ActiveRow = Nothing
                 Assert.Equal(20, CInt(ChainHieb.Wert("SELECT StammAnt_pz FROM M3GueteIL WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDKollektiv = 1 AND IDGuete = 6")))
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Guete_GespeicherteKlasseMitNeuerQualitaetGespeichert()
+        ChainHieb.OhneMsgBox(Sub()
+            Dim intHieb As Integer
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                intHieb = HiebMitGuete(frmVork)
+                ' the saved class 999 edited again: quality "gut" instead of "normal"
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                frmVork.ucbgutQual.Focus()
+                frmVork.ucbgutQual.Value = 2
+                frmVork.btnSavetbpgvorkgut.Focus()
+                frmVork.btnSavetbpgvorkgut.PerformClick()
+                Assert.Equal(2, CInt(ChainHieb.Wert("SELECT IDGQual FROM M3GueteBHD WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDBHD = 999")))
+            End Using
+            ' the harvest opened anew: the class loaded from the database edited to "schlecht"
+            Using frmVork As formVork = Wiedergeoeffnet(intHieb)
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                frmVork.ucbgutQual.Focus()
+                frmVork.ucbgutQual.Value = 4
+                frmVork.btnSavetbpgvorkgut.Focus()
+                frmVork.btnSavetbpgvorkgut.PerformClick()
+                Assert.Equal(4, CInt(ChainHieb.Wert("SELECT IDGQual FROM M3GueteBHD WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDBHD = 999")))
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Guete_LaengeOhneFolgeGueteAbgelehnt()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebMitGuete(frmVork)
+                ' the first collective's second grade cleared, its first length of 6 m left
+                frmVork.btnworktbpgVorkGut.PerformClick()
+                frmVork.ucbgut12.Text = Nothing
+                frmVork.btnSavetbpgvorkgut.PerformClick()
+                Assert.StartsWith("Fehlerliste: Einzelbearbeitung-Baumart", frmVork.rtbError.Text)
+                Assert.Contains("Fehlende Folge-Güte-Angabe im GüteKollektiv 1 Abschnitt 2", frmVork.rtbError.Text)
+                Assert.Equal(3, CInt(ChainHieb.Wert("SELECT GueteID2 FROM M3GueteStamm WHERE IDHieb = " & intHieb & " AND IDBa = 1 AND IDBHD = 999 AND IDGueteKoll = 1")))
             End Using
         End Sub)
     End Sub
@@ -538,6 +586,21 @@ Public Class FormVorkTests
     End Sub
 
     <Fact>
+    Public Sub Lose_SortimentListeOhneWahlGeschlossen()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                HiebMitGuete(frmVork)
+                frmVork.tbctrlVork.SelectedIndex = 3
+                frmVork.ucbBaLos.Value = 1
+                ' the HKS sort list of the first lot opened and closed again without a choice
+                frmVork.ucbHKSSort.DroppedDown = True
+                frmVork.ucbHKSSort.DroppedDown = False
+                Assert.Null(frmVork.ucbHKSSort.ActiveRow)
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Preise_VorgabePruefenUndAlsVorgabeAblegen()
         ChainHieb.OhneMsgBox(Sub()
             ' the model harvest's lot gets its price rows on the price tab (no calculation)
@@ -586,6 +649,62 @@ Public Class FormVorkTests
                 Assert.Equal(CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M5Holzpreise WHERE IDHieb = " & intHieb)), Ansicht(frmVork.ugrPreise).Rows.Count)
             End Using
         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Preise_ZweiZeilenNachRueckfrageGeloescht()
+        Assert.Equal(1, ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebMitLos(frmVork)
+                frmVork.tbctrlVork.SelectedIndex = 4
+                Dim intVorher As Integer = CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M5Holzpreise WHERE IDHieb = " & intHieb))
+                ' two price rows selected and deleted, the question answered Yes: both are gone
+                Klicken(frmVork.ugrPreise, 0)
+                Ansicht(frmVork.ugrPreise).Rows(0).Selected = True
+                Ansicht(frmVork.ugrPreise).Rows(1).Selected = True
+                Taste(frmVork.ugrPreise, Windows.Forms.Keys.Delete)
+                Assert.Equal(intVorher - 2, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M5Holzpreise WHERE IDHieb = " & intHieb)))
+            End Using
+        End Sub, "markierten Zeilen"))
+    End Sub
+
+    <Fact>
+    Public Sub Preise_GueteEinerPreiszeileGeaendertGespeichert()
+        ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                Dim intHieb As Integer = HiebMitLos(frmVork)
+                frmVork.tbctrlVork.SelectedIndex = 4
+                ' the all-grades row (-1) gets grade 5: the stored row follows
+                Tippen(frmVork.ugrPreise, 0, "IDGuete", "5")
+                Taste(frmVork.ugrPreise, Windows.Forms.Keys.Tab)
+                Taste(frmVork.ugrPreise, Windows.Forms.Keys.Down)
+                Assert.Equal(0, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M5Holzpreise WHERE IDHieb = " & intHieb & " AND IDGuete = -1")))
+                Assert.Equal(1, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M5Holzpreise WHERE IDHieb = " & intHieb & " AND IDGuete = 5")))
+            End Using
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Modell_AufHiebKopiertUndErneutKopiert()
+        Dim intModell As Integer
+        Assert.Equal(1, ChainHieb.OhneMsgBox(Sub()
+            Using frmVork As formVork = Oeffnen("Modelldefinition")
+                intModell = HiebMitLos(frmVork)
+            End Using
+            Using frmVork As New formVork
+                frmVork.Text = "Vorkalkulation"
+                frmVork.Show()
+                ' a harvest with the model's species-collective takes the model's lot, and again
+                ' after its data are deleted on the second copy
+                Dim intHieb As Integer = HiebAufBHD(frmVork)
+                NeuesKollektiv(frmVork, 1, 1, 3)
+                frmVork.ucbModell.Value = intModell
+                frmVork.btncopyModell.PerformClick()
+                Assert.Equal(1, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M4Los WHERE IDHieb = " & intHieb)))
+                frmVork.btncopyModell.PerformClick()
+                Assert.Equal(1, CInt(ChainHieb.Wert("SELECT COUNT(*) FROM M4Los WHERE IDHieb = " & intHieb)))
+            End Using
+        End Sub, "Sollen die Daten gel"))
     End Sub
 
     <Fact>

@@ -107,6 +107,17 @@ Public Class OleDbTests
     End Sub
 
     <Fact>
+    Public Sub MeanDiameter_CutAsMainAndAsPartner_AllGroupsCount()
+        TestDb.Frisch()
+        For Each zeile As Object() In {New Object() {5, 6, 30, 20}, New Object() {9, 5, 70, 30}}
+            Sql(clsDbEPA.DBConnection1, "INSERT INTO M0SerienExternSchaetzung (IDSerie, ModellHiebID, ModellHiebIDPartner, MengeAushieb, MittlBHD_cm) VALUES (?, ?, ?, ?, ?)",
+                1, zeile(0), zeile(1), zeile(2), zeile(3))
+        Next
+        Assert.Equal(100, clsDbEPA.FnSumAushieb(1, 5))
+        Assert.Equal(27.0F, clsDbEPA.FnGetmBHDBereich(1, 5, 100), 3)
+    End Sub
+
+    <Fact>
     Public Sub ModelHarvest_ForDiameterRange_BracketedParameters()
         TestDb.Frisch()
         For Each hieb As Object() In {New Object() {11, 2, -1, 12}, New Object() {13, 2, 0, 14}, New Object() {15, 1, -1, 16}}

@@ -28,6 +28,15 @@ Public Class SharedTests
     End Sub
 
     <Fact>
+    Public Sub AzopfCoefficients_SpeciesNumberingWithGap_AllRead()
+        TestDb.Frisch()
+        ChainHieb.Sql("DELETE FROM DefM3KoeffAzopf WHERE IdBa = 5")
+        Dim arrKoeff() As clsGlobal.stcKoeffAzopf = Nothing
+        ChainHieb.OhneMsgBox(Sub() clsDbEPA.ReadDefM3KoeffAzopf(arrKoeff))
+        Assert.Equal(7.0F, arrKoeff(9).a)
+    End Sub
+
+    <Fact>
     Public Sub KroneAnteilNV_ReadsTableByGroupTopAndBhd()
         Dim nvd(,,) As Single = clsGlobal.FnGetDatablockNVD()
         Try
