@@ -390,7 +390,7 @@ Partial Module modM4
 			Dim rowLos As DataRow
 
 			For Each rowLos In tblLosListe.Rows
-				If rowLos("IDLosNr") = LosNr Then
+				If rowLos.RowState <> DataRowState.Deleted AndAlso rowLos("IDLosNr") = LosNr Then
 					' Callers skip rows in the Deleted state. Removing the volume entry stops
 					' later lookups from finding the lot.
 					rowLos.Delete()
