@@ -96,12 +96,16 @@ Partial Module modM4
 
                     If Not rowLos.IsNull("Klammerstamm") Then
                         booKlammerstamm = CBool(rowLos.Item("Klammerstamm"))
+                    Else
+                        booKlammerstamm = False
                     End If
 
                     If Not booKlammerstamm Then
 
                         If Not rowLos.IsNull("GuetevonID") Then
                             shtGuteVon = CShort(rowLos.Item("GuetevonID"))
+                        Else
+                            shtGuteVon = 0
                         End If
                         If Not rowLos.IsNull("GuetebisID") Then
                             shtGuteBis = CShort(rowLos.Item("GuetebisID"))
@@ -294,7 +298,7 @@ Partial Module modM4
             rowLos.Item("NaechstAbschnittGute") = shtNaechsterAbschnittGuete
 
             ' HKSSorteID 1 raises a minimum middle diameter below 10 cm to 10.
-            If shtHKS = 1 And shtDmMin < 10 Then rowLos.Item("DmMin_cm") = 10
+            If shtHKS = 1 And shtDmMin < 10 Then rowLos.Item("DmMin_cm") = 10 : shtDmMin = 10
             ' The minimum middle diameter is kept at least as large as the minimum top diameter.
             If shtDmMin < shtDzMin Then rowLos.Item("DmMin_cm") = shtDzMin
 
@@ -307,10 +311,10 @@ Partial Module modM4
             ' Left at 0, an empty maximum length would mark the lot as short wood.
             If sinLängenMax = 0 Then rowLos.Item("LaengeMax_m") = 99 : sinLängenMax = 99
             ' A zero in these fields means no limit, and each is replaced by an open bound so
-            ' later range tests pass.
+            ' later range tests pass; an empty DzMax keeps the DmMax copied above when DmMax is set.
             If shtDfMax = 0 Then rowLos.Item("DfMax_cm") = 999
             If shtDmMax = 0 Then rowLos.Item("DmMax_cm") = 999
-            If shtDzMax = 0 Then rowLos.Item("DzMax_cm") = 999
+            If shtDzMax = 0 And shtDmMax = 0 Then rowLos.Item("DzMax_cm") = 999
             If shtPrio = 0 Then rowLos.Item("Prioritaet") = 999
             If sinLängeR = 0 Then rowLos.Item("LaengeRund_m") = 0.01
             If shtBHDMax = 0 Then rowLos.Item("BhdMax_cm") = 999
