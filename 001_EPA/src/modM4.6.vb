@@ -81,7 +81,7 @@ Partial Module modM4
 			Case 2
 				If b.Abschnitt(1).Guete = 70 Then
 					sngHoeheAkt_m = b.HoeheAkt
-					dmSec = b.Laenge_2
+					dmSec = b.Abschnitt(1).HoeheEnde
 					If sngHoeheAkt_m > 0 Then
 						If dmSec = 0 Then dmSec = b.HoeheDerbholz
 						sngGAntMR = libSchaft.GetSchaftVolSekTeilEfmmR(dmSec, sngHoeheAkt_m, True, False)
@@ -133,10 +133,13 @@ Partial Module modM4
 		
 		Try
 			
-			' The residual outputs are set only on some branches below, so they are zeroed first
+			' The residual and usable-wood outputs are set only on some branches below, so they are zeroed first
 			' so that a caller's old value cannot carry through.
 			voluNV_oR = 0
 			voluNV_mR = 0
+			voluIL_oR = 0
+			dmIL_oR = 0
+			dmIL_mR = 0
 			
 			sngHoeheAkt_m = b.HoeheAkt
 			

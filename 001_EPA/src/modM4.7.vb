@@ -56,6 +56,8 @@ Partial Module modM4
 			
 			voluIL_oR = 0
 			voluIL_mR = 0
+			dmIL_oR = 0
+			dmIL_mR = 0
 
 			sngDxOberst = b.HoeheAzopf
 			
@@ -122,8 +124,8 @@ Partial Module modM4
 				
 			End If
 
-			' Under 1 m of crown the usable volumes stay 0 and all volume counts as not usable.
-			' The four diameter outputs are then left unchanged.
+			' Under 1 m of crown the usable volumes and diameters stay 0 and all volume counts as
+			' not usable. The two residual diameter outputs are not set here.
 			voluNV_mR = sngVolum_mR - voluIL_mR
 			voluNV_oR = sngVolum_oR - voluIL_oR
 
