@@ -85,18 +85,20 @@ Partial Friend Module modM4
             slGueteQuali = New SortedList
 
             ' Builds two maps keyed by GueteID: its quality, and the partner GueteID. For a Sorte
-            ' 1 entry the partner is the first Sorte 2 entry of equal or higher quality. For any
-            ' other entry it is its own GueteID. A duplicate GueteID makes SortedList.Add throw,
-            ' which ends StartM4 in its catch.
+            ' 1 entry the partner is the first Sorte 2 entry of equal or higher Qualitaet, else the
+            ' last Sorte 2 entry. For any other entry, or with no Sorte 2 entry, it is its own
+            ' GueteID. A duplicate GueteID makes SortedList.Add throw, which ends StartM4 in its
+            ' catch.
             For a = 1 To arl1GuetenKlassen.Count
                 GueteVorgabe = arl1GuetenKlassen.Item(a - 1)
                 slGueteQuali.Add(GueteVorgabe.GueteID, GueteVorgabe.Qualitaet)
+                gueteIDMaxIL = GueteVorgabe.GueteID
                 For b = 1 To arl1GuetenKlassen.Count
                     myGueteVgabe = arl1GuetenKlassen.Item(b - 1)
                     If GueteVorgabe.Sorte = 1 Then ' Nadelholz 
-                        If myGueteVgabe.Sorte = 2 And myGueteVgabe.Qualitaet >= GueteVorgabe.Qualitaet Then
+                        If myGueteVgabe.Sorte = 2 Then
                             gueteIDMaxIL = myGueteVgabe.GueteID
-                            Exit For
+                            If myGueteVgabe.Qualitaet >= GueteVorgabe.Qualitaet Then Exit For
                         End If
                     Else
                         gueteIDMaxIL = GueteVorgabe.GueteID
