@@ -53,11 +53,6 @@ Module modM4PrioListe
         Next intI
 
 
-        ' Must run before InsertWorkM4LosPrio, which only appends rows and numbers Sortiernummer
-        ' from 1 on every call.
-        Call clsDbEPA.DeleteTabelleWork("M4LosPrioritaet")
-
-
         tblM4Los = Nothing
 
         ' If ReadM4Los leaves tblM4Los as Nothing, this empty table without columns is what
@@ -65,6 +60,11 @@ Module modM4PrioListe
         tblM4LosPrioWork = New DataTable
         Call clsDbEPA.ReadM4Los(intHiebID, tblM4Los)
         Call PrepareDatatableM4LosPrioWork(tblM4Los, arlGuetedef, tblM4LosPrioWork)
+        If tblM4LosPrioWork Is Nothing Then Exit Sub
+
+        ' Must run before InsertWorkM4LosPrio, which only appends rows and numbers Sortiernummer
+        ' from 1 on every call.
+        Call clsDbEPA.DeleteTabelleWork("M4LosPrioritaet")
         Call InsertWorkM4LosPrio(shtIdBa, shtIdKollektiv, tblM4LosPrioWork)
 
 
@@ -111,7 +111,7 @@ Module modM4PrioListe
                     ' with its original range.
                     tblM4LosPrioWork.ImportRow(rowLos)
 
-                    If Not rowLos.IsNull("GuetevonID") Then shtGuetevonID = rowLos.Item("GuetevonID")
+                    If Not rowLos.IsNull("GuetevonID") Then shtGuetevonID = rowLos.Item("GuetevonID") Else shtGuetevonID = 0
                     If Not rowLos.IsNull("GuetebisID") Then
                         shtGuetebisID = rowLos.Item("GuetebisID")
                         If shtGuetebisID <> 0 And shtGuetebisID <> shtGuetevonID Then
@@ -140,7 +140,8 @@ Module modM4PrioListe
         Catch ex As Exception
 
             MsgBox("Error: modM4PrioListe.PrepareDatatableM4LosPrioWork :" & ex.Message.ToString)
-            ' The work table may already hold some rows when an error stops the loop.
+            ' The work table is dropped when an error stops the loop, so the old list is kept.
+            tblM4LosPrioWork = Nothing
             Return
         End Try
     End Sub
