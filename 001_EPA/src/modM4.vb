@@ -219,7 +219,7 @@ Partial Friend Module modM4
                 Next g
 
                 'Bereinigen der M4Los
-                WriteM4Result(AktuellerKey.IdHieb, shtOptAID)
+                WriteM4Result(intHiebID, shtOptAID)
 
                 For g = 0 To arlBaKollInfo.Count - 1
 
@@ -236,7 +236,7 @@ Partial Friend Module modM4
                 clsDbEPA.InsertEditResBaHieb(4, intHiebID) 'Real.
 
                 'M6ResLos
-                clsDbEPA.InsertM6ResLos(AktuellerKey.IdHieb)
+                clsDbEPA.InsertM6ResLos(intHiebID)
             End If
 
         Catch ex As Exception

@@ -80,6 +80,7 @@ Module modM5
                             rowStk = tblResStk.Rows(intK)
 
                             ' Preis und festmeter berechnen
+                            stcErloesAkt = New stcErloes
                             Call ErloesBerechnung(AktKey, rowStk, arlHolzPreise, _
                                                   shtHiebOptimierungsArtID, stcErloesAkt)
 
@@ -104,8 +105,8 @@ Module modM5
 
             Next intI
 
-            Call InsertEditResBaHieb(5, AktKey.IdHieb)
-            Call EditResSorterloes(AktKey.IdHieb)
+            Call InsertEditResBaHieb(5, myHieb.HiebID)
+            Call EditResSorterloes(myHieb.HiebID)
         Catch ex As Exception
             Dim strError As String
             strError = Now.ToLongTimeString & " - Fehler !" & vbNewLine & " Meldung: " & ex.Message & vbNewLine _
@@ -289,9 +290,9 @@ Module modM5
             For intI = 0 To tblAbschlag.Rows.Count - 1
 
                 row = tblAbschlag.Rows(intI)
-                If Not row.IsNull("Abschlag") Then sngAbZuBetrag = row.Item("Abschlag")
-                If Not row.IsNull("AbZuGuete") Then shtAbZuGuete = row.Item("AbZuGuete")
-                If Not row.IsNull("EHAbschlagID") Then shDMessmethodeID = row.Item("EHAbschlagID")
+                If Not row.IsNull("Abschlag") Then sngAbZuBetrag = row.Item("Abschlag") Else sngAbZuBetrag = 0
+                If Not row.IsNull("AbZuGuete") Then shtAbZuGuete = row.Item("AbZuGuete") Else shtAbZuGuete = 0
+                If Not row.IsNull("EHAbschlagID") Then shDMessmethodeID = row.Item("EHAbschlagID") Else shDMessmethodeID = 0
                 ' A row for a single grade applies only when the price itself covers all grades
                 ' (-1) and that grade matches the piece.
                 If IDGuetePreis = -1 Then
