@@ -223,7 +223,7 @@ nexti:                  Next
                         shtLaengeProOpt = Convert.ToInt16(foundRows(0).Item("Laenge_cm"))
                         shtZugabe = Convert.ToInt16(foundRows(0).Item("Zugabe_cm"))
                         ' Durzuschniten und im Stackinhalt auf dem entsprechenden Level sichern
-                        shtPosition_cm = shtPosition_cm + shtLaengeProOpt
+                        shtPosition_cm = i + shtLaengeProOpt
 
                         shtMax = 0
                         For idx_opti_auftrag = i + 1 To i + shtLaengeProOpt - shtZugabe Step 10
@@ -248,7 +248,25 @@ nexti:                  Next
                         i_opti_DzoR = Convert.ToInt16(i + shtLaengeProOpt - shtZugabe)    'Rückänderung
 
                         oLos = FnGetLosRowAusTable(tblLosListe, Key, shtIDLos)
+                        ' A lot removed outside this routine (minimum not reached, or filled by the rule-based
+                        ' sorting) keeps its order rows; the rest of the stem is then left to the caller.
+                        If oLos Is Nothing Then Exit For
 
+                        ' SetSortiment measures the piece from obaum.HoeheAkt, which is set to the piece's
+                        ' start, as a piece can start above the end of the one before. The wood skipped
+                        ' below it is cut off as short wood, as Abschnittsrest does.
+                        If i * 0.01 > obaum.HoeheAkt + 0.005 Then
+                            stcSort = New clsGlobal.stcSortiment()
+                            stcSort.Laenge = i * 0.01 - obaum.HoeheAkt
+                            If stcSort.Laenge > 0.5 Then stcSort.LosNr = -2 Else stcSort.LosNr = -3
+                            stcSort.LosSorteID = 4
+                            stcSort.AnzahlStueck = 1
+                            stcSort.AnzahlStueckLang = 1
+                            stcSort.KurzHolz = True
+                            Call modM4.SetSortimentXholzVolDu(obaum, stcSort)
+                            Call modM4.SortimentaufStapel(stcSort, obaum, Key)
+                        End If
+                        obaum.HoeheAkt = i * 0.01
                         stcSort = New clsGlobal.stcSortiment()
                         Call modM4.SetSortiment(sngAus_m, shtMax, oLos, obaum, stcSort)
 
@@ -581,6 +599,8 @@ nexti:                  Next
                                 shtAnzRowsNeu = (sngMod - sngLaenge_m) / sngDmin_cm + 1
                             ElseIf sngMod = sngLaenge_m Then
                                 shtAnzRowsNeu = 1
+                            Else
+                                shtAnzRowsNeu = 0
                             End If
 
                             If shtAnzRowsNeu > 0 And Over Then
@@ -637,7 +657,7 @@ nexti:                  Next
                         shtDmax_mm = Convert.ToInt16(oRow.Item("Dmax_mm"))
                         shtWert = Convert.ToSingle(oRow.Item("WertOptimierung"))
 
-                        If shtDmin_mm < clsGlobal.sngDerbholzgrenze_cmmR Then shtDmin_mm = clsGlobal.sngDerbholzgrenze_cmmR * 10
+                        If shtDmin_mm < clsGlobal.sngDerbholzgrenze_cmmR * 10 Then shtDmin_mm = clsGlobal.sngDerbholzgrenze_cmmR * 10
                         If shtDmax_mm <= 0 Then shtDmax_mm = 9999
 
                         ' Güte unterhalb DRM suchen
@@ -663,8 +683,8 @@ nexti:                  Next
                         shtDzMin_mm = oRowLos.Item("DzMin_cm") * 10
                         shtDzMax_mm = oRowLos.Item("DzMax_cm") * 10
 
-                        If shtDmin_cm < clsGlobal.sngDerbholzgrenze_cmmR Then shtDmin_cm = clsGlobal.sngDerbholzgrenze_cmmR * 10
-                        If shtDzMin_mm < clsGlobal.sngDerbholzgrenze_cmmR Then shtDzMin_mm = clsGlobal.sngDerbholzgrenze_cmmR * 10
+                        If shtDmin_cm < clsGlobal.sngDerbholzgrenze_cmmR * 10 Then shtDmin_cm = clsGlobal.sngDerbholzgrenze_cmmR * 10
+                        If shtDzMin_mm < clsGlobal.sngDerbholzgrenze_cmmR * 10 Then shtDzMin_mm = clsGlobal.sngDerbholzgrenze_cmmR * 10
                         If shtDmax_cm <= 0 Then shtDmax_cm = 9999  ' Wenn 0 (=) 999 setzen
                         If shtDzMax_mm <= 0 Then shtDzMax_mm = 9999  ' Wenn 0 (=) 999 setzen
 
@@ -1003,7 +1023,7 @@ GetGueteAbschnittLoop_Exit:
         Dim oLos_Auftrag As DataRow
         Try
             For Each oLos_Auftrag In tblLosAuftrag.Rows
-                If oLos_Auftrag.Item("IDLosNr") = LosNr Then
+                If oLos_Auftrag.RowState <> DataRowState.Deleted AndAlso oLos_Auftrag.Item("IDLosNr") = LosNr Then
                     oLos_Auftrag.Delete()
                 End If
             Next
@@ -1013,8 +1033,8 @@ GetGueteAbschnittLoop_Exit:
     End Sub
 
     ''' <summary>
-    ''' Returns the first lot row for the key and lot number. If Select itself fails, the preset
-    ''' one-element array yields Nothing.
+    ''' Returns the first lot row for the key and lot number, or Nothing when none matches. If
+    ''' Select itself fails, the preset one-element array yields Nothing.
     ''' </summary>
     Public Function FnGetLosRowAusTable(ByRef tblLos As DataTable, ByRef Key As clsGlobal.stcKeyKollektiv, ByVal shtLosNr As Short) As DataRow
         'beschreibung der lokalen Variablen
@@ -1041,7 +1061,7 @@ GetGueteAbschnittLoop_Exit:
         Catch ex As Exception
             MsgBox("Fehler Routine clsDbEPA.FnGetLosRowAusTable: " & ex.Message)
         Finally
-            FnGetLosRowAusTable = row(0)
+            If row.Length > 0 Then FnGetLosRowAusTable = row(0)
         End Try
     End Function
 End Module
