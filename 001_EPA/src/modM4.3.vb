@@ -61,7 +61,6 @@ Partial Module modM4
 		Try
 			Dim idxAbsAkt As Short
 			Dim idxGueteAbs As Short
-			Dim oSort As clsGlobal.stcSortiment
 			
 			idxAbsAkt = IndexAktuellerAbschnitt
 			idxGueteAbs = FnAktuellerGueteAbschnittIndex(oBaum, idxAbsAkt)
@@ -74,21 +73,7 @@ Partial Module modM4
 				' The remaining piece up to the section end is cut off as short wood. A piece over
 				' 0.5 m gets LosNr -2, otherwise -3.
 				If oBaum.Abschnitt(idxAbsAkt).Guete > oBaum.Abschnitt(idxAbsAkt + 1).Guete Then
-					oSort = New clsGlobal.stcSortiment
-					oSort.Laenge = oBaum.Abschnitt(idxAbsAkt).HoeheEnde - oBaum.HoeheAkt
-					If oSort.Laenge > 0.5 Then
-						oSort.LosNr = -2
-					Else
-						oSort.LosNr = -3
-					End If
-					oSort.LosSorteID = 4
-					oSort.Guete = 0
-					oSort.AnzahlStueck = 1
-					oSort.AnzahlStueckLang = 1
-					oSort.KurzHolz = True
-					SetSortimentXholzVolDu(oBaum, oSort)
-					SortimentaufStapel(oSort, oBaum, AktuellerKey)
-					oSort = New clsGlobal.stcSortiment
+					KurzholzAbschneiden(oBaum, oBaum.Abschnitt(idxAbsAkt).HoeheEnde - oBaum.HoeheAkt, AktuellerKey)
 					oBaum.HoeheAkt = oBaum.Abschnitt(idxGueteAbs).HoeheEnde
 
 				Else
@@ -106,6 +91,28 @@ Partial Module modM4
 		Finally
 
 		End Try
+	End Sub
+	
+	''' <summary>
+	''' Books the piece of the given length from HoeheAkt up as short wood: over 0.5 m with
+	''' LosNr -2, otherwise -3. Used by Abschnittsrest and by modOptimierung for the wood below
+	''' a piece that starts higher up.
+	''' </summary>
+	Sub KurzholzAbschneiden(ByRef oBaum As clsGlobal.ModellBaum, ByVal sngLaenge As Single, ByRef Key As clsGlobal.stcKeyKollektiv)
+		Dim oSort As New clsGlobal.stcSortiment
+		oSort.Laenge = sngLaenge
+		If oSort.Laenge > 0.5 Then
+			oSort.LosNr = -2
+		Else
+			oSort.LosNr = -3
+		End If
+		oSort.LosSorteID = 4
+		oSort.Guete = 0
+		oSort.AnzahlStueck = 1
+		oSort.AnzahlStueckLang = 1
+		oSort.KurzHolz = True
+		SetSortimentXholzVolDu(oBaum, oSort)
+		SortimentaufStapel(oSort, oBaum, Key)
 	End Sub
 	
 	''' <summary>

@@ -255,17 +255,7 @@ nexti:                  Next
                         ' SetSortiment measures the piece from obaum.HoeheAkt, which is set to the piece's
                         ' start, as a piece can start above the end of the one before. The wood skipped
                         ' below it is cut off as short wood, as Abschnittsrest does.
-                        If i * 0.01 > obaum.HoeheAkt + 0.005 Then
-                            stcSort = New clsGlobal.stcSortiment()
-                            stcSort.Laenge = i * 0.01 - obaum.HoeheAkt
-                            If stcSort.Laenge > 0.5 Then stcSort.LosNr = -2 Else stcSort.LosNr = -3
-                            stcSort.LosSorteID = 4
-                            stcSort.AnzahlStueck = 1
-                            stcSort.AnzahlStueckLang = 1
-                            stcSort.KurzHolz = True
-                            Call modM4.SetSortimentXholzVolDu(obaum, stcSort)
-                            Call modM4.SortimentaufStapel(stcSort, obaum, Key)
-                        End If
+                        If i * 0.01 > obaum.HoeheAkt + 0.005 Then Call modM4.KurzholzAbschneiden(obaum, i * 0.01 - obaum.HoeheAkt, Key)
                         obaum.HoeheAkt = i * 0.01
                         stcSort = New clsGlobal.stcSortiment()
                         Call modM4.SetSortiment(sngAus_m, shtMax, oLos, obaum, stcSort)
