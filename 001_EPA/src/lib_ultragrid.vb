@@ -9,7 +9,7 @@ Module lib_ultragrid
 
     ''' <summary>
     ''' Enter takes the input to the next cell: it ends the edit of the active cell and moves to the
-    ''' same column one row down, as Up and Down do for the BHD and height grids (formVork.5).
+    ''' same column one row down, as Up and Down do for the BHD and height grids (formVork.Load.vb).
     ''' </summary>
     Public Sub CustomizeKeyActions(ByVal ugr As UltraGrid)
         ugr.KeyActionMappings.Add(New GridKeyActionMapping(Keys.Enter, UltraGridAction.BelowCell, 0, 0, 0, 0))
