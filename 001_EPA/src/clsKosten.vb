@@ -142,13 +142,13 @@ Public Class clsKosten
         ''' </summary>
         Public Function CheckSeillinie(ByVal htLohnTarif As Hashtable, ByVal Nachkalkulation As Boolean) As Boolean
             Dim intFehler As Integer = Teilarbeit.GetFehlerliste.Count
-            If Teilarbeit.TeilarbeitArtID = 30 Then
+            If Teilarbeit.TeilarbeitArtID = eTeilarbeitArt.Seilkran Then
                 If Teilarbeit.TarifIDSeil = 0 Then Teilarbeit.FehlerHinzufügen(" Keine Tarif-Angabe")
                 If Not Nachkalkulation And Zeitgrad_pz <= 0 Then Teilarbeit.FehlerHinzufügen(" Zeitgrad = 0")
             End If
             If LohnNebenKosten_pz > 0 And GeldFaktorArbeiter_CtMin <= 0 And GeldFaktorMotorsaege_CtMin <= 0 Then
                 If htLohnTarif IsNot Nothing AndAlso htLohnTarif.Count > 0 Then
-                    GeldFaktorArbeiter_CtMin = FnTarifWert(htLohnTarif, CShort(IIf(Teilarbeit.TarifIDSeil = 10, 22, 21)))
+                    GeldFaktorArbeiter_CtMin = FnTarifWert(htLohnTarif, CShort(IIf(Teilarbeit.TarifIDSeil = eSeilbahn.Stueckkopplung, 22, 21)))
                     GeldFaktorMotorsaege_CtMin = FnTarifWert(htLohnTarif, 30)
                     If GarantieLohn_EURh <= 0 Then GarantieLohn_EURh = FnTarifWert(htLohnTarif, 26)
                     If VerdienstGrenze_EURh <= 0 Then VerdienstGrenze_EURh = FnTarifWert(htLohnTarif, 25)

@@ -458,7 +458,7 @@ Partial Public Class clsM6
                         sngStueckmasse = oKosten.Anzahl
 
                     ElseIf oKosten.EinheitID = 6 Then
-                        Dim sngFaktor490_531 As Single = clsDbEPA.FnGetUmrechFaktor(1, 2, CType(clsGlobal.ghtBANbLb(intBaumartID), Short), CType(clsGlobal.ghtBAGewicht(intBaumartID), Short), 0, 0)
+                        Dim sngFaktor490_531 As Single = clsDbEPA.FnGetUmrechFaktor(EnumBasisEinheit.ForstmeterOR, EnumBasisEinheit.Raummeter, CType(clsGlobal.ghtBANbLb(intBaumartID), Short), CType(clsGlobal.ghtBAGewicht(intBaumartID), Short), 0, 0)
 
                         sngFilterVolumen_EFMoR = oKosten.Anzahl * sngFaktor490_531
 

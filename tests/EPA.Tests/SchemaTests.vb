@@ -9,7 +9,7 @@ Public Class SchemaTests
         TestDb.Frisch()
         Dim result As New clsKosten.clsResultatKostZeitDetail(True)
         result.TeilarbeitID = 1
-        result.KostenartID = 1
+        result.KostenartID = enuKostenart.Arbeit
         result.Kosten_EUR = 10
         ' InsertM6ResKosten writes a False SeilSorteKlasse as DBNull; GetM6ResKosten selects SorteKlasse = False.
         clsDbEPA.InsertM6ResKosten(result)
@@ -28,7 +28,7 @@ Public Class SchemaTests
             Assert.True(sngTatro > 0)
             Assert.Equal(sngTatro * 100 / 85, clsDbEPA.FnGetUmrechFaktor(6, 5, shtGruppe, 1, 50, 15), 4)
         Next
-        Assert.Equal(1 / 1.43F, clsDbEPA.FnGetUmrechFaktor(2, 1, 1, 1, 0, 0), 4)
+        Assert.Equal(1 / 1.43F, clsDbEPA.FnGetUmrechFaktor(EnumBasisEinheit.Raummeter, EnumBasisEinheit.ForstmeterOR, 1, 1, 0, 0), 4)
     End Sub
 
     <Fact>

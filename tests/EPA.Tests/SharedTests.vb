@@ -109,7 +109,7 @@ Public Class SharedTests
         oKosten.LohnNebenKosten_pz = 20
         Dim result As New clsKosten.clsResultatKostZeitDetail(True)
         result.TabellenZeit_MinpFmRm = 20
-        result.KostenartID = 1
+        result.KostenartID = enuKostenart.Arbeit
         ' 20 min/Efm * 30 Efm = 10 h at 30 EUR/h = 300 EUR, plus 20 % overheads
         clsTarifSeil.TarifWV(True, 1, 30, oKosten, result)
         Assert.Equal(360.0F, oKosten.KostenLohn, 2)
@@ -131,7 +131,7 @@ Public Class SharedTests
     <Fact>
     Public Sub CheckSeillinie_TakesMissingMoneyFactorsFromWageTariff()
         Dim oTeilarbeit As New clsTeilarbeit
-        oTeilarbeit.TeilarbeitArtID = 30
+        oTeilarbeit.TeilarbeitArtID = eTeilarbeitArt.Seilkran
         oTeilarbeit.EinsatzartID = 1
         Dim oSeil As New clsKosten.SeilTarifMGV(oTeilarbeit)
         oSeil.LohnNebenKosten_pz = 20
