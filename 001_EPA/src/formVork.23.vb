@@ -100,7 +100,7 @@ Partial Public Class formVork
                     key(1) = clsDbEPA.reader.GetValue(1)
                     key(2) = clsDbEPA.reader.GetValue(2)
                     key(3) = clsDbEPA.reader.GetValue(3)
-                    key(4) = If(clsDbEPA.reader.IsDBNull(4), CObj(0), clsDbEPA.reader.GetValue(4))
+                    key(4) = If(clsDbEPA.reader.IsDBNull(4), 0, clsDbEPA.reader.GetValue(4))
                     vorgang = dsvork.Tables("ErgM5HolzPreise").Rows.Find(key)
                     ' Only missing rows are created. An existing lot price row keeps its stored
                     ' values.

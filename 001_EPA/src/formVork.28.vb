@@ -51,7 +51,7 @@ Partial Public Class formVork
                         pkey(1) = reader.GetValue(1)
                         pkey(2) = reader.GetValue(2)
                         pkey(3) = reader.GetValue(3)
-                        pkey(4) = If(reader.IsDBNull(4), CObj(0), reader.GetValue(4))
+                        pkey(4) = If(reader.IsDBNull(4), 0, reader.GetValue(4))
                         row = dsvork.Tables("M5HolzPreise").Rows.Find(pkey)
                         If row Is Nothing Then
                             ' Only lots with a real grade are reported, not grade -1. HKSSorteID 4
