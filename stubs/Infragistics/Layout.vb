@@ -263,8 +263,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         ''' <summary>AllowAddNew of the band (else of the layout) is neither Default nor No.</summary>
         Friend Function NeuErlaubt(ByVal band As UltraGridBand) As Boolean
-            Dim a As AllowAddNew = Wert(band, Function(o) o.AllowAddNew, AllowAddNew.No)
-            Return a <> AllowAddNew.No
+            Return Wert(band, Function(o) o.AllowAddNew, AllowAddNew.No) <> AllowAddNew.No
         End Function
 
         ''' <summary>A band setting, else the layout's, else the given default.</summary>

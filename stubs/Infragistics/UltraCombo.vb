@@ -61,8 +61,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>The display text for a value, also from a row the filters hide (the value itself when no row holds it).</summary>
         Friend Function AnzeigeVon(ByVal gesucht As Object) As String
             If gesucht Is Nothing OrElse IsDBNull(gesucht) Then Return ""
-            Dim liste As IList = Layout.Liste(Layout.BandListe()(0), Nothing)
-            For Each o As Object In liste
+            For Each o As Object In Layout.Liste(Layout.BandListe()(0), Nothing)
                 Dim z As UltraGridRow = Layout.Zeile(Layout.BandListe()(0), o, Nothing)
                 If FilterConditionsCollection.Vergleichen(Wert(z), gesucht) = 0 Then Return Anzeige(z)
             Next
