@@ -1712,7 +1712,7 @@ Module Lib_BELDETEC
             If reader.HasRows = True Then
                 reader.Read()
                 intpbIDFHerkunft = CType(IIf(reader.IsDBNull(0), 0, reader.GetValue(0)), Integer)
-                strpbIDFStaat = CType(If(reader.IsDBNull(1), "D", reader.GetString(1)), String)
+                strpbIDFStaat = If(reader.IsDBNull(1), "D", reader.GetString(1))
                 intpbIDFBL = CType(IIf(reader.IsDBNull(2), 0, reader.GetValue(2)), Integer)
                 readFAHerkunft = True
             End If

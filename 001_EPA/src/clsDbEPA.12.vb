@@ -63,9 +63,9 @@ Partial Public Class clsDbEPA
           With oLos
 
             ' A null column leaves the property at the value a new object starts with.
-            If Not dbrTmd.IsDBNull(0) Then .BaumartID = CType(dbrTmd.GetInt16(0), Int16)
-            If Not dbrTmd.IsDBNull(1) Then .KollektivID = CType(dbrTmd.GetInt16(1), Int16)
-            If Not dbrTmd.IsDBNull(2) Then .LosNrID = CType(dbrTmd.GetInt16(2), Int16)
+            If Not dbrTmd.IsDBNull(0) Then .BaumartID = dbrTmd.GetInt16(0)
+            If Not dbrTmd.IsDBNull(1) Then .KollektivID = dbrTmd.GetInt16(1)
+            If Not dbrTmd.IsDBNull(2) Then .LosNrID = dbrTmd.GetInt16(2)
 
           End With
 
@@ -153,22 +153,22 @@ Partial Public Class clsDbEPA
           oLos = New clsM6.clsM6Los
 
           With oLos
-            If Not dbrTmd.IsDBNull(0) Then .KollektivID = CType(dbrTmd.GetInt16(0), Int16)
-            If Not dbrTmd.IsDBNull(1) Then .LosNrID = CType(dbrTmd.GetInt16(1), Int16)
-            If Not dbrTmd.IsDBNull(2) Then .BaumartID = CType(dbrTmd.GetInt16(2), Int16)
-            If Not dbrTmd.IsDBNull(3) Then .SortimentName = CType(dbrTmd.GetString(3), String)
-            If Not dbrTmd.IsDBNull(4) Then .HKSSorteID = CType(dbrTmd.GetInt16(4), Int16)
-            If Not dbrTmd.IsDBNull(5) Then .KurzHolz = CType(dbrTmd.GetBoolean(5), Boolean)
-            If Not dbrTmd.IsDBNull(6) Then .Entrindet = CType(dbrTmd.GetBoolean(6), Boolean)
-            If Not dbrTmd.IsDBNull(7) Then .Mittenring = CType(dbrTmd.GetBoolean(7), Boolean)
-            If Not dbrTmd.IsDBNull(8) Then .Vermessen = CType(dbrTmd.GetBoolean(8), Boolean)
-            If Not dbrTmd.IsDBNull(9) Then .Abgelaengt = CType(dbrTmd.GetBoolean(9), Boolean)
-            If Not dbrTmd.IsDBNull(10) Then .Gesetzt = CType(dbrTmd.GetBoolean(10), Boolean)
-            If Not dbrTmd.IsDBNull(11) Then .Abgelegt = CType(dbrTmd.GetBoolean(11), Boolean)
+            If Not dbrTmd.IsDBNull(0) Then .KollektivID = dbrTmd.GetInt16(0)
+            If Not dbrTmd.IsDBNull(1) Then .LosNrID = dbrTmd.GetInt16(1)
+            If Not dbrTmd.IsDBNull(2) Then .BaumartID = dbrTmd.GetInt16(2)
+            If Not dbrTmd.IsDBNull(3) Then .SortimentName = dbrTmd.GetString(3)
+            If Not dbrTmd.IsDBNull(4) Then .HKSSorteID = dbrTmd.GetInt16(4)
+            If Not dbrTmd.IsDBNull(5) Then .KurzHolz = dbrTmd.GetBoolean(5)
+            If Not dbrTmd.IsDBNull(6) Then .Entrindet = dbrTmd.GetBoolean(6)
+            If Not dbrTmd.IsDBNull(7) Then .Mittenring = dbrTmd.GetBoolean(7)
+            If Not dbrTmd.IsDBNull(8) Then .Vermessen = dbrTmd.GetBoolean(8)
+            If Not dbrTmd.IsDBNull(9) Then .Abgelaengt = dbrTmd.GetBoolean(9)
+            If Not dbrTmd.IsDBNull(10) Then .Gesetzt = dbrTmd.GetBoolean(10)
+            If Not dbrTmd.IsDBNull(11) Then .Abgelegt = dbrTmd.GetBoolean(11)
             ' GetFloat does not convert, so the column must be single precision. Any other type
             ' throws, and only the rows before it remain in the list.
-            If Not dbrTmd.IsDBNull(12) Then .SumVol_EfmoR = CType(dbrTmd.GetFloat(12), Single)
-            If Not dbrTmd.IsDBNull(13) Then .SumVol_EfmmR = CType(dbrTmd.GetFloat(13), Single)
+            If Not dbrTmd.IsDBNull(12) Then .SumVol_EfmoR = dbrTmd.GetFloat(12)
+            If Not dbrTmd.IsDBNull(13) Then .SumVol_EfmmR = dbrTmd.GetFloat(13)
           End With
 
           arlESTLosListe.Add(oLos)
@@ -403,20 +403,20 @@ Partial Public Class clsDbEPA
           oLos = New clsM6.clsM6Los
 
           With oLos
-            If Not dbrTmd.IsDBNull(0) Then .KollektivID = CType(dbrTmd.GetInt16(0), Int16)
-            If Not dbrTmd.IsDBNull(1) Then .LosNrID = CType(dbrTmd.GetInt16(1), Int16)
-            If Not dbrTmd.IsDBNull(2) Then .BaumartID = CType(dbrTmd.GetInt16(2), Int16)
-            If Not dbrTmd.IsDBNull(3) Then .SortimentName = CType(dbrTmd.GetString(3), String)
-            If Not dbrTmd.IsDBNull(4) Then .HKSSorteID = CType(dbrTmd.GetInt16(4), Int16)
-            If Not dbrTmd.IsDBNull(5) Then .KurzHolz = CType(dbrTmd.GetBoolean(5), Boolean)
-            If Not dbrTmd.IsDBNull(6) Then .Entrindet = CType(dbrTmd.GetBoolean(6), Boolean)
-            If Not dbrTmd.IsDBNull(7) Then .Mittenring = CType(dbrTmd.GetBoolean(7), Boolean)
-            If Not dbrTmd.IsDBNull(8) Then .Vermessen = CType(dbrTmd.GetBoolean(8), Boolean)
-            If Not dbrTmd.IsDBNull(9) Then .Abgelaengt = CType(dbrTmd.GetBoolean(9), Boolean)
-            If Not dbrTmd.IsDBNull(10) Then .Gesetzt = CType(dbrTmd.GetBoolean(10), Boolean)
-            If Not dbrTmd.IsDBNull(11) Then .Abgelegt = CType(dbrTmd.GetBoolean(11), Boolean)
-            If Not dbrTmd.IsDBNull(12) Then .SumVol_EfmoR = CType(dbrTmd.GetFloat(12), Single)
-            If Not dbrTmd.IsDBNull(13) Then .SumVol_EfmmR = CType(dbrTmd.GetFloat(13), Single)
+            If Not dbrTmd.IsDBNull(0) Then .KollektivID = dbrTmd.GetInt16(0)
+            If Not dbrTmd.IsDBNull(1) Then .LosNrID = dbrTmd.GetInt16(1)
+            If Not dbrTmd.IsDBNull(2) Then .BaumartID = dbrTmd.GetInt16(2)
+            If Not dbrTmd.IsDBNull(3) Then .SortimentName = dbrTmd.GetString(3)
+            If Not dbrTmd.IsDBNull(4) Then .HKSSorteID = dbrTmd.GetInt16(4)
+            If Not dbrTmd.IsDBNull(5) Then .KurzHolz = dbrTmd.GetBoolean(5)
+            If Not dbrTmd.IsDBNull(6) Then .Entrindet = dbrTmd.GetBoolean(6)
+            If Not dbrTmd.IsDBNull(7) Then .Mittenring = dbrTmd.GetBoolean(7)
+            If Not dbrTmd.IsDBNull(8) Then .Vermessen = dbrTmd.GetBoolean(8)
+            If Not dbrTmd.IsDBNull(9) Then .Abgelaengt = dbrTmd.GetBoolean(9)
+            If Not dbrTmd.IsDBNull(10) Then .Gesetzt = dbrTmd.GetBoolean(10)
+            If Not dbrTmd.IsDBNull(11) Then .Abgelegt = dbrTmd.GetBoolean(11)
+            If Not dbrTmd.IsDBNull(12) Then .SumVol_EfmoR = dbrTmd.GetFloat(12)
+            If Not dbrTmd.IsDBNull(13) Then .SumVol_EfmmR = dbrTmd.GetFloat(13)
           End With
 
           ArLosListe.Add(oLos)
@@ -574,7 +574,7 @@ Partial Public Class clsDbEPA
           oSortenstueck = New clsGlobal.stcESTSortenstueckXHolz
 
 
-          If Not dbrTmd.IsDBNull(0) Then oSortenstueck.BaumartID = CType(dbrTmd.GetInt16(0), Int16)
+          If Not dbrTmd.IsDBNull(0) Then oSortenstueck.BaumartID = dbrTmd.GetInt16(0)
           If Not dbrTmd.IsDBNull(1) Then oSortenstueck.LosNr = dbrTmd.GetInt16(1)
           If Not dbrTmd.IsDBNull(2) Then oSortenstueck.HksSorteID = dbrTmd.GetInt16(2)
           If Not dbrTmd.IsDBNull(3) Then oSortenstueck.Anzahl = dbrTmd.GetValue(3)

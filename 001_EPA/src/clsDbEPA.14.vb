@@ -209,7 +209,7 @@ Partial Public Class clsDbEPA
                         If Not drImport.IsDBNull(3) Then .LohnKosten = drImport.GetFloat(3)
                         If Not drImport.IsDBNull(4) Then .SachKosten = drImport.GetFloat(4)
                         If Not drImport.IsDBNull(5) Then .Zuschlag_pz = drImport.GetFloat(5)
-                        If Not drImport.IsDBNull(6) Then .MwSteuerID = CBool(drImport.GetBoolean(6))
+                        If Not drImport.IsDBNull(6) Then .MwSteuerID = drImport.GetBoolean(6)
                         If Not drImport.IsDBNull(7) Then .MwSteuer_pz = drImport.GetFloat(7)
                         If Not drImport.IsDBNull(8) Then .Dauer_h = drImport.GetFloat(8)
                         If Not drImport.IsDBNull(9) Then .Gruppengroesse = drImport.GetInt16(9)

@@ -363,7 +363,7 @@ Partial Public Class clsDbEPA
                 If sqlReaderM0SerienZuordnung.IsDBNull(1) = False Then
                     ' GetBoolean requires the column to be a Yes/No (boolean) field. Any other
                     ' type throws, and the catch reports it.
-                    FlagMitGueten = CType(sqlReaderM0SerienZuordnung.GetBoolean(1), Boolean)
+                    FlagMitGueten = sqlReaderM0SerienZuordnung.GetBoolean(1)
                 End If
 
             End If

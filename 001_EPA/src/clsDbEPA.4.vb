@@ -148,7 +148,7 @@ Partial Public Class clsDbEPA
 
             prmParam = cmdMDB.Parameters.Add("@IDHieb", OleDbType.Integer)
             prmParam.SourceColumn = "IDHieb"
-            prmParam.Value = CInt(intIDHieb)
+            prmParam.Value = intIDHieb
 
             rdrMDB = cmdMDB.ExecuteReader()
 

@@ -690,25 +690,25 @@ Partial Public Class clsDbEPA
                If Not rdrM3KoeffAzopf.IsDBNull(0) Then
                   ' A NULL IdBa keeps the previous row's index, so that row's coefficients
                   ' overwrite the previous species.
-                  shtIDBaut = CType(rdrM3KoeffAzopf.GetInt16(0), Short)
+                  shtIDBaut = rdrM3KoeffAzopf.GetInt16(0)
                End If
                ' a
                If Not rdrM3KoeffAzopf.IsDBNull(1) Then
                   ' SELECT * is read by position. IdBa, a, b, c and d must be the first five
                   ' columns, and GetFloat needs the coefficients stored as Single.
-                  arrKoeffAzopf(shtIDBaut).a = CType(rdrM3KoeffAzopf.GetFloat(1), Single)
+                  arrKoeffAzopf(shtIDBaut).a = rdrM3KoeffAzopf.GetFloat(1)
                End If
                ' b
                If Not rdrM3KoeffAzopf.IsDBNull(2) Then
-                  arrKoeffAzopf(shtIDBaut).b = CType(rdrM3KoeffAzopf.GetFloat(2), Single)
+                  arrKoeffAzopf(shtIDBaut).b = rdrM3KoeffAzopf.GetFloat(2)
                End If
                ' c
                If Not rdrM3KoeffAzopf.IsDBNull(3) Then
-                  arrKoeffAzopf(shtIDBaut).c = CType(rdrM3KoeffAzopf.GetFloat(3), Single)
+                  arrKoeffAzopf(shtIDBaut).c = rdrM3KoeffAzopf.GetFloat(3)
                End If
                ' d
                If Not rdrM3KoeffAzopf.IsDBNull(4) Then
-                  arrKoeffAzopf(shtIDBaut).d = CType(rdrM3KoeffAzopf.GetFloat(4), Single)
+                  arrKoeffAzopf(shtIDBaut).d = rdrM3KoeffAzopf.GetFloat(4)
                End If
 
             Loop
