@@ -147,7 +147,7 @@ Class clsHiebAnpassen
             sollFlaeche = CType(sollFlaeche * anzProbekreise * 0.0001, Single)
             ' A zero plot count or size makes this Single division yield Infinity instead of
             ' throwing.
-            faktor = CType(istHiebflaeche / sollFlaeche, Single)
+            faktor = istHiebflaeche / sollFlaeche
             HochrechnungVoloR(faktor, arlModell, nstueck)
 
         Catch ex As Exception
@@ -180,9 +180,9 @@ Class clsHiebAnpassen
             sollFlaeche = myHieb.Groesse
             istHiebflaeche = myHieb.HiebsFlaeeche
             anzProbekreise = myHieb.AnzProbe
-            sollFlaeche = CType(sollFlaeche * anzProbekreise, Single)
+            sollFlaeche = sollFlaeche * anzProbekreise
             sollFlaeche = CType(sollFlaeche * 0.0001, Single)
-            faktor = CType(istHiebflaeche / sollFlaeche, Single)
+            faktor = istHiebflaeche / sollFlaeche
             HochrechnungVoloR(faktor, arlModell, nstueck)
 
         Catch ex As Exception
@@ -221,7 +221,7 @@ Class clsHiebAnpassen
             sollStueck = myBaKoll.Aushieb
             ' With no stems in the model this divides by zero and gives Infinity or NaN instead of
             ' an exception.
-            faktor = CType(sollStueck / istStueck, Single)
+            faktor = sollStueck / istStueck
             HochrechnungStck(faktor, arlModell, nstueck)
 
         Catch ex As Exception
@@ -261,7 +261,7 @@ Class clsHiebAnpassen
             Next
             Aushieb = myBaKoll.Aushieb '  Stk / ha
             sollStueck = Aushieb * Hiebsflaeche_ha
-            faktor = CType(sollStueck / istStueck, Single)
+            faktor = sollStueck / istStueck
             HochrechnungStck(faktor, arlModell, nstueck)
 
         Catch ex As Exception
@@ -303,7 +303,7 @@ Class clsHiebAnpassen
             ' 0.
             If istVol <> 0 Then
                 sollVol = myBaKoll.Aushieb  '  gesamter Aushieb m3      Bezug 1 ha? *
-                faktor = CType(sollVol / istVol, Single)
+                faktor = sollVol / istVol
             End If
             HochrechnungVoloR(faktor, arlModell, nstueck)
 
@@ -343,7 +343,7 @@ Class clsHiebAnpassen
             Next
             If istVol <> 0 Then
                 sollVol = myBaKoll.Aushieb  '  gesamter Aushieb m3     Bezug 1 ha ???
-                faktor = CType(sollVol / istVol, Single)
+                faktor = sollVol / istVol
             End If
             HochrechnungVoloR(faktor, arlModell, nstueck)
 
@@ -383,7 +383,7 @@ Class clsHiebAnpassen
             Next
             sollVol = myBaKoll.Aushieb * Hiebsflaeche_ha  '   Vfm / ha
             If istVol <> 0 Then
-                faktor = CType(sollVol / istVol, Single)
+                faktor = sollVol / istVol
             End If
             HochrechnungVoloR(faktor, arlModell, nstueck)
 
@@ -423,7 +423,7 @@ Class clsHiebAnpassen
             Next
             sollVol = myBaKoll.Aushieb * Hiebsflaeche_ha  '   Efm / ha
             If istVol <> 0 Then
-                faktor = CType(sollVol / istVol, Single)
+                faktor = sollVol / istVol
             End If
             HochrechnungVoloR(faktor, arlModell, nstueck)
 
@@ -474,7 +474,7 @@ Class clsHiebAnpassen
                 ' becomes 4.5 - 0.5 = 4, total 9.
                 If volbaum > 0 Then
                     Anzahl = bm.Anzahl * volbaum * faktor
-                    vol = CType(Anzahl + zahlvol, Single)
+                    vol = Anzahl + zahlvol
                     bm2.Anzahl = Int(vol / volbaum + 0.5F)
                     ' The clamp comes before the carry update, so a deficit that would make a
                     ' count negative is passed on to the next tree.

@@ -199,7 +199,7 @@ Partial Public Class clsM6
                     ' Worker-time-weighted mean rate. For example, counts 2 and 3 at rates 20 and
                     ' 30 give (40 + 90) / 5 = 26. It stays 0 when there are no entries or the
                     ' total count is 0.
-                    sngpzLohnzeit = CType(sngZwischenwert / sngLohnZeitSumme, Single)
+                    sngpzLohnzeit = sngZwischenwert / sngLohnZeitSumme
                 End If
             End If
 
@@ -375,7 +375,7 @@ Partial Public Class clsM6
 
             ' Turns a percentage surcharge into a factor. For example, 15 gives (15 + 100) × 0.01
             ' = 1.15.
-            sngZuschlag_pz = CType(oKosten.Zuschlag_pz + 100, Single) * 0.01
+            sngZuschlag_pz = (oKosten.Zuschlag_pz + 100) * 0.01
 
             intBaumartID = oKosten.Teilarbeit.BaumartID
 
@@ -383,11 +383,11 @@ Partial Public Class clsM6
                 .TeilarbeitID = oKosten.Teilarbeit.ID
                 .TeilarbeitName = clsDbEPA.GetDef1TeilarbeitName(oKosten.Teilarbeit.TeilarbeitArtID)
                 .ESTTabelle = clsDbEPA.GetTextDefM6EinheitZeit(clsGlobal.shtgSprache, oKosten.EinheitID, oKosten.MotormanuellID)
-                .KostenOrLohn_EURph = CType(oKosten.Lohn_EURh, Single)
-                .BezugWert = CType(oKosten.BezugWert, Single)
+                .KostenOrLohn_EURph = oKosten.Lohn_EURh
+                .BezugWert = oKosten.BezugWert
                 .BezugEinheitID = oKosten.BezugsEinheitID
 
-                .Lohnnebenkosten_pz = CType(oKosten.LohnNebenKosten_pz, Single)
+                .Lohnnebenkosten_pz = oKosten.LohnNebenKosten_pz
                 .TeilarbeitDefinition = oKosten.MaschineName
 
                 ' The machine name becomes the tariff name only when no tariff is set.

@@ -157,8 +157,8 @@ Module modM2
                         myBaKoll.M3_AzopfMin = clsGlobal.sngDerbholzgrenze_cmmR
                         myBaKoll.M3_AzopfMax = clsGlobal.sngDerbholzgrenze_cmmR
                     ElseIf intIdAzopf = 2 Then
-                        myBaKoll.M3_AzopfMin = clsGlobal.FnGetAzopfDu(CType(myBaKoll.Ba, Short), shtAzopfMin, arrayEinzelBaum)
-                        myBaKoll.M3_AzopfMax = clsGlobal.FnGetAzopfDu(CType(myBaKoll.Ba, Short), shtAzopfMax, arrayEinzelBaum)
+                        myBaKoll.M3_AzopfMin = clsGlobal.FnGetAzopfDu(myBaKoll.Ba, shtAzopfMin, arrayEinzelBaum)
+                        myBaKoll.M3_AzopfMax = clsGlobal.FnGetAzopfDu(myBaKoll.Ba, shtAzopfMax, arrayEinzelBaum)
 
                         ' Keeps max ≥ min when the looked-up limits come out reversed.
                         If myBaKoll.M3_AzopfMax < myBaKoll.M3_AzopfMin Then
@@ -168,7 +168,7 @@ Module modM2
                 End If
 
                 'Update M2BaKollInfo for each Bhd
-                clsDbEPA.EditM2BaKollInfoBHDMinMax(stcKollektivInfo, CType(shtAzopfMin, Short), CType(shtAzopfMax, Short), myBaKoll.M3_AzopfMin, myBaKoll.M3_AzopfMax)
+                clsDbEPA.EditM2BaKollInfoBHDMinMax(stcKollektivInfo, shtAzopfMin, shtAzopfMax, myBaKoll.M3_AzopfMin, myBaKoll.M3_AzopfMax)
             Next
 
             'Insert resBrusthoehe
@@ -493,8 +493,8 @@ Module modM2
             For i = 0 To sngBHD_Array.Length - 1
                 myModellBaum = New clsGlobal.ModellBaum
                 myModellBaum.Ba = myBaKoll.Ba
-                myModellBaum.Bhd = CSng(sngBHD_Array(i))
-                myModellBaum.Anzahl = CInt(nAnzahl_Array(i))
+                myModellBaum.Bhd = sngBHD_Array(i)
+                myModellBaum.Anzahl = nAnzahl_Array(i)
                 myModellBaum.Kollektiv = myBaKoll.Kollektiv
                 nstueck = nstueck + nAnzahl_Array(i)
 

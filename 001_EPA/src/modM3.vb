@@ -309,13 +309,13 @@ Module modM3
 				
                 ' ***** leicht gekürzt siehe SDNR040270 - Copy
 				
-                tptGueteID(0) = CShort(myModBa.Guete_1)
+                tptGueteID(0) = myModBa.Guete_1
                 sngMass(0) = myModBa.Laenge_1
-                tptGueteID(1) = CShort(myModBa.Guete_2)
+                tptGueteID(1) = myModBa.Guete_2
                 sngMass(1) = myModBa.Laenge_2
                 ' The third section has no length of its own, so it always runs to the stem
                 ' length.
-                tptGueteID(2) = CShort(myModBa.Guete_3)
+                tptGueteID(2) = myModBa.Guete_3
 				
                 intTeil = 0
 				
@@ -421,7 +421,7 @@ Module modM3
             ' Example: top 14 to 20 over Bhd 30 to 60 gives a factor of 0.2, so Bhd 45 gets 17. A
             ' Bhd outside that range continues the line beyond the limits.
             If intAnz > 1 And myBaKoll.M3_AzopfMax > myBaKoll.M3_AzopfMin And myBaKoll.M3_BHDMax > myBaKoll.M3_BHDMin Then
-                sngFaktor = CSng((CShort(myBaKoll.M3_AzopfMax - myBaKoll.M3_AzopfMin)) / (CShort(myBaKoll.M3_BHDMax - myBaKoll.M3_BHDMin)))
+                sngFaktor = CSng((myBaKoll.M3_AzopfMax - myBaKoll.M3_AzopfMin) / (myBaKoll.M3_BHDMax - myBaKoll.M3_BHDMin))
 				sngSUAzopf = 0
 				
                 For i = 0 To intAnz - 1

@@ -46,14 +46,14 @@ Partial Module modM4
 								If oLos("HKSSorteID") = 1 And slGueteQuali(CShort(oLos("GuetevonID"))) = enuGueteQualitaet.SehrSchlecht Then
 									' A sort 1 lot whose lowest grade maps to SehrSchlecht rejects
 									' a section whose mapped quality ranks below SehrSchlecht.
-									If slGueteQuali(CShort(oBaum.Abschnitt(intAbschnittCounter).Guete)) < enuGueteQualitaet.SehrSchlecht Then
+									If slGueteQuali(oBaum.Abschnitt(intAbschnittCounter).Guete) < enuGueteQualitaet.SehrSchlecht Then
 										blnPasst = False
 									End If
 								End If
 								' For sorts 2 and 3, a SehrSchlecht section fits only a lot whose
 								' lowest grade maps to the same quality.
-								If (oLos.Item("HKSSorteID") = 2 Or oLos.Item("HKSSorteID") = 3) And slGueteQuali(CShort(oBaum.Abschnitt(intAbschnittCounter).Guete)) = enuGueteQualitaet.SehrSchlecht Then
-									If slGueteQuali(CShort(oBaum.Abschnitt(intAbschnittCounter).Guete)) = slGueteQuali(CShort(oLos("GuetevonID"))) Then
+								If (oLos.Item("HKSSorteID") = 2 Or oLos.Item("HKSSorteID") = 3) And slGueteQuali(oBaum.Abschnitt(intAbschnittCounter).Guete) = enuGueteQualitaet.SehrSchlecht Then
+									If slGueteQuali(oBaum.Abschnitt(intAbschnittCounter).Guete) = slGueteQuali(CShort(oLos("GuetevonID"))) Then
 										blnPasst = True
 									Else
 										blnPasst = False
@@ -77,16 +77,16 @@ Partial Module modM4
 								While blnPasst And Not oLos.RowState = DataRowState.Deleted
 									If sngMengeAkt < sngMenge And blnBerechtigt Then
 										If oLos("HKSSorteID") = 1 Then
-											intBaGueteakt = CShort(oBaum.Abschnitt(intAbschnittCounter).Guete)
+											intBaGueteakt = oBaum.Abschnitt(intAbschnittCounter).Guete
 										Else
-											intBaGueteakt = CShort(oBaum.Abschnitt(intAbschnittCounter).GueteIL)
+											intBaGueteakt = oBaum.Abschnitt(intAbschnittCounter).GueteIL
 										End If
 
 										' Lower grade numbers are better. The section fits when
 										' its number does not exceed the lot's GuetevonID.
 										If intBaGueteakt <= oLos("GuetevonID") Then
 											'OK, Gute paßt
-											sngL = FnLaengeSortiment(oLos, oBaum, CShort(intAbschnittCounter))
+											sngL = FnLaengeSortiment(oLos, oBaum, intAbschnittCounter)
 											' Rounding to cm keeps the heights comparable. A
 											' length of zero or below means no piece fits.
 											sngL = Round(sngL, 2)

@@ -70,7 +70,7 @@ Partial Module modM4
                             ' sngDm holds a length here: the middle may sit at most at height
                             ' sngDo, so the log may be twice that distance long (sngDo 14,
                             ' HoeheAkt 10 gives 8 m).
-                            sngDm = CSng((sngDo - b.HoeheAkt) * 2)
+                            sngDm = (sngDo - b.HoeheAkt) * 2
                             sngDm = FnLaengenRundung(sngDm, CSng(oLos.Item("LaengeMin_m")), CSng(oLos.Item("LaengeRund_m")))
                             If Laenge > sngDm Then Laenge = sngDm
                             If Laenge < oLos.Item("LaengeMin_m") Then
@@ -249,7 +249,7 @@ Partial Module modM4
             sngDm = CSng(oBaum.HoeheAkt + (oSort.Laenge * 0.5))
             oSort.DmmR = clsGlobal.libSchaft.GetSchaftDx(sngDm)
             oSort.DmoR = clsGlobal.libRinde.DuOhneRinde_cm(Convert.ToInt32(intHks), oBaum.Hoehe, sngDm, oSort.DmmR)
-            sngDm = CSng(oBaum.HoeheAkt + oSort.Laenge)
+            sngDm = oBaum.HoeheAkt + oSort.Laenge
             oSort.DzmR = clsGlobal.libSchaft.GetSchaftDx(sngDm)
             oSort.DzoR = clsGlobal.libRinde.DuOhneRinde_cm(Convert.ToInt32(intHks), oBaum.Hoehe, sngDm, oSort.DzmR)
             ' Volumes come from length and mid diameter, once with bark and once without.

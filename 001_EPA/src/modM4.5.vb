@@ -504,8 +504,8 @@ Partial Module modM4
                     ' gives 1.5 and 0.5. A share of 0.01 or less books the whole crown in one call
                     ' with False.
                     If sinKroneAnteil > 0.01 Then
-                        sinVolm = CType(sinVolKronem - (sinVolKronem * sinKroneAnteil), Single)
-                        sinVoloRest = CType(sinVolKroneo - (sinVolKroneo * sinKroneAnteil), Single)
+                        sinVolm = sinVolKronem - (sinVolKronem * sinKroneAnteil)
+                        sinVoloRest = sinVolKroneo - (sinVolKroneo * sinKroneAnteil)
 
                         If sinVolm > 0 Then
                             sinDmo = sinDmoD
@@ -521,8 +521,8 @@ Partial Module modM4
                                       False)
                         End If
 
-                        sinVolTeilm = CType(sinVolKronem * sinKroneAnteil, Single)
-                        sinVoloTeil = CType(sinVolKroneo * sinKroneAnteil, Single)
+                        sinVolTeilm = sinVolKronem * sinKroneAnteil
+                        sinVoloTeil = sinVolKroneo * sinKroneAnteil
 
                         If sinVolTeilm > 0 Then
                             sinDmo = sinDmoD

@@ -132,7 +132,7 @@ Module modOptimierung
                                 ' allowance. The mid diameter is read at the centre of the net
                                 ' length, rounded half up. Example: node 508 with allowance 8
                                 ' gives the top at 500 and the middle at 500 - 250 = 250.
-                                idx_opti_dz = Convert.ToInt16(shtIndex_cm - shtZugabe)
+                                idx_opti_dz = shtIndex_cm - shtZugabe
                                 intDzO = arrDufromm_mm(idx_opti_dz)
                                 idx_opti_dz = Convert.ToInt16(shtIndex_cm - shtZugabe - Int((intNextIndex_cm - shtZugabe) * 0.5 + 0.5))
                                 sngAus_m = Convert.ToSingle(arrDufromm_mm(idx_opti_dz))
@@ -174,7 +174,7 @@ Module modOptimierung
                                         sngWertAuftrag_f(shtIndex_cm - intNextIndex_cm) = sngWert_f + sngWertAuftrag_f(shtIndex_cm)
                                         'aktuellen Länge gleich neuen Index setzen 
                                         lngMaxIndex(shtIndex_cm - intNextIndex_cm) = Convert.ToInt32(row.Item("ID"))
-                                        intSchnittNummer = Convert.ToInt32(shtIndex_cm - intNextIndex_cm)
+                                        intSchnittNummer = shtIndex_cm - intNextIndex_cm
                                         intAuftragsID = Convert.ToInt32(row.Item("ID"))
                                         ' hstSchnittpositionen maps a piece start height in cm to
                                         ' the order row ID chosen there. The entry is replaced
@@ -265,7 +265,7 @@ nexti:                  Next
 
                         ' The top diameter is taken at the end of the net length and converted
                         ' from mm to cm, the same point checked during optimization.
-                        stcSort.DzoR = arrDufromm_mm(CType(i + shtLaengeProOpt - shtZugabe, Integer)) * 0.1
+                        stcSort.DzoR = arrDufromm_mm(i + shtLaengeProOpt - shtZugabe) * 0.1
                         stcSort.Zugabe_cm = shtZugabe
                         Call SortimentOptiAufStapel(Key, oLos, stcSort, obaum, arlSortenstueckListe, arlSchnittstueckListe, _
                                                slLosVolumenAkt, tblLosListe, foundRows, tblOptiAuftrag, arlModellM3, False, FlagLosGeloescht)
