@@ -85,8 +85,7 @@ Partial Public Class clsM6
             If Not (oTeilarbeit.TeilarbeitArtID = 80 And oTeilarbeit.BegrenzungArtID = 3) And Not oTeilarbeit.TeilarbeitArtID > 100 Then
                 ' The filter begins with " AND ", so the query must append it after a condition of
                 ' its own.
-                Dim strTmpBegrenzung2 As String = " AND M6Modellbaum.SortVol_ohneNvD_EfmoR > 0"
-                Dim strTmpBegrenzung3 As String = strTmpBegrenzung2
+                Dim strTmpBegrenzung3 As String = " AND M6Modellbaum.SortVol_ohneNvD_EfmoR > 0"
                 If strTmpBegrenzung <> String.Empty Then
                     strTmpBegrenzung3 = strTmpBegrenzung3 & " AND " & strTmpBegrenzung
                 End If
