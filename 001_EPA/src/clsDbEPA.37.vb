@@ -408,7 +408,7 @@ Partial Public Class clsDbEPA
             strSQL = "SELECT Hiebsflaeche_ha FROM M1HiebID WHERE IDHieb = ? "
 
             ' State 0 is ConnectionState.Closed.
-            If cnnDbHieb.State = 0 Then
+            If cnnDbHieb.State = ConnectionState.Closed Then
                 cnnDbHieb.Open()
             End If
             cmdSelectHiebID.Connection = cnnDbHieb
@@ -469,7 +469,7 @@ Partial Public Class clsDbEPA
         Try
             strSQL = "SELECT Hieb FROM M1HiebID WHERE IDHieb = ? "
 
-            If cnnDbHieb.State = 0 Then
+            If cnnDbHieb.State = ConnectionState.Closed Then
                 cnnDbHieb.Open()
             End If
             cmdSelectHiebID.Connection = cnnDbHieb
@@ -526,7 +526,7 @@ Partial Public Class clsDbEPA
         Try
             strSQL = "SELECT ModellHiebID FROM M1HiebID WHERE IDHieb = ? "
 
-            If cnnDbHieb.State = 0 Then
+            If cnnDbHieb.State = ConnectionState.Closed Then
                 cnnDbHieb.Open()
             End If
             cmdSelectHiebID.Connection = cnnDbHieb
@@ -591,7 +591,7 @@ Partial Public Class clsDbEPA
                     " M0SerienExternSchaetzung.ModellHiebIDPartner" & _
                     " HAVING (((M0SerienExternSchaetzung.IDSerie)= ? ) AND ((M0SerienExternSchaetzung.ModellHiebID)= ? ))" & _
                     " OR (((M0SerienExternSchaetzung.IDSerie)= ?) AND ((M0SerienExternSchaetzung.ModellHiebIDPartner)= ?  ))"
-            If cnnDbHieb.State = 0 Then
+            If cnnDbHieb.State = ConnectionState.Closed Then
                 cnnDbHieb.Open()
             End If
 

@@ -143,7 +143,7 @@ Partial Public Class formVork
                                     strmessage = "HINWEIS: Geschätzter Aushieb pro ha aber keine Angabe der Hiebsfläche! " & vbNewLine & "Modellberechnung auf Basis von 1 ha?"
                                     msgbres = MsgBox(strmessage, MsgBoxStyle.YesNo)
                                     ' 6 is the value of MsgBoxResult.Yes.
-                                    If msgbres = 6 Then
+                                    If msgbres = MsgBoxResult.Yes Then
                                         strsql = "UPDATE M1HiebID SET Hiebsflaeche_ha = 1   WHERE IDHieb  = " & iHiebID
                                         sqlCommand = New OleDbCommand(strsql, DBConnection3)
                                         sqlCommand.ExecuteNonQuery()

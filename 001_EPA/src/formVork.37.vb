@@ -30,9 +30,9 @@ Partial Class formVork
         ' its connection. DBConnection2 holds the collective reader, DBConnection3 the per-row
         ' probe, and DBConnection1 does all inserts. State 0 is Closed, so a connection that is
         ' already open is left as is.
-        If DBConnection1.State = 0 Then DBConnection1.Open()
-        If DBConnection2.State = 0 Then DBConnection2.Open()
-        If DBConnection3.State = 0 Then DBConnection3.Open()
+        If DBConnection1.State = ConnectionState.Closed Then DBConnection1.Open()
+        If DBConnection2.State = ConnectionState.Closed Then DBConnection2.Open()
+        If DBConnection3.State = ConnectionState.Closed Then DBConnection3.Open()
         Dim incommand As OleDbCommand = DBConnection1.CreateCommand
         Try
             strsql = "SELECT IDHieb, IDBA, IDKollektiv FROM M2BaKollInfo " _
@@ -295,8 +295,8 @@ Partial Class formVork
             ' A transaction left uncommitted by an error is undone here.
             If bTf IsNot Nothing Then bTf.Rollback()
             ' State 1 is Open. Only the reader connections are closed here.
-            If DBConnection2.State = 1 Then DBConnection2.Close()
-            If DBConnection3.State = 1 Then DBConnection3.Close()
+            If DBConnection2.State = ConnectionState.Open Then DBConnection2.Close()
+            If DBConnection3.State = ConnectionState.Open Then DBConnection3.Close()
         End Try
 
     End Sub

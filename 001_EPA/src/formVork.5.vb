@@ -86,7 +86,7 @@ Partial Public Class formVork
                 ' Exit Sub skips all further loading. The form stays open with empty dropdowns and
                 ' the tab control unchanged.
                 MsgBox("Bitte führen Sie im Menü Verwaltung - Initialisierung die " & vbNewLine & _
-                "     Forstamt- und Waldort-Initialisierung durch!", 64)
+                "     Forstamt- und Waldort-Initialisierung durch!", MsgBoxStyle.Information)
                 Exit Sub
             Else
                 ' The strl* texts are used only on this branch, after readForstamt returned True.
