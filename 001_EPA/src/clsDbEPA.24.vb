@@ -262,7 +262,7 @@ Partial Public Class clsDbEPA
                         ElseIf result.ZuschlagEinheit = 2 Then 'Prozent
                             NewRow.Item("Zuschlag_pz") = .Zuschlag
                         End If
-                        If .KostenartID = 1 Then
+                        If .KostenartID = enuKostenart.Arbeit Then
                             NewRow.Item("Lohnnebenkosten_pz") = IIf(.Lohnnebenkosten_pz = -1, DBNull.Value, .Lohnnebenkosten_pz)
                         End If
 
@@ -270,7 +270,7 @@ Partial Public Class clsDbEPA
                     ' Earned time, earnings and duration need all three: KostenartID 1,
                     ' SeilSorteKlasse False and EinsatzArtId 1. "And" does not short-circuit, so
                     ' all three tests always run.
-                    If .KostenartID = 1 And Not .SeilSorteKlasse And .EinsatzArtId = 1 Then
+                    If .KostenartID = enuKostenart.Arbeit And Not .SeilSorteKlasse And .EinsatzArtId = 1 Then
                         NewRow.Item("VerdienstZeit_h") = IIf(.Verdienstzeit_h = -1, DBNull.Value, .Verdienstzeit_h)
                         NewRow.Item("Verdienst_EUR") = IIf(.Verdienst_EUR = -1, DBNull.Value, .Verdienst_EUR)
                         NewRow.Item("Dauer_h") = IIf(.TADauer_h = -1, DBNull.Value, .TADauer_h)

@@ -196,8 +196,8 @@ Partial Public Class clsM6
           stin = sngVolumen_efm
           ' Holds the rounded piece volume despite its name.
           oResKosten.MittlMDu_cmoR = stin 'Vorgabe Zeit bei stufen-MW, gebe oskosten.
-          oResKosten.KostenartID = 1
-          oKosten.KostenartID = 1
+          oResKosten.KostenartID = enuKostenart.Arbeit
+          oKosten.KostenartID = enuKostenart.Arbeit
           ' Percent surcharges become a factor, e.g. ZuschlagArbeiter_pz 10 plus 5 points from the
           ' tables gives (100 + 10 + 5) * 0.01 = 1.15.
           sngZuschlagFaktor = (100 + oKosten.ZuschlagArbeiter_pz + sngVolumenbusumme_efm) _
@@ -213,8 +213,8 @@ Partial Public Class clsM6
           clsDbEPA.InsertM6ResKosten(oResKosten)
           oResKosten.FlagTaVolumen = False
 
-          oResKosten.KostenartID = 2
-          oKosten.KostenartID = 2
+          oResKosten.KostenartID = enuKostenart.Sach
+          oKosten.KostenartID = enuKostenart.Sach
           sngZuschlagFaktor = (100 + oKosten.ZuschlagMotorsaege_pz + sngVolumengesamt_efm) _
             * 0.01
           sngVolumengesamt_efm = 0
@@ -230,8 +230,8 @@ Partial Public Class clsM6
             SeilKostenteilung(oKosten.KostenLohn, oKosten.KostenSach, _
                               oResKosten.BaumartID, strSQLFilterBegrenzung, _
                               sngFlaAnteilPz, sngVolumenGesamtSumme_Efm, oResKosten)
-            oResKosten.KostenartID = 2  'sachkosten
-            oKosten.KostenartID = 2
+            oResKosten.KostenartID = enuKostenart.Sach  'sachkosten
+            oKosten.KostenartID = enuKostenart.Sach
             SeilMiete(oKosten.MietsatzMaschine_EURpMas, oKosten.ZeitGesamt, _
                       oKosten.KostenSach, oSortiment.BaumartID, strSQLFilterBegrenzung, _
                       sngFlaAnteilPz, oResKosten)      'Seilmiete
@@ -488,8 +488,8 @@ Partial Public Class clsM6
           Dim sngMDurchms As Single = sngVolumen_efm
           oResKosten.MittlMDu_cmoR = sngMDurchms
 
-          oResKosten.KostenartID = 1
-          oKosten.KostenartID = 1
+          oResKosten.KostenartID = enuKostenart.Arbeit
+          oKosten.KostenartID = enuKostenart.Arbeit
 
           '(14.11.08): Zuschlag/Abschlag pro baum "absolut" schlagend INPUT: in Minuten/Baum !
           Dim sngZuschlagser As Single = oKosten.ZuschlagArbeiter_MinproBaum
@@ -503,8 +503,8 @@ Partial Public Class clsM6
 
           clsDbEPA.InsertM6ResKosten(oResKosten)
           oResKosten.FlagTaVolumen = False
-          oResKosten.KostenartID = 2
-          oKosten.KostenartID = 2
+          oResKosten.KostenartID = enuKostenart.Sach
+          oKosten.KostenartID = enuKostenart.Sach
 
           '(14.11.08): pz raus, Zuschlag pro baum "absolut" schlagend! INPUT: in Minuten/Baum !
           sngZuschlagser = oKosten.ZuschlagMotorsaege_MinproBaum
@@ -528,7 +528,7 @@ Partial Public Class clsM6
             SeilKostenteilung(oKosten.KostenLohn, oKosten.KostenSach, _
                               oResKosten.BaumartID, strSQLFilterBegrenzung, sngFlaAnteilPz, _
                               sngVolumenGesamtSumme_Efm, oResKosten)
-            oKosten.KostenartID = 2  'sachkosten
+            oKosten.KostenartID = enuKostenart.Sach  'sachkosten
             'Seilmiete
             SeilMiete(oKosten.MietsatzMaschine_EURpMas, oKosten.ZeitGesamt, oKosten.KostenSach, _
                       oSortiment.BaumartID, strSQLFilterBegrenzung, sngFlaAnteilPz, oResKosten)
@@ -753,8 +753,8 @@ Partial Public Class clsM6
           '(14.11.08): MW Stückvolumenstufe, sonst Differenzen pz mit 3P
           Dim sngMDurchms As Single = sngVolumen_efm
           oResKosten.MittlMDu_cmoR = sngMDurchms
-          oResKosten.KostenartID = 1
-          oKosten.KostenartID = 1
+          oResKosten.KostenartID = enuKostenart.Arbeit
+          oKosten.KostenartID = enuKostenart.Arbeit
 
           '(14.11.08): Zuschlag/Abschlag pro baum "absolut" schlagend INPUT: in Minuten/Baum !
           Dim sngZuschlagser As Single = oKosten.ZuschlagArbeiter_MinproBaum
@@ -769,8 +769,8 @@ Partial Public Class clsM6
           clsDbEPA.InsertM6ResKosten(oResKosten)
 
           oResKosten.FlagTaVolumen = False
-          oResKosten.KostenartID = 2
-          oKosten.KostenartID = 2
+          oResKosten.KostenartID = enuKostenart.Sach
+          oKosten.KostenartID = enuKostenart.Sach
           '(14.11.08): pz raus, Zuschlag pro baum "absolut" schlagend! INPUT: in Minuten/Baum !
           sngZuschlagser = oKosten.ZuschlagMotorsaege_MinproBaum
 
@@ -787,9 +787,9 @@ Partial Public Class clsM6
             SeilKostenteilung(oKosten.KostenLohn, oKosten.KostenSach, _
                               oResKosten.BaumartID, strSQLFilterBegrenzung, sngFlaAnteilPz, _
                               sngVolumenGesamtSumme_Efm, oResKosten)
-            oKosten.KostenartID = 2 'sachkosten i.sortali sortbezogen
+            oKosten.KostenartID = enuKostenart.Sach 'sachkosten i.sortali sortbezogen
             'Seilmiete
-            oResKosten.KostenartID = 2
+            oResKosten.KostenartID = enuKostenart.Sach
             SeilMiete(oKosten.MietsatzMaschine_EURpMas, oKosten.ZeitGesamt, oKosten.KostenSach, _
                       oSortiment.BaumartID, strSQLFilterBegrenzung, sngFlaAnteilPz, oResKosten)      'Seilmiete
           End If

@@ -259,7 +259,7 @@ Partial Public Class clsM6
                     .KostenOrLohn_EURph = sngpzLohnzeit
                     'Arbeitsentgeld
                     .Verdienst_EUR = .KostenOrLohn_EURph * .Verdienstzeit_h
-                    .KostenartID = 1
+                    .KostenartID = enuKostenart.Arbeit
                     If .Verdienst_EUR > 0 Then
                         ' For EinsatzartID 1, wage costs add Lohnnebenkosten: 200 EUR at 60 %
                         ' gives 320 EUR. Otherwise the contractor surcharge applies, for example
@@ -283,7 +283,7 @@ Partial Public Class clsM6
                     End If
 
                     'Werkzeugkosten pf
-                    .KostenartID = 2
+                    .KostenartID = enuKostenart.Sach
                     If oKosten.MotormanuellID = 0 Then
                         .KostenOrLohn_EURph = oKosten.Werkzeug_EURh
                         .Kosten_EUR = .KostenOrLohn_EURph * .Verdienstzeit_h

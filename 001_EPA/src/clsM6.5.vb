@@ -116,7 +116,7 @@ Partial Public Class clsM6
 
                 ' A labour row needs both hours and an hourly wage above zero.
                 If .Verdienstzeit_h > 0 And oKosten.Lohn_EURh > 0 Then
-                    .KostenartID = 1          'Eigener Lohn
+                    .KostenartID = enuKostenart.Arbeit          'Eigener Lohn
                     .KostenOrLohn_EURph = oKosten.Lohn_EURh
                     .Verdienst_EUR = .KostenOrLohn_EURph * .Verdienstzeit_h
 
@@ -141,7 +141,7 @@ Partial Public Class clsM6
                 If oKosten.MotormanuellID = 0 Then
                     ' manuell
                     .KostenOrLohn_EURph = oKosten.Werkzeug_EURh
-                    .KostenartID = 2
+                    .KostenartID = enuKostenart.Sach
 
                     ' In the contractor case Verdienstzeit_h was set to 0 above, so the tool cost
                     ' is 0 and no tool row is written.
@@ -173,7 +173,7 @@ Partial Public Class clsM6
 
                     .VorgabeZeit = locLeistung
                     .KostenOrLohn_EURph = oKosten.MotorsaegeSatz_EURh
-                    .KostenartID = 2
+                    .KostenartID = enuKostenart.Sach
                     .Kosten_EUR = .KostenOrLohn_EURph * locZufktGeneral
 
                     .KostenZeit_h = locZufktGeneral
@@ -187,7 +187,7 @@ Partial Public Class clsM6
                 Else  'Motormanuell, z.B. Bagger,Browning
                     'locLohnnebenkostenproz als Kostenart 2 eintragen'
                     If oKosten.MietsatzMaschine_EURpMas > 0 Then
-                        .KostenartID = 2
+                        .KostenartID = enuKostenart.Sach
                         .KostenOrLohn_EURph = oKosten.MietsatzMaschine_EURpMas
                         .KostenZeit_h = locEinsatzdauer
                         .Kosten_EUR = oKosten.MietsatzMaschine_EURpMas * locEinsatzdauer
@@ -570,7 +570,7 @@ Partial Public Class clsM6
                         If shtZaehler = 1 Then
                             'nur beim  Lohn flagtavolumen =true setzen
                             .FlagTaVolumen = True
-                            .KostenartID = 1 'Lohn
+                            .KostenartID = enuKostenart.Arbeit 'Lohn
                             ' Zero or negative rates, including the -1 marker, write no row.
                             If locLohnkosten > 0 Then
                                 .TabellenZeit_MinpFmRm = locLohnkosten   'Minuten
@@ -591,7 +591,7 @@ Partial Public Class clsM6
                             End If
 
                         Else
-                            .KostenartID = 2
+                            .KostenartID = enuKostenart.Sach
                             If locSachkosten > 0 Then
                                 ' The material row carries no earnings or earned hours.
                                 .Verdienstzeit_h = 0

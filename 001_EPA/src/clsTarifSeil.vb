@@ -368,7 +368,7 @@ Public Class clsTarifSeil
             ' Verdienstzeit
             .Verdienstzeit_h = .KostenZeit_h
 
-            If .KostenartID = 1 Then
+            If .KostenartID = enuKostenart.Arbeit Then
                 ' GeldFaktor is in cents per minute. Multiplying by 60 min/h and dividing by 100
                 ' ct/€ gives the factor 0.6, so 40 ct/min becomes 24 €/h.
                 .KostenOrLohn_EURph = oKosten.GeldFaktorArbeiter_CtMin * 0.6
@@ -384,7 +384,7 @@ Public Class clsTarifSeil
             If flagNkEndAusw Then
                 ' The crew duration, wage limits, overheads and the running totals in oKosten are
                 ' only worked out when flagNkEndAusw is set.
-                If .KostenartID = 1 Then
+                If .KostenartID = enuKostenart.Arbeit Then
                     ' Earning time is the cost time times 100 / Zeitgrad_pz. Example: 20 h at 125
                     ' gives 16 h. A Zeitgrad_pz of 0 makes the Single division yield Infinity or
                     ' NaN rather than raise an error.
@@ -492,7 +492,7 @@ Public Class clsTarifSeil
             ' Verdienstzeit
             .Verdienstzeit_h = .KostenZeit_h
 
-            If .KostenartID = 1 Then
+            If .KostenartID = enuKostenart.Arbeit Then
                 .KostenOrLohn_EURph = oKosten.GeldFaktorArbeiter_CtMin * 0.6
             Else
                 .KostenOrLohn_EURph = oKosten.GeldFaktorMotorsaege_CtMin * 0.6
@@ -501,7 +501,7 @@ Public Class clsTarifSeil
 
             'Lohnnebenkosten auf Basis Verdienstzeit
             If flagNkEndAusw Then
-                If .KostenartID = 1 Then
+                If .KostenartID = enuKostenart.Arbeit Then
                     ' Same scaling as in TarifWIND: cost time × 100 / Zeitgrad_pz, which must not
                     ' be 0.
                     .Verdienstzeit_h = .KostenZeit_h * 100 / oKosten.Zeitgrad_pz
@@ -587,7 +587,7 @@ Public Class clsTarifSeil
             ' Verdienstzeit
             .Verdienstzeit_h = .KostenZeit_h
 
-            If .KostenartID = 1 Then
+            If .KostenartID = enuKostenart.Arbeit Then
                 .KostenOrLohn_EURph = oKosten.GeldFaktorArbeiter_CtMin * 0.6
             Else
                 .KostenOrLohn_EURph = oKosten.GeldFaktorMotorsaege_CtMin * 0.6
@@ -595,7 +595,7 @@ Public Class clsTarifSeil
             .Kosten_EUR = .KostenOrLohn_EURph * .KostenZeit_h
             'Lohnnebenkosten auf Basis Verdienstzeit
             If flagNkEndAusw Then
-                If .KostenartID = 1 Then
+                If .KostenartID = enuKostenart.Arbeit Then
                     ' Earning time is cost time × 100 / Zeitgrad_pz, and a Zeitgrad_pz of 0 gives
                     ' Infinity or NaN.
                     .Verdienstzeit_h = .KostenZeit_h * 100 / oKosten.Zeitgrad_pz
@@ -675,7 +675,7 @@ Public Class clsTarifSeil
             ' Verdienstzeit
             .Verdienstzeit_h = .KostenZeit_h
 
-            If .KostenartID = 1 Then
+            If .KostenartID = enuKostenart.Arbeit Then
                 .KostenOrLohn_EURph = oKosten.GeldFaktorArbeiter_CtMin * 0.6
             Else
                 .KostenOrLohn_EURph = oKosten.GeldFaktorMotorsaege_CtMin * 0.6
@@ -683,7 +683,7 @@ Public Class clsTarifSeil
             .Kosten_EUR = .KostenOrLohn_EURph * .KostenZeit_h
             'Lohnnebenkosten auf Basis Verdienstzeit
             If flagNkEndAusw Then
-                If .KostenartID = 1 Then
+                If .KostenartID = enuKostenart.Arbeit Then
                     ' Cost time × 100 / Zeitgrad_pz, with the same zero case as in the other
                     ' tariffs.
                     .Verdienstzeit_h = .KostenZeit_h * 100 / oKosten.Zeitgrad_pz
