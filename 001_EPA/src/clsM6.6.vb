@@ -212,7 +212,7 @@ Partial Public Class clsM6
             ReDim lngLosNummern(lstM6Lose.Count)
             Dim iLos As Integer = 0
             ' Lot masses apply to types 10 and up, except 30 and any type above 100.
-            If oTeilarbeit.TeilarbeitArtID >= 10 And Not oTeilarbeit.TeilarbeitArtID = 30 And Not oTeilarbeit.TeilarbeitArtID > 100 Then
+            If oTeilarbeit.TeilarbeitArtID >= 10 And Not oTeilarbeit.TeilarbeitArtID = eTeilarbeitArt.Seilkran And Not oTeilarbeit.TeilarbeitArtID > 100 Then
 
                 ' Without a lot list on the task, all lots of the cut are taken. Otherwise only
                 ' task lots that also exist in lstM6Lose are taken.

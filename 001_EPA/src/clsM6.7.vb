@@ -361,7 +361,7 @@ Partial Public Class clsM6
                 sngZeitMS = oThisClass.GetMSZeit_Faellen(iEstTbNr, shtBaumartSort, oESTSchnittstueck.mDmoR)
                 ' Only this table 2 step, and only for TeilarbeitArtID 5, raises worker time; the
                 ' remainder step below is not raised. Example: 12 % gives a factor of 1.12.
-                If iEstTbNr = 2 And oTeilarbeit.TeilarbeitArtID = 5 Then
+                If iEstTbNr = 2 And oTeilarbeit.TeilarbeitArtID = EnumTeilarbeitArt.DstHandVorliefern Then
                     sngZeitArbeiter = (sngZeitArbeiter * (100 + oKosten.ZuschlagSth_pz) * 0.01)
                 End If
 
@@ -516,7 +516,7 @@ Partial Public Class clsM6
             ' Below 5, FlagVolumen and Volumen_EfmoR are cleared after the worker pass, and the
             ' machine pass runs only when there is machine time. From 5 on, both passes run with
             ' the same surcharge and an unchanged ESTResultat, even when sngZeitMS is 0.
-            If oTeilarbeit.TeilarbeitArtID < 5 Then
+            If oTeilarbeit.TeilarbeitArtID < EnumTeilarbeitArt.DstHandVorliefern Then
                 B = 1
                 Call TarifEST(B, sngZuschlagA, sngZeitArbeiter, anz, vol, oTeilarbeit, oKosten, oESTLos, ESTResultat)
                 ESTResultat.FlagVolumen = False

@@ -170,7 +170,7 @@ Public Class clsPlausiM6
                 Dim MLDListe As ArrayList
 
                 Select Case oTeilarbeit.TeilarbeitArtID
-                    Case 1, 2, 5 'EST IS PS
+                    Case eTeilarbeitArt.Fällung, eTeilarbeitArt.Rückung, eTeilarbeitArt.RücknachLagerpolter 'EST IS PS
                         Dim oEST As New clsKosten.EST(oTeilarbeit) 'Deklaration EST-Klasse
                         clsDbEPA.ReadM6TeilarbeitEST(intHiebID, oEST)   'Einlesen der Teilarbeit EST
                         clsDbEPA.ReadM6ZuschlagBaumESTuKSV(intHiebID, oEST)
@@ -211,7 +211,7 @@ Public Class clsPlausiM6
                         arlFehlerListe.AddRange(MLDListe)
                         arlHinweisListe.AddRange(oEST.Teilarbeit.GetHinweisliste)
 
-                    Case 30
+                    Case eTeilarbeitArt.Seilkran
                         'SeilTarif-Liste erzeugen
                         Dim htSeilTarifListe As New System.Collections.Hashtable
                         ' The tariff table is read once and passed to whichever Seil check
@@ -221,7 +221,7 @@ Public Class clsPlausiM6
                         ' TarifIDSeil values outside 10, 20–25, 30–32 and 40–43 get no check and
                         ' add no messages.
                         Select Case oTeilarbeit.TarifIDSeil
-                            Case 10 'Seile Standard 
+                            Case eSeilbahn.Stueckkopplung 'Seile Standard 
                                 Dim oSeilStd As New clsKosten.SeilTarifKSV(oTeilarbeit)
                                 clsDbEPA.ReadM6TeilarbeitSeilKSV(intHiebID, oSeilStd)
 
@@ -276,12 +276,12 @@ Public Class clsPlausiM6
                                     arlFehlerListe.AddRange(oSeilMGV.Teilarbeit.GetFehlerliste)
                                     arlHinweisListe.AddRange(oSeilMGV.Teilarbeit.GetHinweisliste)
 
-                                Case 40, 41, 42, 43 ' Seile WV
+                                Case eSeilbahn.neu, eSeilbahn.neu_StueckKopplung, eSeilbahn.neu_TeillastfaktorKopplung, eSeilbahn.neu_StundenlohnKopplung ' Seile WV
                                     Dim oSeilWV As New clsKosten.SeilTarifWV(oTeilarbeit)
                                     clsDbEPA.ReadM6TeilarbeitSeilWV(intHiebID, oSeilWV)
                                     blfBegrenzungsOK = oSeilWV.CheckSeillinie(htSeilTarifListe, Nachkalkulation)
                                     ' Fehlermeldung: Aufgrund der Daten wurde Laubholz geschlägert, es wird ein Tarif für den Nadelholzeinschlag verrechnet
-                                    If oTeilarbeit.TarifIDSeil = 40 Then
+                                    If oTeilarbeit.TarifIDSeil = eSeilbahn.neu Then
                                         If clsDbEPA.FnGetNbLbCode(oSeilWV.Teilarbeit.BaumartID) = 1 Then
                                             Dim strfehler As String
                                             strfehler = " WV Laubholz-Tarif gewählt für " & clsDbEPA.FnGetBaumartName(oSeilWV.Teilarbeit.BaumartID, clsDbEPA.strSprache)
@@ -425,7 +425,7 @@ Public Class clsPlausiM6
                 'Plausimeldungen zählen, um festzustellen ob neue Meldungen dazugekommen sind
                 intMldInd1 = .Teilarbeit.GetFehlerliste.Count + .Teilarbeit.GetHinweisliste.Count
 
-                If .Teilarbeit.TeilarbeitArtID = 30 Then
+                If .Teilarbeit.TeilarbeitArtID = eTeilarbeitArt.Seilkran Then
 
                     If .Teilarbeit.TarifIDSeil = Nothing Then
                         Dim strFehler As String
@@ -455,7 +455,7 @@ Public Class clsPlausiM6
 
                         If .GeldFaktorArbeiter_CtMin <= 0 Then
                             Select Case .Teilarbeit.TarifIDSeil
-                                Case 10
+                                Case eSeilbahn.Stueckkopplung
                                     .GeldFaktorArbeiter_CtMin = htSeilTarifListe(22)
                                 Case Is > 10
                                     .GeldFaktorArbeiter_CtMin = htSeilTarifListe(21)
@@ -875,7 +875,7 @@ Public Class clsPlausiM6
 
                     If htEStTarifListe.Count <= 0 Then
 
-                        If .Teilarbeit.TeilarbeitArtID < 5 Then 'IS/PS
+                        If .Teilarbeit.TeilarbeitArtID < EnumTeilarbeitArt.DstHandVorliefern Then 'IS/PS
                             If .GeldFaktorArbeiter_CtMin <= 0 Then
                                 .GeldFaktorArbeiter_CtMin = CSng(htEStTarifListe.Item(22))
                             End If
@@ -921,7 +921,7 @@ Public Class clsPlausiM6
                 ' The text depends on the type: below 5 the message reads "Geldfaktoren",
                 ' otherwise "Stundenlohn" or "MS-Entschädigung".
                 If .GeldFaktorArbeiter_CtMin <= 0 Then
-                    If .Teilarbeit.TeilarbeitArtID < 5 Then
+                    If .Teilarbeit.TeilarbeitArtID < EnumTeilarbeitArt.DstHandVorliefern Then
                         strFehlerMLD = "Geldfaktoren Arbeiter = 0"
                     Else
                         strFehlerMLD = "Stundenlohn = 0"
@@ -932,7 +932,7 @@ Public Class clsPlausiM6
                 End If
 
                 If .GeldFaktorMotorsaege_CtMin <= 0 Then
-                    If .Teilarbeit.TeilarbeitArtID < 5 Then
+                    If .Teilarbeit.TeilarbeitArtID < EnumTeilarbeitArt.DstHandVorliefern Then
                         strFehlerMLD = "Geldfaktoren MS = 0"
                     Else
                         strFehlerMLD = "MS-Entschädigung = 0"
