@@ -307,7 +307,7 @@ Module modM3
                 ReDim tptGueteID(2)
                 ReDim sngMass(2)
 				
-                ' ***** leicht gekürzt siehe SDNR040270 - Copy
+                ' ***** leicht gekürzt
 				
                 tptGueteID(0) = myModBa.Guete_1
                 sngMass(0) = myModBa.Laenge_1
@@ -1578,7 +1578,6 @@ Module modM3
             End If
 
             myModBa.XholzLaenge = sngInt
-            'SDNR040270 5.00
             If intZustandBes = 2 Or intZustandBes = 4 Or intZustandBes = 6 Then
                 myModBa.Kronenbruch = True
             Else
