@@ -407,7 +407,6 @@ Partial Public Class clsDbEPA
 
             strSQL = "SELECT Hiebsflaeche_ha FROM M1HiebID WHERE IDHieb = ? "
 
-            ' State 0 is ConnectionState.Closed.
             If cnnDbHieb.State = ConnectionState.Closed Then
                 cnnDbHieb.Open()
             End If

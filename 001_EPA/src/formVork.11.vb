@@ -142,7 +142,6 @@ Partial Public Class formVork
                                 ElseIf readerinner.GetValue(15) = True And i = 0 Then
                                     strmessage = "HINWEIS: Geschätzter Aushieb pro ha aber keine Angabe der Hiebsfläche! " & vbNewLine & "Modellberechnung auf Basis von 1 ha?"
                                     msgbres = MsgBox(strmessage, MsgBoxStyle.YesNo)
-                                    ' 6 is the value of MsgBoxResult.Yes.
                                     If msgbres = MsgBoxResult.Yes Then
                                         strsql = "UPDATE M1HiebID SET Hiebsflaeche_ha = 1   WHERE IDHieb  = " & iHiebID
                                         sqlCommand = New OleDbCommand(strsql, DBConnection3)
