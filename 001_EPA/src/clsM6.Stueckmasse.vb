@@ -85,8 +85,7 @@ Partial Public Class clsM6
             If Not (oTeilarbeit.TeilarbeitArtID = 80 And oTeilarbeit.BegrenzungArtID = 3) And Not oTeilarbeit.TeilarbeitArtID > 100 Then
                 ' The filter begins with " AND ", so the query must append it after a condition of
                 ' its own.
-                Dim strTmpBegrenzung2 As String = " AND M6Modellbaum.SortVol_ohneNvD_EfmoR > 0"
-                Dim strTmpBegrenzung3 As String = strTmpBegrenzung2
+                Dim strTmpBegrenzung3 As String = " AND M6Modellbaum.SortVol_ohneNvD_EfmoR > 0"
                 If strTmpBegrenzung <> String.Empty Then
                     strTmpBegrenzung3 = strTmpBegrenzung3 & " AND " & strTmpBegrenzung
                 End If
@@ -213,7 +212,7 @@ Partial Public Class clsM6
             ReDim lngLosNummern(lstM6Lose.Count)
             Dim iLos As Integer = 0
             ' Lot masses apply to types 10 and up, except 30 and any type above 100.
-            If oTeilarbeit.TeilarbeitArtID >= 10 And Not oTeilarbeit.TeilarbeitArtID = 30 And Not oTeilarbeit.TeilarbeitArtID > 100 Then
+            If oTeilarbeit.TeilarbeitArtID >= 10 And Not oTeilarbeit.TeilarbeitArtID = eTeilarbeitArt.Seilkran And Not oTeilarbeit.TeilarbeitArtID > 100 Then
 
                 ' Without a lot list on the task, all lots of the cut are taken. Otherwise only
                 ' task lots that also exist in lstM6Lose are taken.
