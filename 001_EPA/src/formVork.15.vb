@@ -20,8 +20,8 @@ Partial Public Class formVork
             End If
             ' The key values must follow the order of the primary key columns of M3GueteBHD, or
             ' Rows.Find throws or matches the wrong row.
-            Dim findAuthors As Object() = {inthieb, intBA, intKoll, intBHD}
-            Dim foundRow As DataRow = dsvork.Tables("M3GueteBHD").Rows.Find(findAuthors)
+            Dim objKey As Object() = {inthieb, intBA, intKoll, intBHD}
+            Dim foundRow As DataRow = dsvork.Tables("M3GueteBHD").Rows.Find(objKey)
             If foundRow Is Nothing Then
                 MsgBox("Keine BHD's zur Güte-Qualität gefunden!")
                 ' This switches back to the label display, the same state the form has when no
@@ -140,11 +140,11 @@ Partial Public Class formVork
                 ' i counts from 1 while row indexes start at 0. With three default rows, i takes
                 ' 1, 2 and 3 and reads rows 0, 1 and 2.
                 While i <= dsvork.Tables("Vor3GueteIL").Rows.Count
-                    Dim findAuthors As Object() = {inthieb, intBA, intKoll, dsvork.Tables("Vor3GueteIL").Rows(i - 1) _
+                    Dim objKey As Object() = {inthieb, intBA, intKoll, dsvork.Tables("Vor3GueteIL").Rows(i - 1) _
                       ("IDGuete")}
                     ' The lookup relies on the primary key of M3GueteIL being harvest, species,
                     ' collective and grade, in that order.
-                    Dim foundRow As DataRow = dsvork.Tables("M3GueteIL").Rows.Find(findAuthors)
+                    Dim foundRow As DataRow = dsvork.Tables("M3GueteIL").Rows.Find(objKey)
                     If foundRow Is Nothing Then
                         blnnewGut = True
                         foundRow = dsvork.Tables("M3GueteIL").NewRow()
