@@ -782,7 +782,7 @@ Module modM3
             Dim iZustand As Integer
             Dim iMB As Integer
             Dim igrow As Integer
-            Dim juli As Integer
+            Dim igGueteKoll As Integer
             Dim igGueteDef As Integer
             Dim igrossteGut As Integer
             Dim igGutKoll As Integer
@@ -849,15 +849,15 @@ Module modM3
             Next iMB
 
 
-            For juli = 1 To arlGueteKoll.Count
-                myGueteKoll = CType(arlGueteKoll.Item(juli - 1), stcGueteKoll)
-                arlGuetStaAnteil(juli) = CShort(myGueteKoll.StammAnteil)
-                arlGueteID(juli, 1) = myGueteKoll.Guete_1
-                arlGueteID(juli, 2) = myGueteKoll.Guete_2
-                arlGueteID(juli, 3) = myGueteKoll.Guete_3
-                arlGueteLaenge(juli, 1) = myGueteKoll.Laenge_1
-                arlGueteLaenge(juli, 2) = myGueteKoll.Laenge_2
-            Next juli
+            For igGueteKoll = 1 To arlGueteKoll.Count
+                myGueteKoll = CType(arlGueteKoll.Item(igGueteKoll - 1), stcGueteKoll)
+                arlGuetStaAnteil(igGueteKoll) = CShort(myGueteKoll.StammAnteil)
+                arlGueteID(igGueteKoll, 1) = myGueteKoll.Guete_1
+                arlGueteID(igGueteKoll, 2) = myGueteKoll.Guete_2
+                arlGueteID(igGueteKoll, 3) = myGueteKoll.Guete_3
+                arlGueteLaenge(igGueteKoll, 1) = myGueteKoll.Laenge_1
+                arlGueteLaenge(igGueteKoll, 2) = myGueteKoll.Laenge_2
+            Next igGueteKoll
 
             For igGueteDef = 1 To arlGueteDef.Count
                 myGueteDefs = CType(arlGueteDef.Item(igGueteDef - 1), stcGueteVorgabe)
@@ -1118,7 +1118,7 @@ Module modM3
 			Dim iZustand As Integer
 			Dim iMB As Integer
 			Dim igrow As Integer
-			Dim juli As Integer
+			Dim igGueteKoll As Integer
 			Dim igGueteDef As Integer
 			Dim igrossteGut As Integer
 			Dim igGutKoll As Integer
@@ -1185,16 +1185,16 @@ Module modM3
             Next iMB
 			
 			
-            For juli = 1 To arlGueteKoll.Count
-                myGueteKoll = CType(arlGueteKoll.Item(juli - 1), stcGueteKoll)
+            For igGueteKoll = 1 To arlGueteKoll.Count
+                myGueteKoll = CType(arlGueteKoll.Item(igGueteKoll - 1), stcGueteKoll)
                 ' CShort rounds the share to a whole percent before it is used in any target.
-                arlGuetStaAnteil(juli) = CShort(myGueteKoll.StammAnteil)
-                arlGueteID(juli, 1) = myGueteKoll.Guete_1
-                arlGueteID(juli, 2) = myGueteKoll.Guete_2
-                arlGueteID(juli, 3) = myGueteKoll.Guete_3
-                arlGueteLaenge(juli, 1) = myGueteKoll.Laenge_1
-                arlGueteLaenge(juli, 2) = myGueteKoll.Laenge_2
-            Next juli
+                arlGuetStaAnteil(igGueteKoll) = CShort(myGueteKoll.StammAnteil)
+                arlGueteID(igGueteKoll, 1) = myGueteKoll.Guete_1
+                arlGueteID(igGueteKoll, 2) = myGueteKoll.Guete_2
+                arlGueteID(igGueteKoll, 3) = myGueteKoll.Guete_3
+                arlGueteLaenge(igGueteKoll, 1) = myGueteKoll.Laenge_1
+                arlGueteLaenge(igGueteKoll, 2) = myGueteKoll.Laenge_2
+            Next igGueteKoll
 			
             For igGueteDef = 1 To arlGueteDef.Count
                 myGueteDefs = CType(arlGueteDef.Item(igGueteDef - 1), stcGueteVorgabe)
