@@ -568,7 +568,7 @@ Module modM3
         Dim myGueteILMax As stcGueteIL
         Dim myMB As ModellBaum
 		
-        Dim intIG4AL As Integer
+        Dim intIlAnzahlMax As Integer
         Dim intIlindexMax As Integer
 		
         Dim sngGueteAnzahlM As Single
@@ -584,7 +584,7 @@ Module modM3
 		Try
 			
             ' ZOR ermitteln
-            intIG4AL = 0
+            intIlAnzahlMax = 0
             intIlindexMax = 0
             sngSUAnzGueteDef = 0
             ' zuerst gröste Güteklasse summieren
@@ -596,8 +596,8 @@ Module modM3
                 ' the sum and 100 stems goes to the largest grade.
                 myGueteILDef.Anzahl = CInt(Int((((myBaKo.AnzahlStaemme - myBaKo.AnzahlXLang) * myGueteILDef.StammAnteil) * 0.01) + 0.5))
 				sngSUAnzGueteDef = sngSUAnzGueteDef + myGueteILDef.Anzahl
-                If myGueteILDef.Anzahl > intIG4AL Then
-                    intIG4AL = myGueteILDef.Anzahl
+                If myGueteILDef.Anzahl > intIlAnzahlMax Then
+                    intIlAnzahlMax = myGueteILDef.Anzahl
                     intIlindexMax = i
                 End If
                 arlGueteIL.Insert(i, myGueteILDef)
@@ -776,7 +776,7 @@ Module modM3
             Dim arlDBHEntwicklung() As Single
             Dim arlAnzGuete() As Integer
 
-            Dim IG4AL As Single
+            Dim sngStammAnteilMax As Single
             Dim iGutVonBHD As Integer
             Dim iGutBisBHD As Integer
             Dim iZustand As Integer
@@ -865,7 +865,7 @@ Module modM3
                 sortGueteQual.Add(myGueteDefs.GueteID, myGueteDefs.Qualitaet)
             Next igGueteDef
 
-            IG4AL = 0
+            sngStammAnteilMax = 0
             sngGueteVor = 0
             jAnzGueteDef = 0
 
@@ -876,8 +876,8 @@ Module modM3
                 myGueteKoll.StammzahlNichtEingeteilt = CSng(Int((iSUAnzGueteKoll * myGueteKoll.StammAnteil) * 0.01 + 0.5))
                 sngGueteVor = sngGueteVor + myGueteKoll.StammzahlNichtEingeteilt
 
-                If myGueteKoll.StammAnteil > IG4AL Then
-                    IG4AL = myGueteKoll.StammAnteil
+                If myGueteKoll.StammAnteil > sngStammAnteilMax Then
+                    sngStammAnteilMax = myGueteKoll.StammAnteil
                     iZustand = igrossteGut
                 End If
 
@@ -1112,7 +1112,7 @@ Module modM3
 			Dim arlDBHEntwicklung() As Single
 			Dim arlAnzGuete() As Integer
 
-			Dim IG4AL As Single
+			Dim sngStammAnteilMax As Single
 			Dim iGutVonBHD As Integer
 			Dim iGutBisBHD As Integer
 			Dim iZustand As Integer
@@ -1202,7 +1202,7 @@ Module modM3
                 sortGueteQual.Add(myGueteDefs.GueteID, myGueteDefs.Qualitaet)
             Next igGueteDef
 			
-            IG4AL = 0
+            sngStammAnteilMax = 0
             sngGueteVor = 0
             jAnzGueteDef = 0
 			
@@ -1214,8 +1214,8 @@ Module modM3
             For igrossteGut = 1 To intAnzahlGuteKoll
                 arlAusfall(igrossteGut) = CSng(Int((iSUAnzGueteKoll * arlGuetStaAnteil(igrossteGut)) * 0.01 + 0.5))
                 sngGueteVor = sngGueteVor + arlAusfall(igrossteGut)
-			    If arlGuetStaAnteil(igrossteGut) > IG4AL Then
-				    IG4AL = arlGuetStaAnteil(igrossteGut)
+			    If arlGuetStaAnteil(igrossteGut) > sngStammAnteilMax Then
+				    sngStammAnteilMax = arlGuetStaAnteil(igrossteGut)
                     iZustand = igrossteGut
                 End If
 			    For igrow = iZoI To iZuI
