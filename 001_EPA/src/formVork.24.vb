@@ -224,7 +224,7 @@ Partial Public Class formVork
     ''' </summary>
     Private Function rechnefva(ByVal intrechneinkz As Integer, ByVal inttabpage As Integer) As Boolean
         Dim blnproof As Boolean = True
-        Dim Vk5 As clsM6
+        Dim objM6 As clsM6
 
         Try
             ' inteinkz holds the next step to run. Each passed step raises it by one, so a later
@@ -339,9 +339,9 @@ Partial Public Class formVork
                     ' Step 5 has no check of its own; it builds clsM6 and stores step 6.
                     Case 5
                         showprogress()
-                        Vk5 = New clsM6(True, True)
+                        objM6 = New clsM6(True, True)
                         If Me.Text = "Vorkalkulation" Then
-                            Vk5.StartM6(CInt(ucbHiebID.Value))
+                            objM6.StartM6(CInt(ucbHiebID.Value))
                         End If
                         Call setEinKZ(CInt(ucbHiebID.Value), 6)
                         inteinkz = 6
