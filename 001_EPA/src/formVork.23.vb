@@ -48,7 +48,7 @@ Partial Public Class formVork
             da.MissingSchemaAction = MissingSchemaAction.AddWithKey
             ' The builder generates the insert and update commands used by da.Update, so it is
             ' needed even though the variable is never read.
-            Dim xb As OleDbCommandBuilder = New OleDbCommandBuilder(da)
+            Dim dabuild As OleDbCommandBuilder = New OleDbCommandBuilder(da)
             da.Fill(dsvork, "ErgM5Holzpreise")
 
             Lib_global.strsql = "SELECT IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete, IDZuAb, Abschlag " & _
@@ -59,7 +59,7 @@ Partial Public Class formVork
             daz = New OleDbDataAdapter(Lib_global.strsql, clsDbEPA.DBConnection1)
             daz.SelectCommand.Parameters.AddWithValue("@IDHieb", ucbHiebID.Value)
             daz.MissingSchemaAction = MissingSchemaAction.AddWithKey
-            Dim x5 As OleDbCommandBuilder = New OleDbCommandBuilder(daz)
+            Dim dazbuild As OleDbCommandBuilder = New OleDbCommandBuilder(daz)
             daz.Fill(dsvork, "ZuAbschlag")
 
             ' GueteID IS NULL must be listed explicitly, because NULL <> -1 is not true in SQL and
