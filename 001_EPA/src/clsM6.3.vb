@@ -27,7 +27,7 @@ Partial Public Class clsM6
     Dim zuschlag As clsKosten.SeilTarifWV.WVZuschlagProBaumart
     Dim sngVolumenbusumme_efm As Single
     Dim stin As Single
-    Dim shorg As Short
+    Dim shtTarifNr As Short
     Dim shtEst2 As Short
     Dim strgrenze As String
     Dim sngVolumen_efm As Single
@@ -178,15 +178,15 @@ Partial Public Class clsM6
           ' value. Tariff 42 reads group 121, tariff 43 group 122.
           If shtNbLbCode = 1 And oKosten.TarifID > 41 Then
             If oKosten.TarifID = 42 Then  'Tarif für hochwertig Laubholz
-              shorg = 121
+              shtTarifNr = 121
             ElseIf oKosten.TarifID = 43 Then 'Tarif für Fiche
-              shorg = 122
+              shtTarifNr = 122
             End If
             shtEst2 = clsDbEPA.FnGetBaumartEST2(oSortiment.BaumartID) 'Baumart Est2
             'Zuschlag mit Baumart und 42/43
-            sngVolumenbusumme_efm += clsDbEPA.GetZuschlagWVmitBA(shtNbLbCode, shorg, 1, _
+            sngVolumenbusumme_efm += clsDbEPA.GetZuschlagWVmitBA(shtNbLbCode, shtTarifNr, 1, _
                                                                  shtEst2, shtWVStufe)
-            sngVolumengesamt_efm += clsDbEPA.GetZuschlagWVmitBA(shtNbLbCode, shorg, 2, _
+            sngVolumengesamt_efm += clsDbEPA.GetZuschlagWVmitBA(shtNbLbCode, shtTarifNr, 2, _
                                                                  shtEst2, shtWVStufe)
           End If
 
