@@ -203,22 +203,22 @@ nexti:                  Next
                 If hstSchnittpositionen.ContainsKey(i) Then
                     ' Stückname und verlangte Sortengüte aus Optimierungsauftrag holen
 
-                    Dim sbName As New Text.StringBuilder
+                    Dim sbFilter As New Text.StringBuilder
                     ' The chosen row is looked up by its ID within the current key.
-                    sbName.Append("ID = " & hstSchnittpositionen(i).ToString)
-                    sbName.Append(" and ")
-                    sbName.Append("IDHieb = " & Key.IdHieb.ToString)
-                    sbName.Append(" and ")
-                    sbName.Append("IDBa = " & Key.IdBa.ToString)
-                    sbName.Append(" and ")
-                    sbName.Append("IDKollektiv = " & Key.IdKollektiv.ToString)
-                    Dim name As String
-                    name = sbName.ToString
+                    sbFilter.Append("ID = " & hstSchnittpositionen(i).ToString)
+                    sbFilter.Append(" and ")
+                    sbFilter.Append("IDHieb = " & Key.IdHieb.ToString)
+                    sbFilter.Append(" and ")
+                    sbFilter.Append("IDBa = " & Key.IdBa.ToString)
+                    sbFilter.Append(" and ")
+                    sbFilter.Append("IDKollektiv = " & Key.IdKollektiv.ToString)
+                    Dim strFilter As String
+                    strFilter = sbFilter.ToString
 
                     strSort = "Wert DESC, GueteBisID ASC, DmMin_mm ASC, DzMin_mm ASC"
                     ' Without a row-state argument Select returns only current rows, so an order
                     ' row deleted with its lot is not found here.
-                    foundRows = tblOptiAuftrag.Select(name, strSort)
+                    foundRows = tblOptiAuftrag.Select(strFilter, strSort)
                     If foundRows.Length() <> 0 Then
                         shtLaengeProOpt = Convert.ToInt16(foundRows(0).Item("Laenge_cm"))
                         shtZugabe = Convert.ToInt16(foundRows(0).Item("Zugabe_cm"))
@@ -1029,24 +1029,24 @@ GetGueteAbschnittLoop_Exit:
     Public Function FnGetLosRowAusTable(ByRef tblLos As DataTable, ByRef Key As clsGlobal.stcKeyKollektiv, ByVal shtLosNr As Short) As DataRow
         'beschreibung der lokalen Variablen
         'row() As DataRow: enthält die gefundene Zeile der Datatable
-        'sbName as System.Text.StringBuilder: Zum Bilden des SuchStrings
+        'sbFilter as System.Text.StringBuilder: Zum Bilden des SuchStrings
 
-        Dim strName As String
+        Dim strFilter As String
         Dim row() As DataRow = New DataRow(0) {}
-        Dim sbName As New System.Text.StringBuilder
+        Dim sbFilter As New System.Text.StringBuilder
 
         Try
 
-            sbName.Append("IDHieb = " & Key.IdHieb.ToString)
-            sbName.Append(" and ")
-            sbName.Append("IDBa = " & Key.IdBa.ToString)
-            sbName.Append(" and ")
-            sbName.Append("IDKollektiv = " & Key.IdKollektiv.ToString)
-            sbName.Append(" and ")
-            sbName.Append("IDLosNr = " & shtLosNr.ToString)
-            strName = sbName.ToString
+            sbFilter.Append("IDHieb = " & Key.IdHieb.ToString)
+            sbFilter.Append(" and ")
+            sbFilter.Append("IDBa = " & Key.IdBa.ToString)
+            sbFilter.Append(" and ")
+            sbFilter.Append("IDKollektiv = " & Key.IdKollektiv.ToString)
+            sbFilter.Append(" and ")
+            sbFilter.Append("IDLosNr = " & shtLosNr.ToString)
+            strFilter = sbFilter.ToString
 
-            row = tblLos.Select(strName, Nothing)
+            row = tblLos.Select(strFilter, Nothing)
 
         Catch ex As Exception
             MsgBox("Fehler Routine clsDbEPA.FnGetLosRowAusTable: " & ex.Message)
