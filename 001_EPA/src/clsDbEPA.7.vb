@@ -507,7 +507,7 @@ Partial Public Class clsDbEPA
       Dim strSQL As String
 
       'Handelsklassendefinition
-      Dim stcHundsklassen As clsGlobal.stcHandelsKlassen
+      Dim stcHandelsklasse As clsGlobal.stcHandelsKlassen
 
       cmdM3KlasseHKS = New OleDb.OleDbCommand
 
@@ -544,35 +544,35 @@ Partial Public Class clsDbEPA
 
                ' Resetting gives every field its default, so a NULL column leaves 0 or Nothing
                ' instead of the previous row's value.
-               stcHundsklassen = Nothing
+               stcHandelsklasse = Nothing
 
                'ID-Klasse
                If Not rdrM3KlasseHKS.IsDBNull(0) Then
-                  stcHundsklassen.IDKlasse = rdrM3KlasseHKS.GetInt16(0)
+                  stcHandelsklasse.IDKlasse = rdrM3KlasseHKS.GetInt16(0)
                End If
                'Bezeichnung
                If Not rdrM3KlasseHKS.IsDBNull(1) Then
-                  stcHundsklassen.KlassenName = rdrM3KlasseHKS.GetString(1)
+                  stcHandelsklasse.KlassenName = rdrM3KlasseHKS.GetString(1)
                End If
                'Durchmesser mit Rinde
                If Not rdrM3KlasseHKS.IsDBNull(2) Then
-                  stcHundsklassen.DmMitRinde = rdrM3KlasseHKS.GetBoolean(2)
+                  stcHandelsklasse.DmMitRinde = rdrM3KlasseHKS.GetBoolean(2)
                End If
                'Untere Grenze-Klasse
                If Not rdrM3KlasseHKS.IsDBNull(3) Then
-                  stcHundsklassen.vonDm_cm = rdrM3KlasseHKS.GetInt16(3)
+                  stcHandelsklasse.vonDm_cm = rdrM3KlasseHKS.GetInt16(3)
                End If
                'Obere Grenze-Klasse
                If Not rdrM3KlasseHKS.IsDBNull(4) Then
-                  stcHundsklassen.bisDm_cm = rdrM3KlasseHKS.GetInt16(4)
+                  stcHandelsklasse.bisDm_cm = rdrM3KlasseHKS.GetInt16(4)
                End If
 
                ' Entries are appended, since the caller's list is not cleared; the list must not
                ' be Nothing.
-               arlKlassenHKS.Add(stcHundsklassen)
+               arlKlassenHKS.Add(stcHandelsklasse)
 
                'Strukturzeiger wieder nullen
-               stcHundsklassen = Nothing
+               stcHandelsklasse = Nothing
 
             End While
 
