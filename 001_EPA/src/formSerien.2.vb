@@ -36,7 +36,7 @@ Partial Public Class formSerien
         Dim mBHDBereich, WirtPot_MpsHoch, WirtPot_MpsMittel, WirtPot_MpsNiedrig, Bestockungsfl, AnfallNH, AnfallLH, Anfall, AusholzungNH, AusholzungLH, AntAushiebe, AnteilExploitierbar, EVQualitaet, EVAbstand, Stockumtriebszeit_MPS_Gesamt, Stockumtriebszeit_MPS_Dickung, Stockumtriebszeit_MPS_Läuterung, Stockumtriebszeit_MPS_Durchf, Stockumtriebszeit_MPS_Verj, Stockumtriebszeit_MPS_Nutz, WespenentachungAblMDH_cm, WespenentachungkeinFlecht_ha, AuszeigenAblMDH_cm, AnfallWoche_DH_m3, AnfallWoche_NDH_m3, AnfallWoche_DH_BAT, AnfallWoche_NDH_BAT, AnfallAnteil_STH As Single
         'aa Alpha des anteils wird referenziert in InsertEHBehandlungsTypen
         ' Delete Before Insert all ergebisse eines serienaufrufs fehlen
-        Dim OldAnzBestockNpHhsParMDH As Double, Alpha2 As Integer
+        Dim OldAnzBestockNpHhsParMDH As Double, intTypVariante As Integer
         Dim Zopfdurchmesser_EggerMin, Zopfdurchmesser_EggerMax As Integer
         Dim HMGH As Single
         Dim strsqlobjsum As String
@@ -97,7 +97,7 @@ Partial Public Class formSerien
                 ' scales the same values.
                 rowhilf = clsDbEPA.InsertEHBehandlungsTypen(HiebID)
                 Hiebskennung = clsDbEPA.FnGetHiebskennung(HiebID)
-                alpha2 = clsDbEPA.FnGetEHVariantenTyp(HiebID) 'fn
+                intTypVariante = clsDbEPA.FnGetEHVariantenTyp(HiebID) 'fn
                 Zopfdurchmesser_EggerMax = clsDbEPA.FnGetEHVariantenZopf(HiebID)
                 DuBereich = clsDbEPA.FnGetEHDuBereichHieb(HiebID)
                 mydtGeodaten = clsEPA.GetDataGeoDaten(Serien_ID, Hiebskennung)
@@ -139,7 +139,7 @@ Partial Public Class formSerien
                     ' The column Zopfdurchmesser_cm stores the maximum Egger value for the cut.
                     row("Zopfdurchmesser_cm") = Zopfdurchmesser_EggerMax
                     row("mBHDBereich") = AushiebBHD
-                    row("IDTypVariante") = alpha2
+                    row("IDTypVariante") = intTypVariante
 
                     '//////////////Variablen zum Relativieren und Holen der korrekten Daten aus Ergebnissen////////////////////
                     row("STH_NH_ha") = rowhilf("STH_NH_ha")
@@ -171,13 +171,13 @@ Partial Public Class formSerien
 
                     'Variablen zum Anzeigen
                     ' 12.3.2006 TechPot einfügen nur nutzung asu DH (Dyn) bei 1ab bei allen muss infos aeut STH auch dabei sein
-                    If alpha2 = 1 Then ' dyn only
+                    If intTypVariante = 1 Then ' dyn only
                         row("TechPot_DH_NH") = row("EH_DH_NH_Bestand") + row("RH_DH_NH_Bestand")
                     Else '//// alle hiebe mit STH
                         row("TechPot_DH_NH") = row("EH_DH_NH_Bestand") + row("IH_NH_ha")
                         row("TechPot_DH_NH") = row("EH_DH_NH_Bestand") + row("RH_DH_NH_Bestand") + row("IH_NH_Bestand")
                     End If
-                    If alpha2 = 1 Then 'dyn only
+                    If intTypVariante = 1 Then 'dyn only
                         row("TechPot_DH_LH") = row("EH_DH_LH_Bestand") + row("RH_DH_LH_Bestand")
                     Else 'alle hiebe mit sth
                         row("TechPot_DH_LH") = row("EH_DH_LH_Bestand") + row("IH_LH_ha")
