@@ -350,8 +350,8 @@ Partial Public Class clsM6
         Dim strErr As String = "Menü 6 Arbeitsverfahren; Zeitlohn. "
 
         Dim stckmass As clsStueckmasse
-        Dim verknueft As ArrayList
-        Dim arrLoID As ArrayList
+        Dim arrVolumenVerwertet As ArrayList
+        Dim arrBaumartID As ArrayList
         Dim i As Integer
         Dim arrStueckzahl As ArrayList
         Dim arrStueckmasse As ArrayList
@@ -478,14 +478,14 @@ Partial Public Class clsM6
 
             If Nachkalkulation = True And oKosten.EinheitID = 5 Then
                 'Arbeit motormanuell und nach Bäumen, immer Nachkalkulation
-                verknueft = New ArrayList
-                arrLoID = New ArrayList
-                ' arrLoID and verknueft are read by the same index. verknueft must hold at least
-                ' as many entries as arrLoID.
-                clsDbEPA.GetM6StmNKEinzelBA(oKosten.Teilarbeit.ID, arrLoID, verknueft)
-                For i = 0 To arrLoID.Count - 1
-                    result.TAVolumen_EfmoR = CType(verknueft.Item(i), Single)
-                    result.BaumartID = CType(arrLoID.Item(i), Short)
+                arrVolumenVerwertet = New ArrayList
+                arrBaumartID = New ArrayList
+                ' arrBaumartID and arrVolumenVerwertet are read by the same index.
+                ' arrVolumenVerwertet must hold at least as many entries as arrBaumartID.
+                clsDbEPA.GetM6StmNKEinzelBA(oKosten.Teilarbeit.ID, arrBaumartID, arrVolumenVerwertet)
+                For i = 0 To arrBaumartID.Count - 1
+                    result.TAVolumen_EfmoR = CType(arrVolumenVerwertet.Item(i), Single)
+                    result.BaumartID = CType(arrBaumartID.Item(i), Short)
                     Call KalkulationZeit(oKosten, result, sngFilterVolumen_EFMoR, 0, sngStueckmasse, sngZuschlag_pz)
                 Next
                 Exit Sub
