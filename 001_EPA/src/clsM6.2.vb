@@ -109,10 +109,9 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                 ElseIf Nachkalkulation Then
                 End If
 
-                ' Go by the values, not the names: the first holds the species' total volume and
-                ' the second its mean diameter in cm.
-                Dim mintStueckZahlDerBaumartweise_Stk As Single = oResultZeit.VolumenGesamt_EfmoR
-                Dim mittelstammVolumen_cmh As Single = oResultZeit.MittlMDu_cmoR
+                ' The species' total volume and its mean diameter in cm.
+                Dim sngVolumen_EfmoR As Single = oResultZeit.VolumenGesamt_EfmoR
+                Dim sngMittlD1_cm As Single = oResultZeit.MittlMDu_cmoR
 
                 ' Reset per species. The totals built up below are what SeilKostenteilung and
                 ' SeilMiete split for this species, so they must not carry over from the previous
@@ -127,7 +126,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                 If shtNbLbCode = 1 Then                               '=Nadelholz
 
                     'Nadelholz
-                    Dim shtFmd1 As Short = System.Convert.ToInt16(mittelstammVolumen_cmh)
+                    Dim shtFmd1 As Short = System.Convert.ToInt16(sngMittlD1_cm)
                     ' Conifer diameters below the table minimum are raised silently. Only the
                     ' upper limit produces a hint.
                     If shtFmd1 < oTarif.KSVNdH_MinD1 Then
@@ -174,7 +173,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                     clsTarifSeil.TarifKSV( _
                         mitStart, _
                         mintFaktorZuschlag, _
-                        mintStueckZahlDerBaumartweise_Stk, _
+                        sngVolumen_EfmoR, _
                         oKosten, _
                         oResultZeit)
                     clsDbEPA.InsertM6ResKosten(oResultZeit)
@@ -200,7 +199,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                     clsTarifSeil.TarifKSV( _
                         mitStart, _
                         mintFaktorZuschlag, _
-                        mintStueckZahlDerBaumartweise_Stk, _
+                        sngVolumen_EfmoR, _
                         oKosten, _
                         oResultZeit)
                     clsDbEPA.InsertM6ResKosten(oResultZeit)
@@ -228,7 +227,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         oResultZeit.HKSSorteName = "NV-Derbholz"
                         oResultZeit.SortimentName = "NV-Derbholz:X-Holz"
 
-                        mintStueckZahlDerBaumartweise_Stk = 0
+                        sngVolumen_EfmoR = 0
                         oResultZeit.MittlMDu_cmoR = 0
                         oResultZeit.TabellenZeit_MinpFmRm = oTarif.KSVzeitNadelholzGesundschnitt_MinproBaum
                         oResultZeit.TeilarbeitDefinition = "X-Holz"
@@ -239,7 +238,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         clsTarifSeil.TarifKSV( _
                             mitStart, _
                             mintFaktorZuschlag, _
-                            mintStueckZahlDerBaumartweise_Stk, _
+                            sngVolumen_EfmoR, _
                             oKosten, _
                             oResultZeit)
                         clsDbEPA.InsertM6ResKosten(oResultZeit)
@@ -251,7 +250,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         clsTarifSeil.TarifKSV( _
                             mitStart, _
                             mintFaktorZuschlag, _
-                            mintStueckZahlDerBaumartweise_Stk, _
+                            sngVolumen_EfmoR, _
                             oKosten, _
                             oResultZeit)
                         clsDbEPA.InsertM6ResKosten(oResultZeit)
@@ -271,7 +270,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                     Dim mintFaktorZuschlag As Single = (100 + oKosten.ZuschlagA_pz + ZuschlagB) / 100
 
                     Dim shtFmd1 As Short
-                    shtFmd1 = System.Convert.ToInt16(mittelstammVolumen_cmh)
+                    shtFmd1 = System.Convert.ToInt16(sngMittlD1_cm)
 
                     ' Broadleaf diameters are clamped at both ends. Unlike the conifer branch, the
                     ' clamp runs whether or not hints are on; only the message depends on
@@ -317,7 +316,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         ' The piece count is rounded to whole pieces, but the volume is only
                         ' scaled, not rounded.
                         oResultZeit.Anzahl = Int((intSchnittstueckStueckAnzahl * sngFlaechenanteilFactor) + 0.5)
-                        mintStueckZahlDerBaumartweise_Stk = intSchnittstueckM3OR * sngFlaechenanteilFactor
+                        sngVolumen_EfmoR = intSchnittstueckM3OR * sngFlaechenanteilFactor
                     ElseIf Nachkalkulation Then
                     End If
                     'end -- 2014-09-11
@@ -338,7 +337,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         clsTarifSeil.TarifKSV( _
                            mitStart, _
                            mintFaktorZuschlag, _
-                           mintStueckZahlDerBaumartweise_Stk, _
+                           sngVolumen_EfmoR, _
                            oKosten, _
                            oResultZeit)
                         clsDbEPA.InsertM6ResKosten(oResultZeit)
@@ -361,11 +360,11 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         clsTarifSeil.TarifKSV( _
                            mitStart, _
                            mintFaktorZuschlag, _
-                           mintStueckZahlDerBaumartweise_Stk, _
+                           sngVolumen_EfmoR, _
                            oKosten, _
                            oResultZeit)
                         clsDbEPA.InsertM6ResKosten(oResultZeit)
-                        mintStueckZahlDerBaumartweise_Stk = 0
+                        sngVolumen_EfmoR = 0
                     End If
                     '----- 2014-09-11
                     If Vorkalkulation Then
@@ -378,7 +377,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         clsDbEPA.ReadM6ModellbaumKSV(intHiebID, oBA.BaumartID, mstrKommentar, 2, intSchnittstueckStueckAnzahl, intSchnittstueckM3OR)
 
                         oResultZeit.Anzahl = Int((intSchnittstueckStueckAnzahl * sngFlaechenanteilFactor) + 0.5)
-                        mintStueckZahlDerBaumartweise_Stk = intSchnittstueckM3OR * sngFlaechenanteilFactor
+                        sngVolumen_EfmoR = intSchnittstueckM3OR * sngFlaechenanteilFactor
                     ElseIf Nachkalkulation Then
                     End If
                     'end -- 2014-09-11
@@ -395,7 +394,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         clsTarifSeil.TarifKSV( _
                            mitStart, _
                            mintFaktorZuschlag, _
-                           mintStueckZahlDerBaumartweise_Stk, _
+                           sngVolumen_EfmoR, _
                            oKosten, _
                            oResultZeit)
                         clsDbEPA.InsertM6ResKosten(oResultZeit)
@@ -418,11 +417,11 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         clsTarifSeil.TarifKSV( _
                            mitStart, _
                            mintFaktorZuschlag, _
-                           mintStueckZahlDerBaumartweise_Stk, _
+                           sngVolumen_EfmoR, _
                            oKosten, _
                            oResultZeit)
                         clsDbEPA.InsertM6ResKosten(oResultZeit)
-                        mintStueckZahlDerBaumartweise_Stk = 0
+                        sngVolumen_EfmoR = 0
                     End If
 
                     '------------------------------------------------------------------------
@@ -439,7 +438,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                     ' machine-time row. They use per-piece table times, with the volume passed as
                     ' 0.
                     If oResultZeit.Anzahl > 0 Then
-                        mintStueckZahlDerBaumartweise_Stk = 0
+                        sngVolumen_EfmoR = 0
                         oResultZeit.TabellenZeit_MinpFmRm = oTarif.KSVzeitLaubolzStammholz_MinproStueck
                         oResultZeit.TeilarbeitDefinition = "Sorten STH"
 
@@ -449,7 +448,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         clsTarifSeil.TarifKSV( _
                             mitStart, _
                             mintFaktorZuschlag, _
-                            mintStueckZahlDerBaumartweise_Stk, _
+                            sngVolumen_EfmoR, _
                             oKosten, _
                             oResultZeit)
                         clsDbEPA.InsertM6ResKosten(oResultZeit)
@@ -476,7 +475,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                     End If
 
                     If oResultZeit.Anzahl > 0 Then
-                        mintStueckZahlDerBaumartweise_Stk = 0
+                        sngVolumen_EfmoR = 0
                         oResultZeit.TabellenZeit_MinpFmRm = oTarif.KSVzeitLaubolzKranlängenAbgelängt_MinproStueck
                         oResultZeit.TeilarbeitDefinition = "Sorten K-abg"
 
@@ -486,7 +485,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         clsTarifSeil.TarifKSV( _
                             mitStart, _
                             mintFaktorZuschlag, _
-                            mintStueckZahlDerBaumartweise_Stk, _
+                            sngVolumen_EfmoR, _
                             oKosten, _
                             oResultZeit)
                         clsDbEPA.InsertM6ResKosten(oResultZeit)
@@ -508,7 +507,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                     End If
 
                     If oResultZeit.Anzahl > 0 Then
-                        mintStueckZahlDerBaumartweise_Stk = 0
+                        sngVolumen_EfmoR = 0
                         oResultZeit.TabellenZeit_MinpFmRm = oTarif.KSVzeitLaubolzKranlängenUnvermessen_MinproStueck
                         oResultZeit.TeilarbeitDefinition = "Sorten K-unv"
 
@@ -518,7 +517,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         clsTarifSeil.TarifKSV( _
                             mitStart, _
                             mintFaktorZuschlag, _
-                            mintStueckZahlDerBaumartweise_Stk, _
+                            sngVolumen_EfmoR, _
                             oKosten, _
                             oResultZeit)
 
@@ -540,7 +539,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
 
                     ' The branches reuse this variable for part volumes and zero it. The species
                     ' volume is restored here before it becomes the divisor in SeilKostenteilung.
-                    mintStueckZahlDerBaumartweise_Stk = oResultZeit.VolumenGesamt_EfmoR
+                    sngVolumen_EfmoR = oResultZeit.VolumenGesamt_EfmoR
 
                     oResultZeit.TeilarbeitDefinition = "Fällen/Aufarbeiten"
                     Me.SeilKostenteilung( _
@@ -549,7 +548,7 @@ ReStart:    'Mehrfachbaumarten Resultat löschen
                         oBA.BaumartID, _
                         mstrKommentar, _
                         sngFlaechenanteilFactor, _
-                        mintStueckZahlDerBaumartweise_Stk, _
+                        sngVolumen_EfmoR, _
                         oResultZeit)
 
                     oResultZeit.KostenartID = enuKostenart.Sach
