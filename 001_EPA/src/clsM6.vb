@@ -74,9 +74,9 @@ Partial Public Class clsM6
         Get
             Return flagNachkalkulation
         End Get
-        Set(ByVal strValue As Boolean)
-            flagNachkalkulation = strValue
-            flagVorkalkulation = Not strValue
+        Set(ByVal Value As Boolean)
+            flagNachkalkulation = Value
+            flagVorkalkulation = Not Value
         End Set
     End Property
 
@@ -99,9 +99,9 @@ Partial Public Class clsM6
         Get
             Return flagVorkalkulation
         End Get
-        Set(ByVal strValue As Boolean)
-            flagVorkalkulation = strValue
-            flagNachkalkulation = Not strValue
+        Set(ByVal Value As Boolean)
+            flagVorkalkulation = Value
+            flagNachkalkulation = Not Value
         End Set
     End Property
 
