@@ -618,12 +618,12 @@ Public Class formStammEPA
     End Sub
 
     Private Sub dgvEHDef_RowValidating(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgvEHDef.RowValidating
-        Dim dtCell As DataGridViewCell
+        Dim dgvCell As DataGridViewCell
 
         ' Only cells validated while in edit mode can carry ErrorText. Cells the user never
         ' entered, such as blanks in a new row, do not stop the row here.
-        For Each dtCell In Me.dgvEHDef.Rows(e.RowIndex).Cells
-            If Not String.IsNullOrEmpty(dtCell.ErrorText) Then
+        For Each dgvCell In Me.dgvEHDef.Rows(e.RowIndex).Cells
+            If Not String.IsNullOrEmpty(dgvCell.ErrorText) Then
                 Me.dgvEHDef.Rows(e.RowIndex).ErrorText = "Diese Zeile hat noch nicht korrigierte Fehler"
                 ' Cancelling keeps the focus in this row until every cell error is cleared.
                 ' CellValidating never cancels; it only marks the cell, and this check enforces
