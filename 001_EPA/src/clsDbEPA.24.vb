@@ -108,7 +108,7 @@ Partial Public Class clsDbEPA
     ''' </summary>
     Public Shared Function GetM6Teilarbeit(ByVal intHiebID As Integer, _
                              ByVal shtTeilarbeit As Short) As clsTeilarbeit
-        Dim strGetM6Teilarbeit As clsTeilarbeit = Nothing
+        Dim objTeilarbeit As clsTeilarbeit = Nothing
 
         Dim strSQLTeilarbeitString As String
         Dim Reader As OleDb.OleDbDataReader = Nothing
@@ -139,8 +139,8 @@ Partial Public Class clsDbEPA
             ' a column is not Int16, the object comes back with only the fields before it set.
             If Reader.HasRows Then
                 Reader.Read()
-                strGetM6Teilarbeit = New clsTeilarbeit()
-                With strGetM6Teilarbeit
+                objTeilarbeit = New clsTeilarbeit()
+                With objTeilarbeit
                     ' NULL columns leave the clsTeilarbeit field at its initial value.
                     If Not Reader.IsDBNull(0) Then .ID = Reader.GetInt16(0)
                     If Not Reader.IsDBNull(1) Then .TeilarbeitArtID = Reader.GetInt16(1)
@@ -170,7 +170,7 @@ Partial Public Class clsDbEPA
             If Not Command Is Nothing Then Command = Nothing
         End Try
 
-        GetM6Teilarbeit = strGetM6Teilarbeit
+        GetM6Teilarbeit = objTeilarbeit
     End Function
 
 
