@@ -273,7 +273,7 @@ Partial Public Class clsDbEPA
             'prüfen, ob die SQL Daten geliefert hat
             If sqlDRTable.HasRows Then
 
-                Dim strShtAbschnittEST As clsGlobal.stcESTResSortenstueck
+                Dim oSchnittstueck As clsGlobal.stcESTResSortenstueck
                 'Daten sind da
                 'Verarbeitung des Readers beginnen
                 'von mir daher auf .NET Stil umgestellt
@@ -281,25 +281,25 @@ Partial Public Class clsDbEPA
                     ' The aggregate gives a single row, so this loop runs once. A struct is added
                     ' only when the piece count is above 0, so no match leaves the list unchanged.
                     ' The caller's list is appended to, not cleared, and must not be Nothing.
-                    strShtAbschnittEST = New clsGlobal.stcESTResSortenstueck
-                    If Not sqlDRTable.IsDBNull(0) Then strShtAbschnittEST.SumAnzahl = CSng(sqlDRTable.GetValue(0))
-                    If Not sqlDRTable.IsDBNull(1) Then strShtAbschnittEST.mDmoR = CSng(sqlDRTable.GetValue(1))
-                    If Not sqlDRTable.IsDBNull(2) Then strShtAbschnittEST.mLaenge = CSng(sqlDRTable.GetValue(2))
-                    If Not sqlDRTable.IsDBNull(3) Then strShtAbschnittEST.SumVolumen = CSng(sqlDRTable.GetValue(3))
+                    oSchnittstueck = New clsGlobal.stcESTResSortenstueck
+                    If Not sqlDRTable.IsDBNull(0) Then oSchnittstueck.SumAnzahl = CSng(sqlDRTable.GetValue(0))
+                    If Not sqlDRTable.IsDBNull(1) Then oSchnittstueck.mDmoR = CSng(sqlDRTable.GetValue(1))
+                    If Not sqlDRTable.IsDBNull(2) Then oSchnittstueck.mLaenge = CSng(sqlDRTable.GetValue(2))
+                    If Not sqlDRTable.IsDBNull(3) Then oSchnittstueck.SumVolumen = CSng(sqlDRTable.GetValue(3))
 
                     'Längen und DMO mitteln, anschliessend hinzufügen
-                    If strShtAbschnittEST.SumAnzahl > 0 Then
+                    If oSchnittstueck.SumAnzahl > 0 Then
                         'Eingabelängen mitteln
-                        strShtAbschnittEST.mDmoR = Int(strShtAbschnittEST.mDmoR / strShtAbschnittEST.SumAnzahl + 0.5)
+                        oSchnittstueck.mDmoR = Int(oSchnittstueck.mDmoR / oSchnittstueck.SumAnzahl + 0.5)
                         ' The length is averaged without rounding, unlike the diameter. Example:
                         ' SumLaenge 84 over 20 pieces gives 4.2.
-                        strShtAbschnittEST.mLaenge = strShtAbschnittEST.mLaenge / strShtAbschnittEST.SumAnzahl
+                        oSchnittstueck.mLaenge = oSchnittstueck.mLaenge / oSchnittstueck.SumAnzahl
 
                         'jeden Datensatz zu der Arrayliste zufügen
-                        arlSchnittstueckListeEST.Add(strShtAbschnittEST)
+                        arlSchnittstueckListeEST.Add(oSchnittstueck)
 
                         'Variablen freigeben bzw. löschen
-                        strShtAbschnittEST = New clsGlobal.stcESTResSortenstueck
+                        oSchnittstueck = New clsGlobal.stcESTResSortenstueck
                     End If
                 End While
 
@@ -601,24 +601,24 @@ Partial Public Class clsDbEPA
             'prüfen, ob die SQL Daten geliefert hat
             If sqlDRTable.HasRows Then
 
-                Dim strShtAbschnittEST As clsGlobal.stcESTResSortenstueck
+                Dim oSchnittstueck As clsGlobal.stcESTResSortenstueck
                 'Daten sind da
                 'Verarbeitung des Readers beginnen
                 'von mir daher auf .NET Stil umgestellt
                 While sqlDRTable.Read()
-                    strShtAbschnittEST = New clsGlobal.stcESTResSortenstueck
+                    oSchnittstueck = New clsGlobal.stcESTResSortenstueck
                     ' GetInt16 does not convert. Lage must be a 16-bit integer column, or an
                     ' InvalidCastException stops the loop and leaves the list partly filled.
                     ' Unlike the other readers, entries with a count of 0 are added too.
-                    If Not sqlDRTable.IsDBNull(0) Then strShtAbschnittEST.Lage = sqlDRTable.GetInt16(0)
-                    If Not sqlDRTable.IsDBNull(1) Then strShtAbschnittEST.SumAnzahl = CSng(sqlDRTable.GetValue(1))
-                    If Not sqlDRTable.IsDBNull(2) Then strShtAbschnittEST.SumVolumen = CSng(sqlDRTable.GetValue(2))
+                    If Not sqlDRTable.IsDBNull(0) Then oSchnittstueck.Lage = sqlDRTable.GetInt16(0)
+                    If Not sqlDRTable.IsDBNull(1) Then oSchnittstueck.SumAnzahl = CSng(sqlDRTable.GetValue(1))
+                    If Not sqlDRTable.IsDBNull(2) Then oSchnittstueck.SumVolumen = CSng(sqlDRTable.GetValue(2))
 
                     'jeden Datensatz/try Fkt. zu der Arrayliste zufügen
-                    arlSchnittstueckListeEST.Add(strShtAbschnittEST)
+                    arlSchnittstueckListeEST.Add(oSchnittstueck)
 
                     'Variablen freigeben bzw. löschen
-                    strShtAbschnittEST = New clsGlobal.stcESTResSortenstueck
+                    oSchnittstueck = New clsGlobal.stcESTResSortenstueck
 
                 End While
 
