@@ -17,8 +17,8 @@ Partial Public Class clsM6
     ' One result object is reused for every species and both cost rows. Each insert writes its
     ' current state, so any field not set again keeps the value from the previous row.
     Dim oResKosten As New clsKosten.clsResultatKostZeitDetail(True)
-    Dim dtstoer As String
-    Dim dtstoer1 As String
+    Dim strStoer As String
+    Dim strStoer1 As String
     Dim titel = "Menü 6 Arbeitsverfahren; Seillinie WV. "
     Dim bolZeitGefaehrt As Boolean = True  'erste Berechnung: Zeiten akzeptieren !
     Dim bolRepeatSeilkostenberechnung As Boolean = True
@@ -138,18 +138,18 @@ Partial Public Class clsM6
             ' The notice is only built on the first pass, so a second Nachkalkulation pass does
             ' not ask again.
             If bolRepeatSeilkostenberechnung Then
-              dtstoer = "Es wird mit den Vorgabezeiten aus Stückvolumenstufe " & strgrenze & " Efm gerechnet" & vbCrLf
-              dtstoer = dtstoer & "(eventuell über Zu-/Abschlag anpassen)."
+              strStoer = "Es wird mit den Vorgabezeiten aus Stückvolumenstufe " & strgrenze & " Efm gerechnet" & vbCrLf
+              strStoer = strStoer & "(eventuell über Zu-/Abschlag anpassen)."
               If MitBenutzerDialog Then
-                dtstoer1 = dtstoer & " Weiter ? " & vbCrLf
+                strStoer1 = strStoer & " Weiter ? " & vbCrLf
                 Dim icc As DialogResult =
-                  MessageBox.Show(dtstoer1, titel, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                  MessageBox.Show(strStoer1, titel, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 ' No ends the whole method. Rows already inserted for earlier species stay
                 ' inserted.
                 If icc = DialogResult.No Then Exit Sub
               End If
               ' Without a dialog the notice is still recorded on the Teilarbeit.
-              oKosten.Teilarbeit.HinweisHinzufügen(strTeilarbeitName & vbCrLf & dtstoer)
+              oKosten.Teilarbeit.HinweisHinzufügen(strTeilarbeitName & vbCrLf & strStoer)
             End If
           End If
           
@@ -278,10 +278,10 @@ Partial Public Class clsM6
     Dim oTarif As New clsTarifSeil
     Dim oResKosten As New clsKosten.clsResultatKostZeitDetail(True)
 
-    Dim dtfehler As String = String.Empty
-    Dim dtstoer As String = String.Empty
+    Dim strFehler As String = String.Empty
+    Dim strStoer As String = String.Empty
     Dim titel = "Menü 6 Arbeitsverfahren; Seillinie MGV. "
-    Dim dtstoer1 As String = String.Empty
+    Dim strStoer1 As String = String.Empty
 
     Dim bolRepeatSeilkostenberechnung As Boolean = True
     Dim bolZeitGefaehrt As Boolean = True  'erste Berechnung: Zeiten akzeptieren !
@@ -400,13 +400,13 @@ Partial Public Class clsM6
                 ' Any other tariff stops the method for all remaining species. Rows already
                 ' inserted remain, and the error is recorded on the Teilarbeit with or without a
                 ' dialog.
-                dtfehler = "Abbruch: Diese SeiltarifNr (" & oKosten.TarifID.ToString & " ) gilt es nur für Laubholz ! " & _
+                strFehler = "Abbruch: Diese SeiltarifNr (" & oKosten.TarifID.ToString & " ) gilt es nur für Laubholz ! " & _
                            "(hier:" & oKosten.Teilarbeit.BaumartID.ToString & " )"
                 If MitBenutzerDialog Then
-                  MessageBox.Show(dtfehler, titel)
-                  oKosten.Teilarbeit.FehlerHinzufügen(dtfehler)
+                  MessageBox.Show(strFehler, titel)
+                  oKosten.Teilarbeit.FehlerHinzufügen(strFehler)
                 Else
-                  oKosten.Teilarbeit.FehlerHinzufügen(dtfehler)
+                  oKosten.Teilarbeit.FehlerHinzufügen(strFehler)
                 End If
                 Exit Sub
             End Select
@@ -427,9 +427,9 @@ Partial Public Class clsM6
               strgrenze = sngMinVon.ToString & " bis " & sngMinBis.ToString
             End If
             If bolRepeatSeilkostenberechnung Then
-              dtstoer = "Es wird mit den Vorgabezeiten aus Stückvolumenstufe " & strgrenze & " Efm gerechnet" & vbCrLf
-              dtstoer = dtstoer & "(eventuell über Zu-/Abschlag anpassen)."
-              dtstoer = dtstoer & " Weiter ? " & vbCrLf
+              strStoer = "Es wird mit den Vorgabezeiten aus Stückvolumenstufe " & strgrenze & " Efm gerechnet" & vbCrLf
+              strStoer = strStoer & "(eventuell über Zu-/Abschlag anpassen)."
+              strStoer = strStoer & " Weiter ? " & vbCrLf
             End If
 
           End If 'Vorgaben
@@ -458,27 +458,27 @@ Partial Public Class clsM6
             'Hinweis 2:
             If bolRepeatSeilkostenberechnung Then
               strgrenze = sngGrenzeVon.ToString & " bis " & sngGrenzeBis.ToString
-              dtstoer = "Es wird mit den Vorgabezeiten aus Stückvolumenstufe " & strgrenze & " Efm gerechnet" & vbCrLf
-              dtstoer = dtstoer & "(eventuell über Zu-/Abschlag anpassen)."
-              dtstoer = dtstoer & vbCrLf & "Weiter ?"
+              strStoer = "Es wird mit den Vorgabezeiten aus Stückvolumenstufe " & strgrenze & " Efm gerechnet" & vbCrLf
+              strStoer = strStoer & "(eventuell über Zu-/Abschlag anpassen)."
+              strStoer = strStoer & vbCrLf & "Weiter ?"
             End If
           End If
 
           ' The notice adds the species and volume. No ends the method; Yes, or no dialog at all,
           ' records it as a hint.
-          If dtstoer <> String.Empty Then
-            dtstoer1 = strTeilarbeitName & vbCrLf & oResKosten.BaumartName & " Stückvolumen " &
+          If strStoer <> String.Empty Then
+            strStoer1 = strTeilarbeitName & vbCrLf & oResKosten.BaumartName & " Stückvolumen " &
                       sngVolumen_efm.ToString & " Efm außerhalb des Tarifs" & vbCrLf
-            dtstoer1 = dtstoer1 & dtstoer
-            dtstoer = String.Empty
+            strStoer1 = strStoer1 & strStoer
+            strStoer = String.Empty
             If MitBenutzerDialog Then
-              Select Case MessageBox.Show(dtstoer1, titel, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+              Select Case MessageBox.Show(strStoer1, titel, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 Case DialogResult.Yes
                 Case DialogResult.No
                   Exit Sub
               End Select
             End If
-            oKosten.Teilarbeit.HinweisHinzufügen(strTeilarbeitName & vbCrLf & dtstoer1)
+            oKosten.Teilarbeit.HinweisHinzufügen(strTeilarbeitName & vbCrLf & strStoer1)
           End If
 
           oResKosten.FlagTaVolumen = True    'Resultat nach Volumen!
@@ -572,9 +572,9 @@ Partial Public Class clsM6
     'Vorgabe: Rückung Volumen
 
     Dim oResKosten As New clsKosten.clsResultatKostZeitDetail(True)
-    Dim dtstoer As String = String.Empty
+    Dim strStoer As String = String.Empty
     Dim titel = "Menü 6 Arbeitsverfahren; Seillinie WIND. "
-    Dim dtstoer1 As String = String.Empty
+    Dim strStoer1 As String = String.Empty
 
     Dim bolRepeatSeilkostenberechnung As Boolean = True
     Dim bolZeitGefaehrt As Boolean = True  'erste Berechnung: Zeiten akzeptieren !
@@ -701,9 +701,9 @@ Partial Public Class clsM6
           End If
           'Hinweis 1, wird in jedem Fall gezeigt:
           If bolRepeatSeilkostenberechnung Then
-            dtstoer = "Es wird mit den Vorgabezeiten aus Stückvolumenstufe " & strgrenze & " Efm gerechnet" & vbCrLf
-            dtstoer = dtstoer & "(eventuell über Zu-/Abschlag anpassen)."
-            dtstoer = dtstoer & vbCrLf & "Weiter ?"
+            strStoer = "Es wird mit den Vorgabezeiten aus Stückvolumenstufe " & strgrenze & " Efm gerechnet" & vbCrLf
+            strStoer = strStoer & "(eventuell über Zu-/Abschlag anpassen)."
+            strStoer = strStoer & vbCrLf & "Weiter ?"
           End If
 
           ' First a single lookup by step. The full list is read only when that time is zero, for
@@ -727,25 +727,25 @@ Partial Public Class clsM6
             strgrenze = intGrenzeVon.ToString & " bis " & intGrenzeBis.ToString
             'Hinweis 2:
             If bolRepeatSeilkostenberechnung Then
-              dtstoer = "Es wird mit den Vorgabezeiten aus Stückvolumenstufe " & strgrenze & " Efm gerechnet" & vbCrLf
-              dtstoer = dtstoer & "(eventuell über Zu-/Abschlag anpassen)."
-              dtstoer = dtstoer & vbCrLf & "Weiter ?"
+              strStoer = "Es wird mit den Vorgabezeiten aus Stückvolumenstufe " & strgrenze & " Efm gerechnet" & vbCrLf
+              strStoer = strStoer & "(eventuell über Zu-/Abschlag anpassen)."
+              strStoer = strStoer & vbCrLf & "Weiter ?"
             End If
           End If
 
-          If dtstoer <> String.Empty Then
-            dtstoer1 = strTeilarbeitName & vbCrLf & oResKosten.BaumartName & " Stückvolumen " &
+          If strStoer <> String.Empty Then
+            strStoer1 = strTeilarbeitName & vbCrLf & oResKosten.BaumartName & " Stückvolumen " &
                         sngVolumen_efm.ToString & " Efm außerhalb des Tarifs" & vbCrLf
-            dtstoer1 = dtstoer1 & dtstoer
-            dtstoer = String.Empty
+            strStoer1 = strStoer1 & strStoer
+            strStoer = String.Empty
             If MitBenutzerDialog Then
-              Select Case MessageBox.Show(dtstoer1, titel, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+              Select Case MessageBox.Show(strStoer1, titel, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 Case DialogResult.Yes
                 Case DialogResult.No
                   Exit Sub
               End Select
             End If
-            oKosten.Teilarbeit.HinweisHinzufügen(strTeilarbeitName & vbCrLf & dtstoer1)
+            oKosten.Teilarbeit.HinweisHinzufügen(strTeilarbeitName & vbCrLf & strStoer1)
           End If
 
 
