@@ -11,7 +11,7 @@ Partial Public Class clsDbEPA
         Dim intRowCnt As Integer
         Dim stcSortiment As clsGlobal.stcSortiment
         Dim strCommand As String
-        Dim daSchnittstueck As DataSet
+        Dim dsSchnittstueck As DataSet
         Dim cmdSchnittstueck As OleDb.OleDbCommand
         Dim dapSchnittstueck As OleDb.OleDbDataAdapter
         Dim cmbSchnittstfck As OleDb.OleDbCommandBuilder
@@ -31,12 +31,12 @@ Partial Public Class clsDbEPA
             cmdSchnittstueck = New OleDb.OleDbCommand(strCommand, clsGlobal.cnnDbWork)
             dapSchnittstueck = New OleDb.OleDbDataAdapter(cmdSchnittstueck)
 
-            daSchnittstueck = New DataSet
+            dsSchnittstueck = New DataSet
             ' If the connection is not open at this point, nothing is written and no message
             ' appears.
             If clsGlobal.cnnDbWork.State = ConnectionState.Open Then
-                daSchnittstueck.Clear()
-                dapSchnittstueck.Fill(daSchnittstueck, "M4Schnittstueck")
+                dsSchnittstueck.Clear()
+                dapSchnittstueck.Fill(dsSchnittstueck, "M4Schnittstueck")
                 ' The builder must exist before Update; it supplies the INSERT command that Update
                 ' uses for the added rows.
                 cmbSchnittstfck = New OleDb.OleDbCommandBuilder(dapSchnittstueck)
@@ -44,7 +44,7 @@ Partial Public Class clsDbEPA
                 For intRowCnt = 0 To arlSchnittstueck.Count - 1
                     stcSortiment = CType(arlSchnittstueck.Item(intRowCnt), clsGlobal.stcSortiment)
 
-                    datNewRow = daSchnittstueck.Tables("M4Schnittstueck").NewRow()
+                    datNewRow = dsSchnittstueck.Tables("M4Schnittstueck").NewRow()
                     datNewRow.Item("IDHieb") = stcSortiment.IdHieb
                     datNewRow.Item("IDBa") = stcSortiment.IdBa
                     datNewRow.Item("IDKollektiv") = stcSortiment.IdKollektiv
@@ -77,16 +77,16 @@ Partial Public Class clsDbEPA
                     datNewRow.Item("BaumSL") = stcSortiment.BaumSL_m
                     datNewRow.Item("BaumHoeheZopf") = stcSortiment.BaumHoeheZopf_m
                     datNewRow.Item("BaumHoeheDgren") = stcSortiment.BaumHoeheDgren_m
-                    daSchnittstueck.Tables("M4Schnittstueck").Rows.Add(datNewRow)
+                    dsSchnittstueck.Tables("M4Schnittstueck").Rows.Add(datNewRow)
                 Next
                 ' No transaction is used. Update sends one INSERT per row, and if one fails, the
                 ' rows sent before it stay in the table while the rest are not written.
-                dapSchnittstueck.Update(daSchnittstueck, "M4Schnittstueck")
+                dapSchnittstueck.Update(dsSchnittstueck, "M4Schnittstueck")
                 cmbSchnittstfck = Nothing
             End If
             dapSchnittstueck = Nothing
             cmdSchnittstueck = Nothing
-            daSchnittstueck = Nothing
+            dsSchnittstueck = Nothing
         Catch ex As Exception
             Dim strMsg As String
             strMsg = "Fehler: clsDbEPA.InsertWorkM4Schnittstueck: " & ex.Message
@@ -103,7 +103,7 @@ Partial Public Class clsDbEPA
                                                     ByVal oTeilarbeit As clsTeilarbeit)
 
         Dim strCommand As String
-        Dim daResKosten As DataSet
+        Dim dsResKosten As DataSet
         Dim cmdResKosten As OleDb.OleDbCommand
         Dim dapResKosten As OleDb.OleDbDataAdapter
         Dim cmdBResKosten As OleDb.OleDbCommandBuilder
@@ -118,15 +118,15 @@ Partial Public Class clsDbEPA
             cmdResKosten = New OleDb.OleDbCommand(strCommand, clsGlobal.cnnDbWork)
             dapResKosten = New OleDb.OleDbDataAdapter(cmdResKosten)
 
-            daResKosten = New DataSet
+            dsResKosten = New DataSet
             If clsGlobal.cnnDbWork.State = ConnectionState.Open Then
-                daResKosten.Clear()
+                dsResKosten.Clear()
                 ' Same pattern as the other insert methods: the fill only supplies the columns and
                 ' the INSERT; exactly one row is added per call.
-                dapResKosten.Fill(daResKosten, "M6ResKosten")
+                dapResKosten.Fill(dsResKosten, "M6ResKosten")
                 cmdBResKosten = New OleDb.OleDbCommandBuilder(dapResKosten)
 
-                datNewRow = daResKosten.Tables("M6ResKosten").NewRow()
+                datNewRow = dsResKosten.Tables("M6ResKosten").NewRow()
                 With oTeilarbeit
                     datNewRow.Item("IDTeilarbeit") = .ID
                     datNewRow.Item("TeilarbeitArtID") = .TeilarbeitArtID
@@ -190,13 +190,13 @@ Partial Public Class clsDbEPA
                 If oESTResultat.BezugName <> String.Empty Then
                     datNewRow.Item("BezugName") = oESTResultat.BezugName
                 End If
-                daResKosten.Tables("M6ResKosten").Rows.Add(datNewRow)
-                dapResKosten.Update(daResKosten, "M6ResKosten")
+                dsResKosten.Tables("M6ResKosten").Rows.Add(datNewRow)
+                dapResKosten.Update(dsResKosten, "M6ResKosten")
                 cmdBResKosten = Nothing
             End If
             dapResKosten = Nothing
             cmdResKosten = Nothing
-            daResKosten = Nothing
+            dsResKosten = Nothing
         Catch ex As Exception
             Dim strMsg As String
             strMsg = "Fehler: clsDbEPA.InsertWorkM6ResKostenEST: " & ex.Message
@@ -220,7 +220,7 @@ Partial Public Class clsDbEPA
         Dim intModRow As Integer
         Dim sngBHD As Single
         Dim strCommand As String
-        Dim daModellbaum As DataSet
+        Dim dsModellbaum As DataSet
         Dim cmdModellbaum As OleDb.OleDbCommand
         Dim dapModellbaum As OleDb.OleDbDataAdapter
         Dim cmbModellbaum As OleDb.OleDbCommandBuilder
@@ -241,10 +241,10 @@ Partial Public Class clsDbEPA
             cmdModellbaum = New OleDb.OleDbCommand(strCommand, clsGlobal.cnnDbWork)
             dapModellbaum = New OleDb.OleDbDataAdapter(cmdModellbaum)
 
-            daModellbaum = New DataSet
+            dsModellbaum = New DataSet
             If clsGlobal.cnnDbWork.State = ConnectionState.Open Then
-                daModellbaum.Clear()
-                dapModellbaum.Fill(daModellbaum, "M2ModellBaum")
+                dsModellbaum.Clear()
+                dapModellbaum.Fill(dsModellbaum, "M2ModellBaum")
                 ' The builder derives the INSERT from the SELECT above and must exist before
                 ' Update.
                 cmbModellbaum = New OleDb.OleDbCommandBuilder(dapModellbaum)
@@ -252,7 +252,7 @@ Partial Public Class clsDbEPA
                 For intModRow = 0 To arlModell.Count - 1
                     Modell = CType(arlModell.Item(intModRow), clsGlobal.ModellBaum)
 
-                    datNewRow = daModellbaum.Tables("M2ModellBaum").NewRow()
+                    datNewRow = dsModellbaum.Tables("M2ModellBaum").NewRow()
                     ' Ids follow AnzModellbaum and count every list entry, so skipped trees leave
                     ' gaps: with AnzModellbaum 10 and the second of three trees at Anzahl 0, the
                     ' saved Ids are 11 and 13.
@@ -281,14 +281,14 @@ Partial Public Class clsDbEPA
                     If shtBHDmin > sngBHD Then shtBHDmin = CShort(sngBHD)
 
                     ' Trees with Anzahl 0 or less are not written.
-                    If Modell.Anzahl > 0 Then daModellbaum.Tables("M2ModellBaum").Rows.Add(datNewRow)
+                    If Modell.Anzahl > 0 Then dsModellbaum.Tables("M2ModellBaum").Rows.Add(datNewRow)
                 Next
-                dapModellbaum.Update(daModellbaum, "M2ModellBaum")
+                dapModellbaum.Update(dsModellbaum, "M2ModellBaum")
                 cmbModellbaum = Nothing
             End If
             dapModellbaum = Nothing
             cmdModellbaum = Nothing
-            daModellbaum = Nothing
+            dsModellbaum = Nothing
         Catch ex As Exception
             Dim strMsg As String
             strMsg = "Fehler: clsDbEPA.ReadM2Modellbaum: " & ex.Message
@@ -372,7 +372,7 @@ Partial Public Class clsDbEPA
                                                 ByVal arlModell As ArrayList, _
                                                 ByVal AnzModellbaum As Integer)
         Dim strCommand As String
-        Dim daModellbaum As DataSet
+        Dim dsModellbaum As DataSet
         Dim cmdModellbaum As OleDb.OleDbCommand
         Dim dapModellbaum As OleDb.OleDbDataAdapter
         Dim cmbModellbaum As OleDb.OleDbCommandBuilder
@@ -390,10 +390,10 @@ Partial Public Class clsDbEPA
             cmdModellbaum = New OleDb.OleDbCommand(strCommand, clsGlobal.cnnDbWork)
             dapModellbaum = New OleDb.OleDbDataAdapter(cmdModellbaum)
 
-            daModellbaum = New DataSet
+            dsModellbaum = New DataSet
             If clsGlobal.cnnDbWork.State = ConnectionState.Open Then
-                daModellbaum.Clear()
-                dapModellbaum.Fill(daModellbaum, "M3ModellBaum")
+                dsModellbaum.Clear()
+                dapModellbaum.Fill(dsModellbaum, "M3ModellBaum")
                 ' The builder derives the INSERT from the SELECT above and must exist before
                 ' Update.
                 cmbModellbaum = New OleDb.OleDbCommandBuilder(dapModellbaum)
@@ -401,7 +401,7 @@ Partial Public Class clsDbEPA
                 For intModRow = 0 To arlModell.Count - 1
                     Modell = CType(arlModell.Item(intModRow), clsGlobal.ModellBaum)
 
-                    datNewRow = daModellbaum.Tables("M3ModellBaum").NewRow()
+                    datNewRow = dsModellbaum.Tables("M3ModellBaum").NewRow()
                     datNewRow.Item("IdHieb") = Key.IdHieb
                     datNewRow.Item("IDBa") = Modell.Ba
                     datNewRow.Item("IDKollektiv") = Modell.Kollektiv
@@ -437,14 +437,14 @@ Partial Public Class clsDbEPA
 
                     intAnzahl = intAnzahl + Modell.Anzahl
                     sngVolEfmoR += (Modell.VolEfmoR * Modell.Anzahl)
-                    daModellbaum.Tables("M3ModellBaum").Rows.Add(datNewRow)
+                    dsModellbaum.Tables("M3ModellBaum").Rows.Add(datNewRow)
                 Next
-                dapModellbaum.Update(daModellbaum, "M3ModellBaum")
+                dapModellbaum.Update(dsModellbaum, "M3ModellBaum")
                 cmbModellbaum = Nothing
             End If
             dapModellbaum = Nothing
             cmdModellbaum = Nothing
-            daModellbaum = Nothing
+            dsModellbaum = Nothing
         Catch ex As Exception
             Dim strMsg As String
             strMsg = "Fehler: clsDbEPA.InsertM3Modellbaum: " & ex.Message
@@ -459,7 +459,7 @@ Partial Public Class clsDbEPA
     ''' <remarks>Call M6ModellBaum</remarks>
     Public Shared Sub InsertM6Modellbaum(ByVal arlM6ModellBaum As ArrayList)
         Dim strCommand As String
-        Dim daM6ModellBaum As DataSet
+        Dim dsM6ModellBaum As DataSet
         Dim cmdM6ModellBaum As OleDb.OleDbCommand
         Dim dapM6ModellBaum As OleDb.OleDbDataAdapter
         Dim cmbM6ModellBaum As OleDb.OleDbCommandBuilder
@@ -475,10 +475,10 @@ Partial Public Class clsDbEPA
             cmdM6ModellBaum = New OleDb.OleDbCommand(strCommand, clsGlobal.cnnDbWork)
             dapM6ModellBaum = New OleDb.OleDbDataAdapter(cmdM6ModellBaum)
 
-            daM6ModellBaum = New DataSet
+            dsM6ModellBaum = New DataSet
             If clsGlobal.cnnDbWork.State = ConnectionState.Open Then
-                daM6ModellBaum.Clear()
-                dapM6ModellBaum.Fill(daM6ModellBaum, "M6ModellBaum")
+                dsM6ModellBaum.Clear()
+                dapM6ModellBaum.Fill(dsM6ModellBaum, "M6ModellBaum")
                 ' The builder derives the INSERT from the SELECT above and must exist before
                 ' Update.
                 cmbM6ModellBaum = New OleDb.OleDbCommandBuilder(dapM6ModellBaum)
@@ -488,7 +488,7 @@ Partial Public Class clsDbEPA
                 For intModRow = 0 To arlM6ModellBaum.Count - 1
                     stcM6Modell = CType(arlM6ModellBaum.Item(intModRow), clsGlobal.stcM6ModellBaum)
 
-                    datNewRow = daM6ModellBaum.Tables("M6ModellBaum").NewRow()
+                    datNewRow = dsM6ModellBaum.Tables("M6ModellBaum").NewRow()
                     datNewRow.Item("IdHieb") = stcM6Modell.IdHieb
                     datNewRow.Item("IdBa") = stcM6Modell.IdBA
                     datNewRow.Item("IdKollektiv") = stcM6Modell.IdKollektiv
@@ -508,14 +508,14 @@ Partial Public Class clsDbEPA
                     datNewRow.Item("BaumBHD") = stcM6Modell.BaumBHD
                     datNewRow.Item("HksKlasse") = stcM6Modell.HksKlasse
                     datNewRow.Item("XHolzLang") = stcM6Modell.XHolzLang
-                    daM6ModellBaum.Tables("M6ModellBaum").Rows.Add(datNewRow)
+                    dsM6ModellBaum.Tables("M6ModellBaum").Rows.Add(datNewRow)
                 Next
-                dapM6ModellBaum.Update(daM6ModellBaum, "M6ModellBaum")
+                dapM6ModellBaum.Update(dsM6ModellBaum, "M6ModellBaum")
                 cmbM6ModellBaum = Nothing
             End If
             dapM6ModellBaum = Nothing
             cmdM6ModellBaum = Nothing
-            daM6ModellBaum = Nothing
+            dsM6ModellBaum = Nothing
         Catch ex As Exception
             Dim strMsg As String
             strMsg = "Fehler: clsDbEPA.InsertM6Modellbaum: " & ex.Message
@@ -544,7 +544,7 @@ Partial Public Class clsDbEPA
             'die Negativ-Sortimente in die DB speichern
             'neu in der Tabelle "M4Los" alle neuen Negativsortimente (ausser die bereits in der jeweiligen Tabelle vorhandenen) speichern
             'die schon vorhandenen (z.B. Restderbholz) ausscheiden
-            Dim daLosNegativ As DataSet
+            Dim dsLosNegativ As DataSet
             Dim cmdLosNegativ As OleDb.OleDbCommand
             Dim dapLosNegativ As OleDb.OleDbDataAdapter
             Dim cmbLosNegativ As OleDb.OleDbCommandBuilder
@@ -564,10 +564,10 @@ Partial Public Class clsDbEPA
 
             dapLosNegativ = New OleDb.OleDbDataAdapter(cmdLosNegativ)
 
-            daLosNegativ = New DataSet
+            dsLosNegativ = New DataSet
             If cnnDb.State = ConnectionState.Open Then
-                daLosNegativ.Clear()
-                dapLosNegativ.Fill(daLosNegativ, "M4Los")
+                dsLosNegativ.Clear()
+                dapLosNegativ.Fill(dsLosNegativ, "M4Los")
                 ' The connection is closed right after Fill. Update opens a closed connection by
                 ' itself and closes it again, so the insert below still works.
                 cnnDb.Close()
@@ -578,7 +578,7 @@ Partial Public Class clsDbEPA
                     ' Lots already stored for this harvest, e.g. Restderbholz, are not added
                     ' again.
                     If Not FnLosNegSchonDa(cnnDb, drwLosNegativ) Then
-                        datNewRow = daLosNegativ.Tables("M4Los").NewRow()
+                        datNewRow = dsLosNegativ.Tables("M4Los").NewRow()
                         datNewRow.Item("IDHieb") = drwLosNegativ.Item("IDHieb")
                         datNewRow.Item("IDBa") = drwLosNegativ.Item("IDBa")
                         datNewRow.Item("IDKollektiv") = drwLosNegativ.Item("IDKollektiv")
@@ -642,17 +642,17 @@ Partial Public Class clsDbEPA
                         datNewRow.Item("EinheitMengeID") = 1
                         datNewRow.Item("MengeMin") = 0
                         datNewRow.Item("MengeMax") = 0
-                        daLosNegativ.Tables("M4Los").Rows.Add(datNewRow)
+                        dsLosNegativ.Tables("M4Los").Rows.Add(datNewRow)
                     End If
                 Next
                 ' Update inserts only the rows added in the loop; the loaded rows are unchanged
                 ' and are not written back.
-                dapLosNegativ.Update(daLosNegativ, "M4Los")
+                dapLosNegativ.Update(dsLosNegativ, "M4Los")
                 cmbLosNegativ = Nothing
             End If
             dapLosNegativ = Nothing
             cmdLosNegativ = Nothing
-            daLosNegativ = Nothing
+            dsLosNegativ = Nothing
         Catch ex As Exception
             Dim strMsg As String
             strMsg = "Fehler clsDbEPA.InsertM4LosNegativ: " & ex.Message
