@@ -14,7 +14,7 @@ Partial Public Class clsDbEPA
         Dim dsSchnittstueck As DataSet
         Dim cmdSchnittstueck As OleDb.OleDbCommand
         Dim dapSchnittstueck As OleDb.OleDbDataAdapter
-        Dim cmbSchnittstfck As OleDb.OleDbCommandBuilder
+        Dim cmbSchnittstueck As OleDb.OleDbCommandBuilder
 
         Dim datNewRow As DataRow
 
@@ -39,7 +39,7 @@ Partial Public Class clsDbEPA
                 dapSchnittstueck.Fill(dsSchnittstueck, "M4Schnittstueck")
                 ' The builder must exist before Update; it supplies the INSERT command that Update
                 ' uses for the added rows.
-                cmbSchnittstfck = New OleDb.OleDbCommandBuilder(dapSchnittstueck)
+                cmbSchnittstueck = New OleDb.OleDbCommandBuilder(dapSchnittstueck)
 
                 For intRowCnt = 0 To arlSchnittstueck.Count - 1
                     stcSortiment = CType(arlSchnittstueck.Item(intRowCnt), clsGlobal.stcSortiment)
@@ -82,7 +82,7 @@ Partial Public Class clsDbEPA
                 ' No transaction is used. Update sends one INSERT per row, and if one fails, the
                 ' rows sent before it stay in the table while the rest are not written.
                 dapSchnittstueck.Update(dsSchnittstueck, "M4Schnittstueck")
-                cmbSchnittstfck = Nothing
+                cmbSchnittstueck = Nothing
             End If
             dapSchnittstueck = Nothing
             cmdSchnittstueck = Nothing
