@@ -20,7 +20,7 @@ Partial Public Class formVork
     Private Function proofOpti() As Boolean
 
         proofOpti = True
-        Dim intsum As Double, i As Integer
+        Dim dblsum As Double, i As Integer
         Dim lnge, dmengemax, dmengemin As Double
         writestr = "Fehlerliste: Optimierung " & vbCrLf
         Try
@@ -122,13 +122,13 @@ Partial Public Class formVork
                             Dim reader2 As OleDbDataReader = sqlCommand.ExecuteReader()
                             If reader2.HasRows Then
                                 While reader2.Read
-                                    intsum = 0
+                                    dblsum = 0
                                     ' With FlagDPreis set, the flat price Dpreis alone counts.
-                                    ' Otherwise the class prices for this grade are summed. intsum
+                                    ' Otherwise the class prices for this grade are summed. dblsum
                                     ' is a Double, so a price of 0.4 is kept as 0.4 and not
                                     ' reported as missing.
                                     If reader2.GetValue(8) = True Then
-                                        intsum = reader2.GetValue(9)
+                                        dblsum = reader2.GetValue(9)
                                     Else
                                         DBConnection3.Open()
                                         strsql = "SELECT IDHieb, IDBA, IDKollektiv, IDLosNr, IDGuete, HKSKLID, Preis FROM M5KLPreise " & _
@@ -142,14 +142,14 @@ Partial Public Class formVork
                                         Dim reader3 As OleDbDataReader = sqlCommand.ExecuteReader()
                                         If reader3.HasRows Then
                                             While reader3.Read
-                                                intsum += reader3.GetValue(6)
+                                                dblsum += reader3.GetValue(6)
                                             End While
                                         End If
                                         reader3.Close()
                                         DBConnection3.Close()
                                     End If
                                     'Klasse nicht definiert
-                                    If intsum = 0 Then
+                                    If dblsum = 0 Then
                                         strba = strba & "FEHLER: Werte zu HKS-Preisen fehlen " & vbCrLf : proofOpti = False
                                     End If
                                 End While
