@@ -129,22 +129,18 @@ Public Class clsEPASchnittstellen
     '''</history>
     Private Sub CheckD7(ByRef satVoll As DatensatzVollerhebung)
         Dim strMeldung As String
-        Dim satC1 As DatensatzVollerhebung
-        ' DatensatzVollerhebung is a class, so satC1 refers to the same object as satVoll, not a
-        ' copy.
-        satC1 = satVoll
 
         ' A BHD of 0 skips all ratio checks, so no division by zero occurs.
-        If satC1.BHD_cm > 0 Then
+        If satVoll.BHD_cm > 0 Then
 
             ' Height is in m and BHD in cm. Example: BHD 40, H 30 gives 0.75 and passes, while H
             ' 90 gives 2.25 and raises the hint. With D7 given, D7 35 gives 0.875 and passes,
             ' while D7 40 gives 1.0 and raises the hint.
-            If (satC1.Hoehe_m / satC1.BHD_cm < 0.1) Or (satC1.Hoehe_m / satC1.BHD_cm > 2) Or _
-                ((satC1.D7_cm) > 0 And (((satC1.D7_cm) / satC1.BHD_cm) < 0.3 Or (satC1.D7_cm) / satC1.BHD_cm > 0.99)) Then
+            If (satVoll.Hoehe_m / satVoll.BHD_cm < 0.1) Or (satVoll.Hoehe_m / satVoll.BHD_cm > 2) Or _
+                ((satVoll.D7_cm) > 0 And (((satVoll.D7_cm) / satVoll.BHD_cm) < 0.3 Or (satVoll.D7_cm) / satVoll.BHD_cm > 0.99)) Then
 
-                strMeldung = "HINWEIS : Importdaten bei BaumartCode=" & satC1.BaumartCodeHolzernte & " nachprüfen! (BHD=" & satC1.BHD_cm.ToString & _
-                "  D7=" & satC1.D7_cm.ToString & "  H=" & satC1.Hoehe_m.ToString & ")"
+                strMeldung = "HINWEIS : Importdaten bei BaumartCode=" & satVoll.BaumartCodeHolzernte & " nachprüfen! (BHD=" & satVoll.BHD_cm.ToString & _
+                "  D7=" & satVoll.D7_cm.ToString & "  H=" & satVoll.Hoehe_m.ToString & ")"
                 ' This is only a hint, so the row is still accepted.
                 satVoll.GetHEErrorListen.HinweisHinzufügen(strMeldung)
 

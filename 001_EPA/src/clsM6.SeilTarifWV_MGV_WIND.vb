@@ -26,7 +26,6 @@ Partial Public Class clsM6
     Dim sngvolumengesamt_efm As Single
     Dim zuschlag As clsKosten.SeilTarifWV.WVZuschlagProBaumart
     Dim sngVolumenbusumme_efm As Single
-    Dim stin As Single
     Dim shtTarifNr As Short
     Dim shtEst2 As Short
     Dim strgrenze As String
@@ -193,9 +192,8 @@ Partial Public Class clsM6
           ' Only the worker row (KostenartID 1) is flagged as volume based. The flag is cleared
           ' before the chainsaw row.
           oResKosten.FlagTaVolumen = True
-          stin = sngVolumen_efm
           ' Holds the rounded piece volume despite its name.
-          oResKosten.MittlMDu_cmoR = stin 'Vorgabe Zeit bei stufen-MW, gebe oskosten.
+          oResKosten.MittlMDu_cmoR = sngVolumen_efm 'Vorgabe Zeit bei stufen-MW, gebe oskosten.
           oResKosten.KostenartID = enuKostenart.Arbeit
           oKosten.KostenartID = enuKostenart.Arbeit
           ' Percent surcharges become a factor, e.g. ZuschlagArbeiter_pz 10 plus 5 points from the
