@@ -28,8 +28,8 @@ Partial Class formVork
 
         ' Three connections are used because an open OleDb data reader blocks other commands on
         ' its connection. DBConnection2 holds the collective reader, DBConnection3 the per-row
-        ' probe, and DBConnection1 does all inserts. State 0 is Closed, so a connection that is
-        ' already open is left as is.
+        ' probe, and DBConnection1 does all inserts. A connection that is already open is left as
+        ' is.
         If DBConnection1.State = ConnectionState.Closed Then DBConnection1.Open()
         If DBConnection2.State = ConnectionState.Closed Then DBConnection2.Open()
         If DBConnection3.State = ConnectionState.Closed Then DBConnection3.Open()
@@ -294,7 +294,7 @@ Partial Class formVork
             If Not reader.IsClosed Then reader.Close()
             ' A transaction left uncommitted by an error is undone here.
             If bTf IsNot Nothing Then bTf.Rollback()
-            ' State 1 is Open. Only the reader connections are closed here.
+            ' Only the reader connections are closed here.
             If DBConnection2.State = ConnectionState.Open Then DBConnection2.Close()
             If DBConnection3.State = ConnectionState.Open Then DBConnection3.Close()
         End Try
