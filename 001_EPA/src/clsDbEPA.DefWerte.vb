@@ -173,16 +173,17 @@ Partial Public Class clsDbEPA
     ''' </summary>
     Public Shared Sub ReadDef1TarifZeitWert(shtTarifID As Short, shtHKSSorteID As Short, intSortimentID As Integer, shtHKSKlasseID As Short, ByRef WertArbeiter As Single, ByRef WertMSaege As Single, ByRef WertLeistungMaschine As Single)
 
-        ' Every matching row is read in ORDER BY SortimentID DESC order, and each row overwrites
-        ' the outputs. So the last row read decides the values, and moving or dropping the ORDER
-        ' BY changes which row that is.
+        ' Every matching row is read in ORDER BY SortimentID, HKSKlasseID order, and each row
+        ' overwrites the outputs. Empty values sort first, so a row that names the given
+        ' assortment or class is read after a row that leaves it empty and decides the values;
+        ' moving or dropping the ORDER BY changes which row that is.
         Dim mySelectQuery As String = "SELECT WertArbeiter, WertMSaege, WertLeistungMaschine " &
                                       " FROM Def1TarifZeitWert " &
                                       " WHERE IDTarifNr = ? " &
                                         " AND HKSSorteID = ? " &
                                         " AND (SortimentID = ? " &
-                                        " OR SortimentID = Null ) AND (HKSKlasseID = ? OR HKSKlasseID = Null )" &
-                                        " ORDER BY SortimentID DESC;"
+                                        " OR SortimentID Is Null ) AND (HKSKlasseID = ? OR HKSKlasseID Is Null )" &
+                                        " ORDER BY SortimentID, HKSKlasseID;"
 
         Dim cmdSelect As New OleDbCommand
         Dim prmSelect As New OleDbParameter
