@@ -248,14 +248,14 @@ Partial Public Class clsDbEPA
     Public Shared Sub ReadDef1TarifStueckWert(shtTarifID As Short, shtHKSSorteID As Short, intSortimentID As Integer, shtHKSKlasseID As Short, ByRef Lohnkosten As Single, ByRef Sachkosten As Single)
 
         ' This uses the same row-selection rule as ReadDef1TarifZeitWert: rows are read in
-        ' descending SortimentID order and the last non-null value per column wins.
+        ' SortimentID, HKSKlasseID order and the last non-null value per column wins.
         Dim mySelectQuery As String = "SELECT Lohnkosten, Sachkosten" &
                                       " FROM Def1TarifStueckWert " &
                                       " WHERE IDTarifNr = ? " &
                                         " AND HKSSorteID = ? " &
                                         " AND (SortimentID = ? " &
-                                        " OR SortimentID = Null ) AND (HKSKlasseID = ? OR HKSKlasseID = Null )" &
-                                        " ORDER BY SortimentID DESC;"
+                                        " OR SortimentID Is Null ) AND (HKSKlasseID = ? OR HKSKlasseID Is Null )" &
+                                        " ORDER BY SortimentID, HKSKlasseID;"
 
         Dim cmdSelect As New OleDbCommand
         Dim prmSelect As New OleDbParameter
