@@ -204,6 +204,8 @@ Partial Public Class clsM6
             End If
 
             oKosten.ZeitbedarfArbeiter = sngLohnZeitSumme
+            ' As in KalkulationZeit, unit 4 enters the hours: machine hours, or saw hours for manual work.
+            sngGruppenleistung = If(oKosten.MotormanuellID = 0, oKosten.ZeitbedarfMotorsaege, oKosten.LeistungMaschine)
 
             If oKosten.MotormanuellID = -1 Then
                 'Gruppe immer 1
