@@ -227,11 +227,14 @@ Partial Public Class clsDbEPA
                         If objRow.Item("ProduktivitaetRueckTrag") <> 0 Then
                             ' Supply cost from return-transport cost per machine hour divided by
                             ' productivity, e.g. 90 / 15 = 6. Zero productivity gives 0 instead of
-                            ' dividing by zero. A null productivity leaves the column unset.
+                            ' dividing by zero. A null productivity gives 0 as well, so the total
+                            ' below can be summed.
                             objNewRow.Item("BereitstellungRueckTrag") = intKostenRueckTrag_EURpMAS / objRow.Item("ProduktivitaetRueckTrag")
                         Else
                             objNewRow.Item("BereitstellungRueckTrag") = 0
                         End If
+                    Else
+                        objNewRow.Item("BereitstellungRueckTrag") = 0
                     End If
 
                     ' Total supply cost is return transport plus the three FIRSTvon values taken

@@ -291,4 +291,20 @@ Public Class FormSerienTests
         End Using
     End Sub
 
+    ''' <summary>An object whose forwarding productivity is missing: its sums are saved, its forwarding cost 0.</summary>
+    <Theory>
+    <InlineData("NULL")>
+    Public Sub ObjektSummen_ProduktivitaetFehlt_RueckekostenNull(ByVal strProduktivitaet As String)
+        TestDb.Frisch()
+        Dim strQuelle As String = "SELECT ? AS IDSerie, 1001 AS IDObjekt, 1 AS IDTypVariante, 20.0 AS SummevonTechPot_DH_NH_nachEV_ha, " &
+            "0.0 AS SummevonTechPot_DH_LH_nachEV_ha, 0.0 AS SummevonTechPot_NDH_NH_nachEV_ha, 0.0 AS SummevonTechPot_NDH_LH_nachEV_ha, " &
+            "25.0 AS MittelwertvonmBHDBereich, 7.0 AS MinvonZopfdurchmesser_cm, " & strProduktivitaet & " AS ProduktivitaetRueckTrag, " &
+            "0.0 AS FIRSTvonBereitstellungRueckSeil, 5.0 AS FIRSTvonBereitstellungHack, 10.0 AS FIRSTvonBereitstellungTransport, 40.0 AS SummevonTechPot_Gesamt_nachEV"
+        ChainHieb.OhneMsgBox(Sub() clsDbEPA.InsertEHResObjektsumme(1, strQuelle, 90, 60, 40, 20))
+        Dim row As DataRow = Zeilen("SELECT BereitstellungRueckTrag, BereitstellungGesamt, WirtPot_MpsHoch FROM EHResObjektSummen WHERE IDSerie = ?", 1).Rows(0)
+        Assert.Equal(0.0, CDbl(row(0)))
+        Assert.Equal(15.0, CDbl(row(1)))
+        Assert.Equal(40.0, CDbl(row(2)))
+    End Sub
+
 End Class
