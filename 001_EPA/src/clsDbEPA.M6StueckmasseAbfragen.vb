@@ -754,16 +754,12 @@ Partial Public Class clsDbEPA
 
                 Do While myReader.Read
 
-                    ' Each NULL check skips only its own list. The two lists stay index-aligned
-                    ' only while neither column is NULL in any row. A row with a NULL volume
-                    ' shifts every later volume against its species ID.
-                    If Not myReader.IsDBNull(0) Then
+                    ' A row with a NULL in either column is left out of both lists, so the two
+                    ' lists stay index-aligned: each volume keeps its own species ID.
+                    If Not myReader.IsDBNull(0) AndAlso Not myReader.IsDBNull(1) Then
                         ' Values are added as the provider returns them, without conversion, so
                         ' callers must convert them before doing arithmetic.
                         arlVolumenVerwertet_EfmoR.Add(myReader.GetValue(0))
-                    End If
-
-                    If Not myReader.IsDBNull(1) Then
                         arlBaumartID.Add(myReader.GetValue(1))
                     End If
 
