@@ -224,10 +224,11 @@ Partial Public Class clsDbEPA
 
                     'Werte entstehen aus der Berechnung von EHResObjektSummen
                     If Not IsDBNull(objRow.Item("ProduktivitaetRueckTrag")) Then
-                        If objRow.Item("ProduktivitaetRueckTrag") <> 0 Then
+                        If objRow.Item("ProduktivitaetRueckTrag") > 0 Then
                             ' Supply cost from return-transport cost per machine hour divided by
-                            ' productivity, e.g. 90 / 15 = 6. Zero productivity gives 0 instead of
-                            ' dividing by zero. A null productivity gives 0 as well, so the total
+                            ' productivity, e.g. 90 / 15 = 6. Zero or negative productivity gives 0,
+                            ' as for each parcel in StartEPAAbschaetzung, instead of dividing by zero
+                            ' or a negative cost. A null productivity gives 0 as well, so the total
                             ' below can be summed.
                             objNewRow.Item("BereitstellungRueckTrag") = intKostenRueckTrag_EURpMAS / objRow.Item("ProduktivitaetRueckTrag")
                         Else

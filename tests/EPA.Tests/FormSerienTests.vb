@@ -291,10 +291,11 @@ Public Class FormSerienTests
         End Using
     End Sub
 
-    ''' <summary>An object whose forwarding productivity is missing: its sums are saved, its forwarding cost 0.</summary>
+    ''' <summary>An object whose forwarding productivity is missing or negative (a small mean BHD): its sums are saved, its forwarding cost 0.</summary>
     <Theory>
     <InlineData("NULL")>
-    Public Sub ObjektSummen_ProduktivitaetFehlt_RueckekostenNull(ByVal strProduktivitaet As String)
+    <InlineData("-2.0")>
+    Public Sub ObjektSummen_ProduktivitaetFehltOderNegativ_RueckekostenNull(ByVal strProduktivitaet As String)
         TestDb.Frisch()
         Dim strQuelle As String = "SELECT ? AS IDSerie, 1001 AS IDObjekt, 1 AS IDTypVariante, 20.0 AS SummevonTechPot_DH_NH_nachEV_ha, " &
             "0.0 AS SummevonTechPot_DH_LH_nachEV_ha, 0.0 AS SummevonTechPot_NDH_NH_nachEV_ha, 0.0 AS SummevonTechPot_NDH_LH_nachEV_ha, " &
