@@ -741,11 +741,9 @@ Public Class clsPlausiM6
                                 blfFehlerLeistung = intMldIndex3 > intMldIndex1
                                 blfFehlerBegrenzung = intMldIndex4 > intMldIndex2
 
-                                ' This overrides the count comparison just above, so the
-                                ' comparison with the table values below always runs, even when
-                                ' Leistung added errors. Only new hints (blfFehlerBegrenzung)
-                                ' still change the branch below.
-                                blfFehlerLeistung = False
+                                ' The Fehler output of Leistung replaces the count comparison for
+                                ' the decision below.
+                                blfFehlerLeistung = blfFehler
 
                                 If Not blfFehlerLeistung Then
 
