@@ -1124,7 +1124,7 @@ Public Class clsPlausiM6
 
                     End If
 
-                    If Nachkalkulation And .Anzahl < 0 And (.EinheitID = 3 Or .EinheitID = 7 Or .EinheitID = 9) Then
+                    If Nachkalkulation And .Anzahl <= 0 And (.EinheitID = 3 Or .EinheitID = 7 Or .EinheitID = 9) Then
                         strFehlerMLD = "Zu verarbeitende Stücke = 0"
                         .Teilarbeit.FehlerHinzufügen(strFehlerMLD)
                     End If
