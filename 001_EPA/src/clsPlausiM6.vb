@@ -655,6 +655,7 @@ Public Class clsPlausiM6
 
 
                         If .Anzahl <= 0 And (.EinheitID = 3 Or .EinheitID = 6 Or .EinheitID = 7) Then
+                            strFehlerMLD = " Anzahl = 0" & strKostenart_txt
                             .Teilarbeit.FehlerHinzufügen(strFehlerMLD)
                         End If
 
