@@ -655,6 +655,7 @@ Public Class clsPlausiM6
 
 
                         If .Anzahl <= 0 And (.EinheitID = 3 Or .EinheitID = 6 Or .EinheitID = 7) Then
+                            strFehlerMLD = " Anzahl = 0" & strKostenart_txt
                             .Teilarbeit.FehlerHinzufügen(strFehlerMLD)
                         End If
 
@@ -741,11 +742,9 @@ Public Class clsPlausiM6
                                 blfFehlerLeistung = intMldIndex3 > intMldIndex1
                                 blfFehlerBegrenzung = intMldIndex4 > intMldIndex2
 
-                                ' This overrides the count comparison just above, so the
-                                ' comparison with the table values below always runs, even when
-                                ' Leistung added errors. Only new hints (blfFehlerBegrenzung)
-                                ' still change the branch below.
-                                blfFehlerLeistung = False
+                                ' The Fehler output of Leistung replaces the count comparison for
+                                ' the decision below.
+                                blfFehlerLeistung = blfFehler
 
                                 If Not blfFehlerLeistung Then
 
@@ -1126,7 +1125,7 @@ Public Class clsPlausiM6
 
                     End If
 
-                    If Nachkalkulation And .Anzahl < 0 And (.EinheitID = 3 Or .EinheitID = 7 Or .EinheitID = 9) Then
+                    If Nachkalkulation And .Anzahl <= 0 And (.EinheitID = 3 Or .EinheitID = 7 Or .EinheitID = 9) Then
                         strFehlerMLD = "Zu verarbeitende Stücke = 0"
                         .Teilarbeit.FehlerHinzufügen(strFehlerMLD)
                     End If
