@@ -48,9 +48,9 @@ Partial Public Class formVork
             ' OLE DB binds the ? placeholders by position and ignores the parameter names, so the
             ' AddWithValue calls must follow the order of the placeholders in the SQL.
             sqlCommand.Parameters.AddWithValue("@IDHieb", ucbHiebID.Value)
-            ' reader1 is read by ordinal: 14/15 are the min/max length, 25/26 the mid diameter,
-            ' 27/28 the top diameter and 38 the species name. Adding a column before these shifts
-            ' every ordinal.
+            ' reader1 is read by ordinal: 14/15 are the min/max length, 20 the length rounding,
+            ' 25/26 the mid diameter, 27/28 the top diameter and 38 the species name. Adding a
+            ' column before these shifts every ordinal.
             Dim reader1 As OleDbDataReader = sqlCommand.ExecuteReader()
             If reader1.HasRows Then
                 While reader1.Read
@@ -167,7 +167,7 @@ Partial Public Class formVork
 
                     dmengemax = 0
                     dmengemin = 0
-                    lnge = ucbRund.Text
+                    lnge = reader1.GetValue(20)
                     ' A rounding of 0 is replaced by 0.01 so the division below cannot fail.
                     If lnge = 0 Then lnge = 0.01
                     ' Example: LaengeMax_m 16, LaengeMin_m 4 and a rounding of 0.2 m give Int((16 -

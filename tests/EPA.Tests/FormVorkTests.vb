@@ -684,6 +684,32 @@ Public Class FormVorkTests
         End Sub)
     End Sub
 
+    ''' <summary>The chain tests' harvest opened in the Vorkalkulation (the price tab not yet visited), and its optimisation checked.</summary>
+    Private Shared Function OptiGeprueft() As Boolean
+        Dim blnOk As Boolean
+        Using frmVork As New formVork
+            frmVork.Text = "Vorkalkulation"
+            ChainHieb.OhneMsgBox(Sub()
+                                     frmVork.Show()
+                                     frmVork.ucbHiebID.Value = ChainHieb.HiebID
+                                     Rufe(frmVork, "ucbHiebID_AfterCloseUp", frmVork.ucbHiebID, EventArgs.Empty)
+                                     frmVork.btnworkVork.PerformClick()
+                                     blnOk = CBool(Rufe(frmVork, "proofOpti"))
+                                 End Sub)
+        End Using
+        Return blnOk
+    End Function
+
+    <Fact>
+    Public Sub Preise_PreisoptimierungGeprueft_LaengenrundungDesLoses()
+        ChainHieb.Speichern()
+        ChainHieb.Sql("UPDATE M1HiebID SET M4_SortierungsartID = 2, M4_OptimierungsartID = 1")
+        ChainHieb.Sql("UPDATE M4Los SET LaengeMin_m = 4, LaengeMax_m = 6, LaengeRund_m = 0.1")
+        Assert.True(OptiGeprueft())
+        ' 4 m to 6 m in steps of 10 cm
+        Assert.Contains("Längenrundung < 25 cm 20 mögliche Längen", Lib_BELDETEC.writestr)
+    End Sub
+
     <Fact>
     Public Sub Modell_AufHiebKopiertUndErneutKopiert()
         Dim intModell As Integer
