@@ -64,7 +64,11 @@ Partial Public Class formVork
                         If i > 1 Then
                             '*************** Stammoptimierung *********************************
 
-                            strsql = "SELECT IDHieb, IDBA, IDKollektiv, IDLosNr, Laenge_cm, IDGuete, Dmin_mm, Dmax_mm, WertOptimierung FROM M5LosWert " & _
+                            ' OptiDuArtID (ordinal 9) is the diameter kind of the value row's price row
+                            ' (DefM5DurchmesserArt): 2 makes Dmin_mm a top diameter, otherwise a mid diameter.
+                            strsql = "SELECT IDHieb, IDBA, IDKollektiv, IDLosNr, Laenge_cm, IDGuete, Dmin_mm, Dmax_mm, WertOptimierung, " & _
+                            "(SELECT OptiDuArtID FROM M5Holzpreise WHERE M5Holzpreise.IDHieb = M5LosWert.IDHieb AND M5Holzpreise.IDBa = M5LosWert.IDBa " & _
+                            "AND M5Holzpreise.IDKollektiv = M5LosWert.IDKollektiv AND M5Holzpreise.IDLosNr = M5LosWert.IDLosNr AND M5Holzpreise.IDGuete = M5LosWert.IDGuete) FROM M5LosWert " & _
                             "WHERE (IDHieb = ?)" & " AND (IDBA = ?)" & " AND (IDKollektiv  = ?)" & " AND (IDLosNr = ?)"
 
                             ' This runs on DBConnection2 because reader1 keeps DBConnection1 busy
@@ -88,7 +92,7 @@ Partial Public Class formVork
                                         strba = strba & "FEHLER: Zopfdurchmesser angeben " & vbCrLf : proofOpti = False
                                     End If
                                     'Testen %-Durchm.
-                                    If reader2.GetValue(9) = 1 Then
+                                    If Not reader2.IsDBNull(9) AndAlso reader2.GetValue(9) = 2 Then
                                         ' Zopfdurchmesser von - bis
                                         If reader2.GetValue(6) < Int(reader1.GetValue(27) * 10 + 0.5) Or (reader1.GetValue(28) > 0 And reader2.GetValue(6) > Int((reader1.GetValue(28)) * 10 + 0.5)) Then
                                             strba = strba & "HINWEIS: Zopfdurchmesser von " & reader1.GetValue(27) & " bis " & reader1.GetValue(28) & " cm " & vbCrLf

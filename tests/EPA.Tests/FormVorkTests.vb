@@ -711,6 +711,17 @@ Public Class FormVorkTests
     End Sub
 
     <Fact>
+    Public Sub Preise_WertoptimierungGeprueft_ZopfdurchmesserGegenLos()
+        ChainHieb.Speichern()
+        ChainHieb.Wertoptimierung()
+        ' lot 1's price rows give top diameters: 10 cm lies below the lot's least top diameter of 14 cm
+        ChainHieb.Sql("UPDATE M5Holzpreise SET OptiDuArtID = 2 WHERE IDLosNr = 1")
+        Assert.True(OptiGeprueft())
+        Assert.Contains("HINWEIS: Zopfdurchmesser von 14", Lib_BELDETEC.writestr)
+        Assert.DoesNotContain("Mittendurchmesser", Lib_BELDETEC.writestr)
+    End Sub
+
+    <Fact>
     Public Sub Modell_AufHiebKopiertUndErneutKopiert()
         Dim intModell As Integer
         Assert.Equal(1, ChainHieb.OhneMsgBox(Sub()
