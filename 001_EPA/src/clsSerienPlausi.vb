@@ -546,7 +546,12 @@ Public Class clsSerienPlausi
 
                     If intOptArt <> 0 Then
                         If intOptArt > 1 Then 'Kürzen
-                            sSQL = "SELECT IDHieb, IDBA, IDKollektiv, IDLosNr, Laenge_cm, IDGuete, Dmin_mm, Dmax_mm, Wert" _
+                            ' Ordinal 8 is the value the optimisation uses, 9 the diameter kind of the
+                            ' value row's price row (DefM5DurchmesserArt): 2 makes Dmin_mm a top
+                            ' diameter, otherwise a mid diameter.
+                            sSQL = "SELECT IDHieb, IDBA, IDKollektiv, IDLosNr, Laenge_cm, IDGuete, Dmin_mm, Dmax_mm, WertOptimierung," _
+                                    & " (SELECT OptiDuArtID FROM M5Holzpreise WHERE M5Holzpreise.IDHieb = M5LosWert.IDHieb AND M5Holzpreise.IDBa = M5LosWert.IDBa" _
+                                    & " AND M5Holzpreise.IDKollektiv = M5LosWert.IDKollektiv AND M5Holzpreise.IDLosNr = M5LosWert.IDLosNr AND M5Holzpreise.IDGuete = M5LosWert.IDGuete)" _
                                     & " FROM M5LosWert" _
                                     & " WHERE (IDHieb = " & intHiebID & ")" _
                                     & " AND (IDBA = " & readerLos.GetValue(1) & ")" _
@@ -573,7 +578,7 @@ Public Class clsSerienPlausi
                                         chkfleg = False
                                         ErrorListen.FehlerHinzufügen("M5-Holzpreise Optimierung: Zopfdurchmesser angeben " & strKey)
                                     End If
-                                    If reader3.GetValue(9) = 1 Then
+                                    If Not reader3.IsDBNull(9) AndAlso reader3.GetValue(9) = 2 Then
                                         If reader3.GetValue(6) < Int(readerLos.GetValue(27) * 10 + 0.5) Or _
                                                 (readerLos.GetValue(28) > 0 And reader3.GetValue(6) > Int(readerLos.GetValue(28) * 10 + 0.5)) Then
                                             sBa = sBa & "HINWEIS: Zopfdurchmesser von " _
