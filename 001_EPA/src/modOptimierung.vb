@@ -469,14 +469,15 @@ nexti:                  Next
                         ' Abgleich zwischen Auftrags und Loswertdurchmesserdaten
                         If Not oRow.IsNull("DmMax_cm") Then
                             ' A maximum of 0 means no upper limit. Unless the row is a discount
-                            ' price (FlagDPreis), its diameter class VonDM_cm..BisDm_cm must lie
-                            ' inside DmMin_cm..DmMax_cm, or no order rows are built for it.
+                            ' price (FlagDPreis), its diameter class VonDM_cm..BisDm_cm must exist
+                            ' (a price row without class prices has none) and lie inside
+                            ' DmMin_cm..DmMax_cm, or no order rows are built for it.
                             If oRow.Item("DmMax_cm") = 0 Then
                                 oRow.Item("DmMax_cm") = 999
                             End If
                         End If
                         ' Prüfen, ob Durchmesser innerhalb der Spanne
-                        If flagRabatte OrElse (oRow.Item("VonDM_cm") >= oRow.Item("DmMin_cm") And oRow.Item("BisDm_cm") <= oRow.Item("DmMax_cm")) Then
+                        If flagRabatte OrElse (Not oRow.IsNull("VonDM_cm") AndAlso oRow.Item("VonDM_cm") >= oRow.Item("DmMin_cm") AndAlso oRow.Item("BisDm_cm") <= oRow.Item("DmMax_cm")) Then
 
                             ' Abgleich zwischen Auftragsdaten und Loswertdurchmesserdaten           
                             ' SotierungsDatenüber LosID
