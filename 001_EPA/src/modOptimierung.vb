@@ -697,14 +697,14 @@ nexti:                  Next
                         row.Item("Zugabe_cm") = Int(sngMenge_m + 0.5)     ' Vorsicht: muss mit Optimierungs Alg harmonieren
                         ' The value from clsDbEPA.FnGetOptiDuArtID decides which diameter range
                         ' comes from the row and which from the lot. For 2 the mid diameter comes
-                        ' from the lot and the top diameter from Dmin_mm..Dmax_mm; for 1 it is the
-                        ' reverse. Any other value leaves the four diameter columns empty.
+                        ' from the lot and the top diameter from Dmin_mm..Dmax_mm; for 1, the default
+                        ' of DefM5DurchmesserArt, and for a price row without a kind (0) it is the reverse.
                         If ShtQualitaetBis_id = 2 Then                  ' Ausgabe nach Dackelslänge
                             row.Item("DmMin_mm") = shtDmin_cm
                             row.Item("DmMax_mm") = shtDmax_cm
                             row.Item("DzMin_mm") = shtDmin_mm
                             row.Item("DzMax_mm") = shtDmax_mm
-                        ElseIf ShtQualitaetBis_id = 1 Then              ' Baumeinstellungslänge
+                        Else                                            ' Baumeinstellungslänge
                             row.Item("DmMin_mm") = shtDmin_mm
                             row.Item("DmMax_mm") = shtDmax_mm
                             row.Item("DzMin_mm") = shtDzMin_mm
