@@ -48,9 +48,9 @@ Partial Public Class formVork
             ' OLE DB binds the ? placeholders by position and ignores the parameter names, so the
             ' AddWithValue calls must follow the order of the placeholders in the SQL.
             sqlCommand.Parameters.AddWithValue("@IDHieb", ucbHiebID.Value)
-            ' reader1 is read by ordinal: 14/15 are the min/max length, 25/26 the mid diameter,
-            ' 27/28 the top diameter and 38 the species name. Adding a column before these shifts
-            ' every ordinal.
+            ' reader1 is read by ordinal: 14/15 are the min/max length, 20 the length rounding,
+            ' 25/26 the mid diameter, 27/28 the top diameter and 38 the species name. Adding a
+            ' column before these shifts every ordinal.
             Dim reader1 As OleDbDataReader = sqlCommand.ExecuteReader()
             If reader1.HasRows Then
                 While reader1.Read
@@ -64,7 +64,11 @@ Partial Public Class formVork
                         If i > 1 Then
                             '*************** Stammoptimierung *********************************
 
-                            strsql = "SELECT IDHieb, IDBA, IDKollektiv, IDLosNr, Laenge_cm, IDGuete, Dmin_mm, Dmax_mm, WertOptimierung FROM M5LosWert " & _
+                            ' OptiDuArtID (ordinal 9) is the diameter kind of the value row's price row
+                            ' (DefM5DurchmesserArt): 2 makes Dmin_mm a top diameter, otherwise a mid diameter.
+                            strsql = "SELECT IDHieb, IDBA, IDKollektiv, IDLosNr, Laenge_cm, IDGuete, Dmin_mm, Dmax_mm, WertOptimierung, " & _
+                            "(SELECT OptiDuArtID FROM M5Holzpreise WHERE M5Holzpreise.IDHieb = M5LosWert.IDHieb AND M5Holzpreise.IDBa = M5LosWert.IDBa " & _
+                            "AND M5Holzpreise.IDKollektiv = M5LosWert.IDKollektiv AND M5Holzpreise.IDLosNr = M5LosWert.IDLosNr AND M5Holzpreise.IDGuete = M5LosWert.IDGuete) FROM M5LosWert " & _
                             "WHERE (IDHieb = ?)" & " AND (IDBA = ?)" & " AND (IDKollektiv  = ?)" & " AND (IDLosNr = ?)"
 
                             ' This runs on DBConnection2 because reader1 keeps DBConnection1 busy
@@ -88,7 +92,7 @@ Partial Public Class formVork
                                         strba = strba & "FEHLER: Zopfdurchmesser angeben " & vbCrLf : proofOpti = False
                                     End If
                                     'Testen %-Durchm.
-                                    If reader2.GetValue(9) = 1 Then
+                                    If Not reader2.IsDBNull(9) AndAlso reader2.GetValue(9) = 2 Then
                                         ' Zopfdurchmesser von - bis
                                         If reader2.GetValue(6) < Int(reader1.GetValue(27) * 10 + 0.5) Or (reader1.GetValue(28) > 0 And reader2.GetValue(6) > Int((reader1.GetValue(28)) * 10 + 0.5)) Then
                                             strba = strba & "HINWEIS: Zopfdurchmesser von " & reader1.GetValue(27) & " bis " & reader1.GetValue(28) & " cm " & vbCrLf
@@ -167,7 +171,7 @@ Partial Public Class formVork
 
                     dmengemax = 0
                     dmengemin = 0
-                    lnge = ucbRund.Text
+                    lnge = reader1.GetValue(20)
                     ' A rounding of 0 is replaced by 0.01 so the division below cannot fail.
                     If lnge = 0 Then lnge = 0.01
                     ' Example: LaengeMax_m 16, LaengeMin_m 4 and a rounding of 0.2 m give Int((16 -

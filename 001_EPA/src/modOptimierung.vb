@@ -469,14 +469,15 @@ nexti:                  Next
                         ' Abgleich zwischen Auftrags und Loswertdurchmesserdaten
                         If Not oRow.IsNull("DmMax_cm") Then
                             ' A maximum of 0 means no upper limit. Unless the row is a discount
-                            ' price (FlagDPreis), its diameter class VonDM_cm..BisDm_cm must lie
-                            ' inside DmMin_cm..DmMax_cm, or no order rows are built for it.
+                            ' price (FlagDPreis), its diameter class VonDM_cm..BisDm_cm must exist
+                            ' (a price row without class prices has none) and lie inside
+                            ' DmMin_cm..DmMax_cm, or no order rows are built for it.
                             If oRow.Item("DmMax_cm") = 0 Then
                                 oRow.Item("DmMax_cm") = 999
                             End If
                         End If
                         ' Prüfen, ob Durchmesser innerhalb der Spanne
-                        If flagRabatte OrElse (oRow.Item("VonDM_cm") >= oRow.Item("DmMin_cm") And oRow.Item("BisDm_cm") <= oRow.Item("DmMax_cm")) Then
+                        If flagRabatte OrElse (Not oRow.IsNull("VonDM_cm") AndAlso oRow.Item("VonDM_cm") >= oRow.Item("DmMin_cm") AndAlso oRow.Item("BisDm_cm") <= oRow.Item("DmMax_cm")) Then
 
                             ' Abgleich zwischen Auftragsdaten und Loswertdurchmesserdaten           
                             ' SotierungsDatenüber LosID
@@ -696,14 +697,14 @@ nexti:                  Next
                         row.Item("Zugabe_cm") = Int(sngMenge_m + 0.5)     ' Vorsicht: muss mit Optimierungs Alg harmonieren
                         ' The value from clsDbEPA.FnGetOptiDuArtID decides which diameter range
                         ' comes from the row and which from the lot. For 2 the mid diameter comes
-                        ' from the lot and the top diameter from Dmin_mm..Dmax_mm; for 1 it is the
-                        ' reverse. Any other value leaves the four diameter columns empty.
+                        ' from the lot and the top diameter from Dmin_mm..Dmax_mm; for 1, the default
+                        ' of DefM5DurchmesserArt, and for a price row without a kind (0) it is the reverse.
                         If ShtQualitaetBis_id = 2 Then                  ' Ausgabe nach Dackelslänge
                             row.Item("DmMin_mm") = shtDmin_cm
                             row.Item("DmMax_mm") = shtDmax_cm
                             row.Item("DzMin_mm") = shtDmin_mm
                             row.Item("DzMax_mm") = shtDmax_mm
-                        ElseIf ShtQualitaetBis_id = 1 Then              ' Baumeinstellungslänge
+                        Else                                            ' Baumeinstellungslänge
                             row.Item("DmMin_mm") = shtDmin_mm
                             row.Item("DmMax_mm") = shtDmax_mm
                             row.Item("DzMin_mm") = shtDzMin_mm
