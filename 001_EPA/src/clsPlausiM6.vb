@@ -456,23 +456,23 @@ Public Class clsPlausiM6
                         If .GeldFaktorArbeiter_CtMin <= 0 Then
                             Select Case .Teilarbeit.TarifIDSeil
                                 Case eSeilbahn.Stueckkopplung
-                                    .GeldFaktorArbeiter_CtMin = htSeilTarifListe(22)
+                                    .GeldFaktorArbeiter_CtMin = htSeilTarifListe(22S)
                                 Case Is > 10
-                                    .GeldFaktorArbeiter_CtMin = htSeilTarifListe(21)
+                                    .GeldFaktorArbeiter_CtMin = htSeilTarifListe(21S)
                             End Select
                         End If
 
                         If .GeldFaktorMotorsaege_CtMin <= 0 Then
-                            .GeldFaktorMotorsaege_CtMin = CSng(htSeilTarifListe(30))
+                            .GeldFaktorMotorsaege_CtMin = CSng(htSeilTarifListe(30S))
                         End If
 
 
                         If .GarantieLohn_EURh <= 0 Then
-                            .GarantieLohn_EURh = CSng(htSeilTarifListe(26))
+                            .GarantieLohn_EURh = CSng(htSeilTarifListe(26S))
                         End If
 
                         If .VerdienstGrenze_EURh <= 0 Then
-                            .VerdienstGrenze_EURh = CSng(htSeilTarifListe(25))
+                            .VerdienstGrenze_EURh = CSng(htSeilTarifListe(25S))
                         End If
 
                         .Teilarbeit.DatenVeraendert = True
@@ -872,40 +872,40 @@ Public Class clsPlausiM6
                     Dim htEStTarifListe As New System.Collections.Hashtable
                     clsDbEPA.ReadDef1LohnTarif(htEStTarifListe)
 
-                    If htEStTarifListe.Count <= 0 Then
+                    If htEStTarifListe.Count > 0 Then
 
                         If .Teilarbeit.TeilarbeitArtID < EnumTeilarbeitArt.DstHandVorliefern Then 'IS/PS
                             If .GeldFaktorArbeiter_CtMin <= 0 Then
-                                .GeldFaktorArbeiter_CtMin = CSng(htEStTarifListe.Item(22))
+                                .GeldFaktorArbeiter_CtMin = CSng(htEStTarifListe.Item(22S))
                             End If
                             If .GeldFaktorMotorsaege_CtMin <= 0 Then
-                                .GeldFaktorMotorsaege_CtMin = CSng(htEStTarifListe.Item(23))
+                                .GeldFaktorMotorsaege_CtMin = CSng(htEStTarifListe.Item(23S))
                             End If
 
                             If .Werkzeug_EURh <= 0 Then
-                                .Werkzeug_EURh = CSng(htEStTarifListe.Item(24))
+                                .Werkzeug_EURh = CSng(htEStTarifListe.Item(24S))
                             End If
 
                             If .GarantieLohn_EURh <= 0 Then
-                                .GarantieLohn_EURh = CSng(htEStTarifListe.Item(26))
+                                .GarantieLohn_EURh = CSng(htEStTarifListe.Item(26S))
                             End If
 
                             If .VerdienstGrenze_EURh <= 0 Then
                                 If .Teilarbeit.TeilarbeitArtID = 1 Then 'IS
-                                    .VerdienstGrenze_EURh = CSng(htEStTarifListe.Item(25))
+                                    .VerdienstGrenze_EURh = CSng(htEStTarifListe.Item(25S))
                                 End If
                                 If .Teilarbeit.TeilarbeitArtID = 2 Then 'PS
-                                    .VerdienstGrenze_EURh = CSng(htEStTarifListe.Item(45))
+                                    .VerdienstGrenze_EURh = CSng(htEStTarifListe.Item(45S))
                                 End If
                             End If
                         Else 'Vollerntemaschine
                             If .GeldFaktorMotorsaege_CtMin <= 0 Then
-                                .GeldFaktorMotorsaege_CtMin = CSng(htEStTarifListe.Item(31))
+                                .GeldFaktorMotorsaege_CtMin = CSng(htEStTarifListe.Item(31S))
                             End If
                         End If
                         'es wird der Default-Sockellohn eingesetzt
                         If .Teilarbeit.TeilarbeitArtID = 2 And .Sockellohn_EURh <= 0 Then
-                            .Sockellohn_EURh = CSng(htEStTarifListe.Item(40))
+                            .Sockellohn_EURh = CSng(htEStTarifListe.Item(40S))
                         End If
                     Else
 
