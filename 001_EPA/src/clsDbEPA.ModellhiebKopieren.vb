@@ -153,8 +153,8 @@ Partial Public Class clsDbEPA
             'M5KLPreise
 
             'M5LosWert
-            Lib_global.strsql = "INSERT INTO M5LosWert ( IDHieb, IDBa, IDKollektiv, IDGuete, Laenge_cm, Dmin_mm, Dmax_mm, WertOptimierung ) " & _
-                "SELECT " & intNewHiebID & ", M5LosWert.IDBa, M5LosWert.IDKollektiv, M5LosWert.IDGuete, M5LosWert.Laenge_cm, M5LosWert.Dmin_mm, M5LosWert.Dmax_mm, M5LosWert.WertOptimierung " & _
+            Lib_global.strsql = "INSERT INTO M5LosWert ( IDHieb, IDBa, IDKollektiv, IDLosNr, IDGuete, Laenge_cm, Dmin_mm, Dmax_mm, WertOptimierung ) " & _
+                "SELECT " & intNewHiebID & ", M5LosWert.IDBa, M5LosWert.IDKollektiv, M5LosWert.IDLosNr, M5LosWert.IDGuete, M5LosWert.Laenge_cm, M5LosWert.Dmin_mm, M5LosWert.Dmax_mm, M5LosWert.WertOptimierung " & _
                 "FROM M5LosWert " & _
                 "WHERE ((M5LosWert.IDHieb) = " & intQuellHiebID & ") AND (IDBa IN(" & strBAListeCSV & ")) ; "
             cmdInsert.CommandText = Lib_global.strsql
